@@ -8,7 +8,7 @@ Public Class HolesAlongVectorsClass ' Member Function Only
   ''' </summary>
   Public Sub HolesAlongVectors(ByVal SwApp As SldWorks.SldWorks _
       , ByVal PassedDiameter As Double _
-      , ByRef vSelectedSketchSegments _
+      , ByRef vSelectedSketchSegments() As SldWorks.SketchSegment _
       , ByRef StartExtension As Double _
       , ByRef EndExtension As Double)
 

@@ -21,12 +21,12 @@ Public Class PartEventHandler ' SW2016
   ''' <summary>
   ''' Closing the part detaches this handler's events.
   ''' </summary>
-  Public Function PartDoc_DestroyNotify() As Integer
+  Public Function PartDoc_DestroyNotify() As Integer Handles iPart.DestroyNotify
     DetachEventHandlers()
     Return 1
   End Function
 
-  Public Function PartDoc_NewSelectionNotify() As Integer
+  Public Function PartDoc_NewSelectionNotify() As Integer Handles iPart.NewSelectionNotify
     Return 1
   End Function
 End Class
