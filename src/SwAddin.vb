@@ -20,21 +20,47 @@ Public Class SwAddin
     Private addinID As Integer
     Private openDocs As New Hashtable
 
-    ''' <summary>
-    ''' Menu field prefixes of the commands, in menu order; each is also the name of its callback.
-    ''' </summary>
-    Public Shared ReadOnly CommandNames As String() = {"AboutUtilities", "Help", "Settings",
-        "BoundingBoxPartCoordinates", "BoundingBoxCoordSys", "Bounding", "CoordSysMatrix",
-        "SimpleHolesVector", "AdvancedHolesVector", "NormalHoles", "SuppressHoles",
-        "SelectCirclesRange", "SelectCircularEdgesRange", "SelectEqualCircles", "SelectEqualCircularEdges",
-        "InvoluteCurve", "IsoLines", "MidSpline", "GenerateSections",
-        "ConvertFace", "ConvertSolid", "CreateCube", "ChangeColor", "RemoveColors", "SetToTolerance", "SaveToAi"}
-
     Public ReadOnly Property SwApp() As SldWorks
         Get
             Return iSwApp
         End Get
     End Property
+
+    ''' <summary>
+    ''' The commands in menu order: the menu strings' Name, Hint and Tooltip, and the callback, which is
+    ''' the name of the method below that starts the command.
+    ''' </summary>
+    Public Shared Function CommandTable() As Object(,)
+        Dim M As myMainMenu_Strings = DataContainer._LangStr.MainMenu
+        Return New Object(,) {
+            {M.AboutUtilitiesName, M.AboutUtilitiesHint, M.AboutUtilitiesTooltip, "AboutUtilities"},
+            {M.HelpName, M.HelpHint, M.HelpTooltip, "Help"},
+            {M.SettingsName, M.SettingsHint, M.SettingsTooltip, "Settings"},
+            {M.BoundingBoxPartCoordinatesName, M.BoundingBoxPartCoordinatesHint, M.BoundingBoxPartCoordinatesTooltip, "BoundingBoxPartCoordinates"},
+            {M.BoundingBoxCoordSysName, M.BoundingBoxCoordSysHint, M.BoundingBoxCoordSysTooltip, "BoundingBoxCoordSys"},
+            {M.BoundingName, M.BoundingHint, M.BoundingTooltip, "Bounding"},
+            {M.CoordSysMatrixName, M.CoordSysMatrixHint, M.CoordSysMatrixTooltip, "CoordSysMatrix"},
+            {M.SimpleHolesVectorName, M.SimpleHolesVectorHint, M.SimpleHolesVectorTooltip, "SimpleHolesVector"},
+            {M.AdvancedHolesVectorName, M.AdvancedHolesVectorHint, M.AdvancedHolesVectorTooltip, "AdvancedHolesVector"},
+            {M.NormalHolesName, M.NormalHolesHint, M.NormalHolesTooltip, "NormalHoles"},
+            {M.SuppressHolesNames, M.SuppressHolesHint, M.SuppressHolesTooltip, "SuppressHoles"},
+            {M.SelectCirclesRangeName, M.SelectCirclesRangeHint, M.SelectCirclesRangeTooltip, "SelectCirclesRange"},
+            {M.SelectCircularEdgesRangeName, M.SelectCircularEdgesRangeHint, M.SelectCircularEdgesRangeTooltip, "SelectCircularEdgesRange"},
+            {M.SelectEqualCirclesName, M.SelectEqualCirclesHint, M.SelectEqualCirclesTooltip, "SelectEqualCircles"},
+            {M.SelectEqualCircularEdgesName, M.SelectEqualCircularEdgesHint, M.SelectEqualCircularEdgesTooltip, "SelectEqualCircularEdges"},
+            {M.InvoluteCurveName, M.InvoluteCurveHint, M.InvoluteCurveTooltip, "InvoluteCurve"},
+            {M.IsoLinesName, M.IsoLinesHint, M.IsoLinesTooltip, "IsoLines"},
+            {M.MidSplineName, M.MidSplineHint, M.MidSplineTooltip, "MidSpline"},
+            {M.GenerateSectionsName, M.GenerateSectionsHint, M.GenerateSectionsTooltip, "GenerateSections"},
+            {M.ConvertFaceName, M.ConvertFaceHint, M.ConvertFaceTooltip, "ConvertFace"},
+            {M.ConvertSolidName, M.ConvertSolidHint, M.ConvertSolidTooltip, "ConvertSolid"},
+            {M.CreateCubeName, M.CreateCubeHint, M.CreateCubeTooltip, "CreateCube"},
+            {M.ChangeColorName, M.ChangeColorHint, M.ChangeColorTooltip, "ChangeColor"},
+            {M.RemoveColorsName, M.RemoveColorsHint, M.RemoveColorsTooltip, "RemoveColors"},
+            {M.SetToToleranceName, M.SetToToleranceHint, M.SetToToleranceTooltip, "SetToTolerance"},
+            {M.SaveToAiName, M.SaveToAiHint, M.SaveToAiTooltip, "SaveToAi"}
+        }
+    End Function
 
 #Region "ISwAddin"
     Public Function ConnectToSW(ByVal ThisSW As Object, ByVal Cookie As Integer) As Boolean Implements ISwAddin.ConnectToSW
@@ -130,13 +156,12 @@ Public Class SwAddin
     ''' and the one-time request is then cleared and saved.
     ''' </summary>
     Private Sub AddCommandMgr()
-        Dim Menu As myMainMenu_Strings = DataContainer._LangStr.MainMenu
         Dim Recreate As Boolean = DataContainer._AppSettings.RecreatCommandmanagerTabOnEachStart Or DataContainer._AppSettings.RecreatCommandmanagerTabOnNextStart
         Dim Errors As Integer
-        Dim CmdGroup As CommandGroup = iCmdMgr.CreateCommandGroup2(mainCmdGroupID, Menu.AddinTitle.ts(), Menu.AddinTooltip.ts(), Menu.AddinHint.ts(), -1, Recreate, Errors)
-        For i As Integer = 0 To CommandNames.Length - 1
-            Dim Name As String = CommandNames(i)
-            CmdGroup.AddCommandItem2(MenuItem(Name, "Name").ts(), -1, MenuItem(Name, "Hint").ts(), MenuItem(Name, "Tooltip").ts(), i, Name, "", i, swCommandItemType_e.swMenuItem Or swCommandItemType_e.swToolbarItem)
+        Dim CmdGroup As CommandGroup = iCmdMgr.CreateCommandGroup2(mainCmdGroupID, DataContainer._LangStr.MainMenu.AddinTitle.ts(), DataContainer._LangStr.MainMenu.AddinTooltip.ts(), DataContainer._LangStr.MainMenu.AddinHint.ts(), -1, Recreate, Errors)
+        Dim Table As Object(,) = CommandTable()
+        For i As Integer = 0 To Table.GetLength(0) - 1
+            CmdGroup.AddCommandItem2(CType(Table(i, 0), Item).ts(), -1, CType(Table(i, 1), Item).ts(), CType(Table(i, 2), Item).ts(), i, CStr(Table(i, 3)), "", i, swCommandItemType_e.swMenuItem Or swCommandItemType_e.swToolbarItem)
         Next
         CmdGroup.HasToolbar = True
         CmdGroup.HasMenu = True
@@ -148,13 +173,6 @@ Public Class SwAddin
         End If
     End Sub
 
-    ''' <summary>
-    ''' The menu string field named Prefix and Part, such as SettingsName; VB field names ignore case.
-    ''' </summary>
-    Private Function MenuItem(ByVal Prefix As String, ByVal Part As String) As Item
-        Dim Field As Reflection.FieldInfo = GetType(myMainMenu_Strings).GetField(Prefix & Part, Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.IgnoreCase)
-        Return CType(Field.GetValue(DataContainer._LangStr.MainMenu), Item)
-    End Function
 #End Region
 
 #Region "Document events"

@@ -95,6 +95,13 @@ Namespace SolidWorks.Interop.sldworks
         ''' Creates the class whose ProgId attribute, or full name, is ProgId (there is no COM here).
         ''' </summary>
         Public Shared Function CreateObject(ProgId As String) As Object
+            ' Like the registry, the program's folder is searched: its assemblies are loaded first.
+            For Each Dll As String In IO.Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "*.dll")
+                Try
+                    Assembly.LoadFrom(Dll)
+                Catch ex As BadImageFormatException
+                End Try
+            Next
             For Each Asm As Assembly In AppDomain.CurrentDomain.GetAssemblies()
                 Dim Types As Type()
                 Try
