@@ -33,7 +33,7 @@ Public Class AboutElleNixDialogBox
             sDV = "_dev" & Str(DataContainer._DelelopmentVersionIndex).Trim
         End If
         RichTextBox_AppName.SelectedText = String.Format("{0} v{1}.{2}.{3}{4}", My.Application.Info.ProductName, My.Application.Info.Version.Major.ToString,
-                                                         My.Application.Info.Version.Revision.ToString, My.Application.Info.Version.Minor.ToString, sDV)
+                                                         My.Application.Info.Version.Minor.ToString, My.Application.Info.Version.Revision.ToString, sDV)
 
         ToolTip1.SetToolTip(Me.RichTextBox_AppName, String.Format("The date and time of this {0} version build: {1}/{2}/{3} {4}:{5}:{6}",
                                                                   My.Application.Info.ProductName,
