@@ -128,8 +128,8 @@ Namespace SolidWorks.Interop.swconst
     End Enum
 
     Public Enum swPropertyManagerPageCloseReasons_e
-        swPropertyManagerPageClose_Cancel = 1
-        swPropertyManagerPageClose_Okay = 2
+        swPropertyManagerPageClose_Okay = 1
+        swPropertyManagerPageClose_Cancel = 2
     End Enum
 
     Public Enum swPropertyManagerPageControlLeftAlign_e
@@ -196,14 +196,14 @@ Namespace SolidWorks.Interop.swconst
     End Enum
 
     Public Enum swSelectType_e
-        swSelCOMPONENTS = 1
+        swSelCOMPONENTS = 20
         swSelCOORDSYS = 2
         swSelDATUMPLANES = 3
-        swSelEDGES = 4
+        swSelEDGES = 1
         swSelEXTSKETCHPOINTS = 5
         swSelEXTSKETCHSEGS = 6
         swSelFACES = 7
-        swSelREFEDGES = 8
+        swSelREFEDGES = 51
         swSelREFFACES = 9
         swSelREFSURFACES = 10
         swSelSKETCHES = 11

@@ -124,15 +124,6 @@ Namespace SolidWorks.Interop.sldworks
                 Throw New NotImplementedException("IFeature.ExcludeFromCutList")
             End Set
         End Property
-        '@ IFeature.GetDefinition
-        Public Property GetDefinition(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IFeature.GetDefinition")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IFeature.GetDefinition")
-            End Set
-        End Property
         '@ IFeature.MakeSubFeature
         Public Function MakeSubFeature(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IFeature.MakeSubFeature")
@@ -281,15 +272,6 @@ Namespace SolidWorks.Interop.sldworks
     End Class
 
     Partial Public Class IModelDoc2
-        '@ IModelDoc2.ActiveView
-        Public Property ActiveView(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDoc2.ActiveView")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDoc2.ActiveView")
-            End Set
-        End Property
         '@ IModelDoc2.BlankRefGeom
         Public Function BlankRefGeom(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.BlankRefGeom")
@@ -430,13 +412,6 @@ Namespace SolidWorks.Interop.sldworks
         '@ IModelDoc2.UnblankSketch
         Public Function UnblankSketch(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.UnblankSketch")
-        End Function
-    End Class
-
-    Partial Public Class IModelView
-        '@ IModelView.GraphicsRedraw
-        Public Function GraphicsRedraw(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelView.GraphicsRedraw")
         End Function
     End Class
 

@@ -1,0 +1,84 @@
+' Stand-in for SolidWorks: what the selection jobs and the coordinate-system matrix use besides the core:
+' coordinate-system features with their definition, features seen through an assembly component, the
+' model view, and the host's removal of a pick from a selection box. It is not SolidWorks.
+Imports SolidWorks.Interop.swconst
+
+Namespace SolidWorks.Interop.sldworks
+
+    Partial Public Class IFeature
+        ''' <summary>The feature's definition data, returned by GetDefinition (e.g. CoordinateSystemFeatureData).</summary>
+        Public Definition As Object
+
+        ''' <summary>A coordinate system is picked as swSelCOORDSYS.</summary>
+        Protected Overrides ReadOnly Property TypeCode As Integer
+            Get
+                If TypeName = "CoordSys" Then Return swSelectType_e.swSelCOORDSYS
+                Return MyBase.TypeCode
+            End Get
+        End Property
+
+        Public Function GetDefinition() As Object
+            Return Definition
+        End Function
+    End Class
+
+    Partial Public Class IModelDoc2
+        Private private_ActiveView As New ModelView
+
+        Public ReadOnly Property ActiveView As Object
+            Get
+                Return private_ActiveView
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' The host inserts a coordinate system whose axes and origin are given by Transform
+        ''' (coordinate system to model space), at the end of the feature tree.
+        ''' </summary>
+        Public Function AddCoordinateSystem(Name As String, Transform As MathTransform) As Feature
+            Dim Data As New CoordinateSystemFeatureData With {.Transform = Transform}
+            Return AddFeature(New Feature With {.Name = Name, .TypeName = "CoordSys", .Definition = Data})
+        End Function
+    End Class
+
+    Partial Public Class IModelView
+        ''' <summary>How often the view was redrawn.</summary>
+        Public RedrawCount As Integer
+
+        Public Sub GraphicsRedraw(RECT As Object)
+            RedrawCount += 1
+        End Sub
+    End Class
+
+    Partial Public Class IComponent2
+        Private ReadOnly private_Features As New Dictionary(Of String, Feature)
+
+        ''' <summary>
+        ''' The part's feature with this name as the assembly sees it through this component: the
+        ''' same data, with Component set, so a pick of it is listed in the assembly. Nothing when
+        ''' the part has no such feature.
+        ''' </summary>
+        Public Function FeatureByName(Name As String) As Object
+            If Not private_Features.ContainsKey(Name) Then
+                Dim Own As Feature = Model.Features.Find(Function(f) f.Name = Name)
+                If Own Is Nothing Then Return Nothing
+                private_Features(Name) = New Feature With {.Name = Own.Name, .TypeName = Own.TypeName, .Specific = Own.Specific, .Definition = Own.Definition, .Doc = Model, .Component = Me}
+            End If
+            Return private_Features(Name)
+        End Function
+    End Class
+
+    Partial Public Class IPropertyManagerPage2
+        ''' <summary>
+        ''' The user removes a pick from this selection box: it leaves the selection list and the
+        ''' handler's OnSelectionboxListChanged runs.
+        ''' </summary>
+        Public Sub Unpick(Id As Integer, Entity As Object)
+            Dim Box As PropertyManagerPageSelectionbox = CType(Controls(Id), PropertyManagerPageSelectionbox)
+            Dim Doc As ModelDoc2 = App.ActiveDoc
+            Doc.SelectionManager.Items.RemoveAll(Function(i) i.Obj Is Entity AndAlso i.Mark = Box.Mark)
+            Handler.OnSelectionboxListChanged(Id, Box.ItemCount)
+        End Sub
+    End Class
+
+End Namespace
