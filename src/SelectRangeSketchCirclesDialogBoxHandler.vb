@@ -243,6 +243,7 @@ Public Class SelectRangeSketchCirclesDialogBoxHandler
         End If
 
         If id = ParentDlg.GetTargetSketchSelectionBoxID Then
+            ParentDlg.UpdateOkButton()
         End If
 
     End Sub
@@ -257,7 +258,7 @@ Public Class SelectRangeSketchCirclesDialogBoxHandler
 
     Public Sub AfterActivation() Implements SolidWorks.Interop.swpublished.IPropertyManagerPage2Handler6.AfterActivation
         'AfterActivation
-
+        ParentDlg.UpdateOkButton()
 
     End Sub
 
