@@ -39,6 +39,7 @@ Namespace SolidWorks.Interop.sldworks
             End If
             If Not Append Then SelectionDoc.SelectionManager.Items.Clear()
             SelectionDoc.SelectionManager.Add(Me, Mark)
+            If SelectionDoc.App IsNot Nothing AndAlso SelectionDoc.App.ActivePage IsNot Nothing Then SelectionDoc.App.ActivePage.SelectedWithMark(Mark)
             Return True
         End Function
 

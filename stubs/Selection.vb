@@ -1,6 +1,7 @@
 ' Stand-in for SolidWorks: what the selection jobs and the coordinate-system matrix use besides the core:
 ' coordinate-system features with their definition, features seen through an assembly component, the
 ' model view, and the host's removal of a pick from a selection box. It is not SolidWorks.
+Imports System.Linq
 Imports SolidWorks.Interop.swconst
 
 Namespace SolidWorks.Interop.sldworks
@@ -69,6 +70,18 @@ Namespace SolidWorks.Interop.sldworks
     End Class
 
     Partial Public Class IPropertyManagerPage2
+        ''' <summary>
+        ''' A program selected something with Mark while the page is open: as for a pick, the box
+        ''' with that mark tells the handler its list changed (SolidWorks does so for selections
+        ''' made through the API, e.g. Select2 or SelectByID2).
+        ''' </summary>
+        Friend Sub SelectedWithMark(Mark As Integer)
+            If Not IsOpen OrElse Mark = 0 Then Exit Sub
+            For Each Box As PropertyManagerPageSelectionbox In Controls.Values.OfType(Of PropertyManagerPageSelectionbox)().Where(Function(b) b.Mark = Mark).ToList()
+                Handler.OnSelectionboxListChanged(Box.Id, Box.ItemCount)
+            Next
+        End Sub
+
         ''' <summary>
         ''' The user removes a pick from this selection box: it leaves the selection list and the
         ''' handler's OnSelectionboxListChanged runs.

@@ -249,12 +249,21 @@ Public Class SelectionTests
         Assert.Empty(Selected(Part))
     End Sub
 
-    ''' <summary>The matrix page's text for this master and slave, picked in the page and confirmed.</summary>
-    Private Function MatrixOf(Master As Feature, Slave As Feature) As String
+    ''' <summary>
+    ''' The matrix page's text for this master and slave, confirmed with OK: picked in the page's
+    ''' boxes, or preselected in this order before the command.
+    ''' </summary>
+    Private Function MatrixOf(Master As Feature, Slave As Feature, Preselect As Boolean) As String
+        If Preselect Then
+            Master.Select2(False, 0)
+            Slave.Select2(True, 0)
+        End If
         App.ClickCommand(Menu.CoordSysMatrixName.ts())
         Dim Page As PropertyManagerPage2 = App.ActivePage
-        Page.Pick(MasterBox, Master)
-        Page.Pick(SlaveBox, Slave)
+        If Not Preselect Then
+            Page.Pick(MasterBox, Master)
+            Page.Pick(SlaveBox, Slave)
+        End If
         Page.PressOk()
         Return CType(Page.Control(MatrixText), PropertyManagerPageTextbox).Text
     End Function
@@ -276,7 +285,7 @@ Public Class SelectionTests
         Dim Part As PartDoc = App.OpenDocument(New PartDoc)
         Dim Master As Feature = Part.AddCoordinateSystem("Master", Placement(0, 0, 0, 10, 20, 30))
         Dim Slave As Feature = Part.AddCoordinateSystem("Slave", Placement(20, 30, 40, 40, -5, 12.5))
-        ShowsShiftAndAngles(MatrixOf(Master, Slave), {40 - 10, -5 - 20, 12.5 - 30}, {20, 30, 40})
+        ShowsShiftAndAngles(MatrixOf(Master, Slave, True), {40 - 10, -5 - 20, 12.5 - 30}, {20, 30, 40})
     End Sub
 
     <Fact>
@@ -289,6 +298,6 @@ Public Class SelectionTests
         ' turns with it, and its angle about z becomes 30 + 45.
         Dim Comp As Component2 = Assembly.AddComponent(Part, Placement(0, 0, 45, 100, 0, 0))
         Dim C As Double = Math.Cos(Math.PI / 4), S As Double = Math.Sin(Math.PI / 4)
-        ShowsShiftAndAngles(MatrixOf(Master, Comp.FeatureByName("Slave")), {40 * C + 5 * S + 100 - 10, 40 * S - 5 * C - 20, 12.5 - 30}, {0, 0, 75})
+        ShowsShiftAndAngles(MatrixOf(Master, Comp.FeatureByName("Slave"), False), {40 * C + 5 * S + 100 - 10, 40 * S - 5 * C - 20, 12.5 - 30}, {0, 0, 75})
     End Sub
 End Class
