@@ -4,7 +4,6 @@ Imports System.Reflection
 ''' The selection jobs (circles and circular edges by range, equal circles and edges) and the
 ''' coordinate-system matrix, each started from its command on a document built for the test.
 ''' </summary>
-
 Public Class SelectionTests
     ' Control ids of the range pages (the same on both) and of the matrix page.
     Const TargetBox As Integer = 10, FromBox As Integer = 11, FromNumber As Integer = 12, ToBox As Integer = 13, ToNumber As Integer = 14
@@ -25,7 +24,7 @@ Public Class SelectionTests
         Return DataContainer._LangStr.MainMenu
     End Function
 
-    ''' <summary>A part holding a sketch of full circles with these radii, one line and one open arc of radius Radii(0).</summary>
+    ''' <summary>A closed sketch of full circles with these radii (m), one line and one open arc of radius Radii(0).</summary>
     Private Shared Function CircleSketch(Doc As ModelDoc2, ParamArray Radii() As Double) As Sketch
         Dim S As Sketch = Doc.SketchManager.ToggleSketch(False, Nothing)
         For i As Integer = 0 To Radii.Length - 1
@@ -221,7 +220,7 @@ Public Class SelectionTests
     Public Sub SelectEqualCirclesSelectsTheEqualCirclesOfItsSketch()
         Dim Part As PartDoc = App.OpenDocument(New PartDoc)
         Dim S As Sketch = CircleSketch(Part, 0.003, 0.004, 0.003, 0.003)
-        Dim Other As Sketch = CircleSketch(Part, 0.003)
+        CircleSketch(Part, 0.003)
         Circles(S)(2).Select2(False, 0)
         App.ClickCommand(Menu.SelectEqualCirclesName.ts())
         ' Not the radius 4 circle, the open arc of radius 3, nor the circle of the other sketch.
@@ -241,7 +240,7 @@ Public Class SelectionTests
     <Fact>
     Public Sub SelectEqualWithNothingPreselectedShowsTheMessage()
         Dim Part As PartDoc = App.OpenDocument(New PartDoc)
-        Dim S As Sketch = CircleSketch(Part, 0.003, 0.003)
+        CircleSketch(Part, 0.003, 0.003)
         Plate(Part, {0.02, 0.025, 0.003})
         Dim Strings As mySelectSimilarCircles_String = DataContainer._LangStr.SelectSimilarCircles_utility
         Assert.Equal(Strings.MsgBox_NoSketchCirclePreselected.ts(), MessageOf(Menu.SelectEqualCirclesName.ts()))
