@@ -57,8 +57,9 @@ Namespace SolidWorks.Interop.swconst
     End Enum
 
     Public Enum swEndConditions_e
-        swEndCondBlind = 1
-        swEndCondOffsetFromSurface = 2
+        swEndCondBlind = 0
+        swEndCondThroughAll = 1
+        swEndCondOffsetFromSurface = 5
     End Enum
 
     Public Enum swExportDataFileType_e
@@ -222,7 +223,8 @@ Namespace SolidWorks.Interop.swconst
     End Enum
 
     Public Enum swStartConditions_e
-        swStartOffset = 1
+        swStartSketchPlane = 0
+        swStartOffset = 3
     End Enum
 
     Public Enum swTolType_e

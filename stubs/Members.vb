@@ -1,43 +1,6 @@
 ' Stand-in for SolidWorks: members not yet given behaviour (they throw when called).
 Namespace SolidWorks.Interop.sldworks
 
-    Partial Public Class IAssemblyDoc
-        '@ IAssemblyDoc.EditAssembly
-        Public Function EditAssembly(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IAssemblyDoc.EditAssembly")
-        End Function
-        '@ IAssemblyDoc.EditPart2
-        Public Property EditPart2(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IAssemblyDoc.EditPart2")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IAssemblyDoc.EditPart2")
-            End Set
-        End Property
-        '@ IAssemblyDoc.AddComponentConfiguration
-        Public Function AddComponentConfiguration(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IAssemblyDoc.AddComponentConfiguration")
-        End Function
-        '@ IAssemblyDoc.GetEditTarget
-        Public Property GetEditTarget(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IAssemblyDoc.GetEditTarget")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IAssemblyDoc.GetEditTarget")
-            End Set
-        End Property
-        '@ IAssemblyDoc.GetEditTargetComponent
-        Public Property GetEditTargetComponent(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IAssemblyDoc.GetEditTargetComponent")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IAssemblyDoc.GetEditTargetComponent")
-            End Set
-        End Property
-    End Class
 
     Partial Public Class IDimension
         '@ IDimension.SetSystemValue3
@@ -172,27 +135,9 @@ Namespace SolidWorks.Interop.sldworks
                 Throw New NotImplementedException("IFeature.GetNextDisplayDimension")
             End Set
         End Property
-        '@ IFeature.ISetSuppression2
-        Public Property ISetSuppression2(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IFeature.ISetSuppression2")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IFeature.ISetSuppression2")
-            End Set
-        End Property
     End Class
 
     Partial Public Class IFeatureManager
-        '@ IFeatureManager.FeatureCut3
-        Public Property FeatureCut3(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IFeatureManager.FeatureCut3")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IFeatureManager.FeatureCut3")
-            End Set
-        End Property
         '@ IFeatureManager.FeatureExtrusion2
         Public Property FeatureExtrusion2(ParamArray args() As Object) As Object
             Get
@@ -220,28 +165,8 @@ Namespace SolidWorks.Interop.sldworks
                 Throw New NotImplementedException("IFeatureManager.InsertRefPlane")
             End Set
         End Property
-        '@ IFeatureManager.FeatureCut
-        Public Property FeatureCut(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IFeatureManager.FeatureCut")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IFeatureManager.FeatureCut")
-            End Set
-        End Property
     End Class
 
-    Partial Public Class IConfigurationManager
-        '@ IConfigurationManager.ActiveConfiguration
-        Public Property ActiveConfiguration(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IConfigurationManager.ActiveConfiguration")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IConfigurationManager.ActiveConfiguration")
-            End Set
-        End Property
-    End Class
 
     Partial Public Class IDisplayDimension
         '@ IDisplayDimension.GetDimension
@@ -281,57 +206,13 @@ Namespace SolidWorks.Interop.sldworks
     End Class
 
     Partial Public Class IModelDoc2
-        '@ IModelDoc2.ActiveView
-        Public Property ActiveView(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDoc2.ActiveView")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDoc2.ActiveView")
-            End Set
-        End Property
-        '@ IModelDoc2.BlankRefGeom
-        Public Function BlankRefGeom(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.BlankRefGeom")
-        End Function
         '@ IModelDoc2.BlankSketch
         Public Function BlankSketch(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.BlankSketch")
         End Function
-        '@ IModelDoc2.ConfigurationManager
-        Public Property ConfigurationManager(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDoc2.ConfigurationManager")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDoc2.ConfigurationManager")
-            End Set
-        End Property
-        '@ IModelDoc2.CreatePlaneAtSurface3
-        Public Property CreatePlaneAtSurface3(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDoc2.CreatePlaneAtSurface3")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDoc2.CreatePlaneAtSurface3")
-            End Set
-        End Property
-        '@ IModelDoc2.CreatePlanePerCurveAndPassPoint3
-        Public Property CreatePlanePerCurveAndPassPoint3(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDoc2.CreatePlanePerCurveAndPassPoint3")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDoc2.CreatePlanePerCurveAndPassPoint3")
-            End Set
-        End Property
         '@ IModelDoc2.EditDelete
         Public Function EditDelete(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.EditDelete")
-        End Function
-        '@ IModelDoc2.EditRebuild3
-        Public Function EditRebuild3(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.EditRebuild3")
         End Function
         '@ IModelDoc2.EditSketch
         Public Function EditSketch(ParamArray args() As Object) As Object
@@ -346,22 +227,9 @@ Namespace SolidWorks.Interop.sldworks
                 Throw New NotImplementedException("IModelDoc2.FeatureByPositionReverse")
             End Set
         End Property
-        '@ IModelDoc2.GetActiveConfiguration
-        Public Property GetActiveConfiguration(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDoc2.GetActiveConfiguration")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDoc2.GetActiveConfiguration")
-            End Set
-        End Property
         '@ IModelDoc2.GetBodies2
         Public Function GetBodies2(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.GetBodies2")
-        End Function
-        '@ IModelDoc2.IAddConfiguration3
-        Public Function IAddConfiguration3(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.IAddConfiguration3")
         End Function
         '@ IModelDoc2.InsertDeleteFace2
         Public Property InsertDeleteFace2(ParamArray args() As Object) As Object
@@ -401,15 +269,6 @@ Namespace SolidWorks.Interop.sldworks
         Public Function SketchConvertIsoCurves(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.SketchConvertIsoCurves")
         End Function
-        '@ IModelDoc2.CreatePlaneThruPtParallelToPlane
-        Public Property CreatePlaneThruPtParallelToPlane(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDoc2.CreatePlaneThruPtParallelToPlane")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDoc2.CreatePlaneThruPtParallelToPlane")
-            End Set
-        End Property
         '@ IModelDoc2.GetUserPreferenceIntegerValue
         Public Property GetUserPreferenceIntegerValue(ParamArray args() As Object) As Object
             Get
@@ -423,33 +282,14 @@ Namespace SolidWorks.Interop.sldworks
         Public Function GraphicsRedraw2(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.GraphicsRedraw2")
         End Function
-        '@ IModelDoc2.SketchAddConstraints
-        Public Function SketchAddConstraints(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.SketchAddConstraints")
-        End Function
         '@ IModelDoc2.UnblankSketch
         Public Function UnblankSketch(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.UnblankSketch")
         End Function
     End Class
 
-    Partial Public Class IModelView
-        '@ IModelView.GraphicsRedraw
-        Public Function GraphicsRedraw(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelView.GraphicsRedraw")
-        End Function
-    End Class
 
     Partial Public Class IPartDoc
-        '@ IPartDoc.ActiveView
-        Public Property ActiveView(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IPartDoc.ActiveView")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IPartDoc.ActiveView")
-            End Set
-        End Property
         '@ IPartDoc.CreateFeatureFromBody3
         Public Property CreateFeatureFromBody3(ParamArray args() As Object) As Object
             Get
@@ -490,10 +330,6 @@ Namespace SolidWorks.Interop.sldworks
         Public Function CreateSpline2(ParamArray args() As Object) As Object
             Throw New NotImplementedException("ISketchManager.CreateSpline2")
         End Function
-        '@ ISketchManager.InsertSketch
-        Public Function InsertSketch(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("ISketchManager.InsertSketch")
-        End Function
         '@ ISketchManager.SketchUseEdge2
         Public Property SketchUseEdge2(ParamArray args() As Object) As Object
             Get
@@ -518,17 +354,6 @@ Namespace SolidWorks.Interop.sldworks
         End Function
     End Class
 
-    Partial Public Class ISketchSpline
-        '@ ISketchSpline.GetPoints2
-        Public Property GetPoints2(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("ISketchSpline.GetPoints2")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("ISketchSpline.GetPoints2")
-            End Set
-        End Property
-    End Class
 
     Partial Public Class IMacroFeatureData
         '@ IMacroFeatureData.AccessSelections
@@ -712,24 +537,6 @@ Namespace SolidWorks.Interop.sldworks
             End Get
             Set(value As Object)
                 Throw New NotImplementedException("IModelDocExtension.CreateMeasure")
-            End Set
-        End Property
-        '@ IModelDocExtension.GetObjectByPersistReference3
-        Public Property GetObjectByPersistReference3(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDocExtension.GetObjectByPersistReference3")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDocExtension.GetObjectByPersistReference3")
-            End Set
-        End Property
-        '@ IModelDocExtension.GetPersistReference3
-        Public Property GetPersistReference3(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDocExtension.GetPersistReference3")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDocExtension.GetPersistReference3")
             End Set
         End Property
         '@ IModelDocExtension.SelectByID2
