@@ -41,8 +41,8 @@ Namespace SolidWorks.Interop.swconst
     End Enum
 
     Public Enum swControlType_e
-        swControlType_Numberbox = 1
-        swControlType_Selectionbox = 2
+        swControlType_Numberbox = swPropertyManagerPageControlType_e.swControlType_Numberbox
+        swControlType_Selectionbox = swPropertyManagerPageControlType_e.swControlType_Selectionbox
     End Enum
 
     Public Enum swDimensionType_e

@@ -68,10 +68,14 @@ Namespace SolidWorks.Interop.sldworks
             Return Add(A, Scale(Subtract(B, A), T))
         End Function
 
-        ''' <summary>Plane to model transform: x and y in the plane, z along the normal, origin at Origin.</summary>
+        ''' <summary>
+        ''' Plane to model transform: z along the normal, x along the model x axis laid onto the plane
+        ''' (the model y axis when the normal is near x), origin at Origin.
+        ''' </summary>
         Public Function PlaneTransform(Origin As Double(), Normal As Double()) As MathTransform
             Dim Z As Double() = Unit(Normal)
-            Dim X As Double() = Vec.Normal(Z)
+            Dim Axis As Double() = If(Math.Abs(Z(0)) < 0.9, New Double() {1, 0, 0}, New Double() {0, 1, 0})
+            Dim X As Double() = Unit(Subtract(Axis, Scale(Z, Dot(Axis, Z))))
             Dim Y As Double() = Cross(Z, X)
             Return New MathTransform(New Double() {X(0), X(1), X(2), Y(0), Y(1), Y(2), Z(0), Z(1), Z(2), Origin(0), Origin(1), Origin(2), 1, 0, 0, 0})
         End Function
@@ -181,8 +185,8 @@ Namespace SolidWorks.Interop.sldworks
 
         ''' <summary>
         ''' A plane normal to the selected curve where it comes closest to the selected point: its normal
-        ''' is the curve's direction there (start to end), its origin the point (or the curve point with
-        ''' OrigAtCurve).
+        ''' points back along the curve there (end to start), so that a cut's first direction runs along
+        ''' the curve; its origin is the point (or the curve point with OrigAtCurve).
         ''' </summary>
         Public Function CreatePlanePerCurveAndPassPoint3(OrigAtCurve As Boolean, AutoSize As Boolean) As Object
             Dim CurveObj As Object = FirstSelected(Function(o) PolylineOf(o) IsNot Nothing)
@@ -191,7 +195,7 @@ Namespace SolidWorks.Interop.sldworks
             Dim P As Double() = PointOf(Pt)
             Dim Tangent As Double() = Nothing
             Dim C As Double() = ClosestOnPolyline(PolylineOf(CurveObj), P, Tangent)
-            Return NewRefPlane(If(OrigAtCurve, C, P), Tangent)
+            Return NewRefPlane(If(OrigAtCurve, C, P), Scale(Tangent, -1))
         End Function
 
         ''' <summary>A plane through the selected point, parallel to the selected plane or planar face.</summary>
@@ -319,10 +323,11 @@ Namespace SolidWorks.Interop.sldworks
         ''' <summary>
         ''' Cuts with the open sketch (else the selected one). It fails (Nothing, the sketch left open)
         ''' when there is no profile, a blind depth is not positive, an "offset from surface" end lies
-        ''' behind the start, or no profile circle's axis, over the cut's extent, passes through a solid
+        ''' behind the start, or no axis of the profile, over the cut's extent, passes through a solid
         ''' body of the part. Direction 1 is against the sketch normal (along it when Dir); a start
         ''' offset moves the start along direction 1 (back with FlipStartOffset); direction 2 (Sd False)
-        ''' runs back from the sketch plane.
+        ''' runs back from the sketch plane. The axes tried are the circles' centres, or the profile's
+        ''' centre when it has no circle.
         ''' </summary>
         Private Function MakeCut(Sd As Boolean, Flip As Boolean, Dir As Boolean, T1 As Integer, T2 As Integer, D1 As Double, D2 As Double, OffsetReverse1 As Boolean, T0 As Integer, StartOffset As Double, FlipStartOffset As Boolean) As Feature
             Dim Open As Sketch = CType(Doc.SketchManager.ActiveSketch, Sketch)
@@ -366,7 +371,9 @@ Namespace SolidWorks.Interop.sldworks
             Dim Cut As New CutFeature With {.Profile = Profile, .SingleEnded = Sd, .FlipSideToCut = Flip, .ReverseDirection = Dir,
                 .EndCondition1 = T1, .EndCondition2 = T2, .Depth1 = D1, .Depth2 = D2, .OffsetReverse1 = OffsetReverse1, .EndSurface = Surface,
                 .StartCondition = T0, .StartOffset = StartOffset, .FlipStartOffset = FlipStartOffset, .Direction = D, .FromDistance = Start, .ToDistance = Finish}
-            If Not Cut.Centers().Exists(Function(C) RemovesMaterial(C, D, Start, Finish)) Then Return Nothing
+            Dim Axes As List(Of Double()) = Cut.Centers()
+            If Axes.Count = 0 Then Axes.Add(Scale(Profile.Points.Aggregate(New Double() {0, 0, 0}, Function(Sum, P) Add(Sum, P.ModelPoint)), 1.0 / Profile.Points.Count))
+            If Not Axes.Exists(Function(C) RemovesMaterial(C, D, Start, Finish)) Then Return Nothing
 
             If Open IsNot Nothing Then Doc.SketchManager.ToggleSketch(False, Nothing)
             private_CutCount += 1
