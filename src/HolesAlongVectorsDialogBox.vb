@@ -152,6 +152,9 @@ Public Class HolesAlongVectorsDialogBox
   Function GetEndExtensionGroupID() As Integer
     GetEndExtensionGroupID = ExtensionGroupID
   End Function
+  Function GetExtensionGroupStatus() As Boolean
+    GetExtensionGroupStatus = ExtensionGroup.Checked
+  End Function
   Function GetDiameterBoxValue() As Double
     GetDiameterBoxValue = DiameterBox.Value
   End Function

@@ -109,7 +109,7 @@ Public Class HolesAlongVectorsDialogBoxHandler
         If Selected_Objects_count > 0 Then
             For k As Integer = 0 To Selected_Objects_count - 1
                 ' Selection manager indices start at 1, hence k + 1.
-                If SelMgr.GetSelectedObjectType3(k + 1, -1) = swSelectType_e.swSelSKETCHSEGS Then
+                If SelMgr.GetSelectedObjectType3(k + 1, -1) = swSelectType_e.swSelEXTSKETCHSEGS Then
                     ReDim Preserve vSelectedSketchSegments(i)
                     vSelectedSketchSegments(i) = SelMgr.GetSelectedObject6(k + 1, -1)
                     i = i + 1
@@ -131,9 +131,9 @@ Public Class HolesAlongVectorsDialogBoxHandler
             Next
         End If
         ' Extensions are read from the dialog at close time, while the diameter is tracked live
-        ' through OnNumberboxChanged.
-        StartExtension = ParentDlg.GetStartExtensionValue
-        EndExtension = ParentDlg.GetEndExtensionValue
+        ' through OnNumberboxChanged. An unchecked extension group means extensions of 0.
+        StartExtension = If(ParentDlg.GetExtensionGroupStatus, ParentDlg.GetStartExtensionValue, 0)
+        EndExtension = If(ParentDlg.GetExtensionGroupStatus, ParentDlg.GetEndExtensionValue, 0)
 
     End Sub
 
