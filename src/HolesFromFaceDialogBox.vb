@@ -200,7 +200,7 @@ Public Class HolesFromFaceDialogBox
             ' Both single sketch segments and whole sketches are accepted.
             Dim faceFilters(1) As Integer
 
-            faceFilters(0) = swSelectType_e.swSelSKETCHSEGS
+            faceFilters(0) = swSelectType_e.swSelEXTSKETCHSEGS
             faceFilters(1) = swSelectType_e.swSelSKETCHES
 
             SelectionSketchesBox.Height = 50
