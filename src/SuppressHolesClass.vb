@@ -38,7 +38,7 @@ Public Class SuppressHolesClass
         SelectData = swSelMgr.CreateSelectData
 
         If CurrentDocument.GetType = SolidWorks.Interop.swconst.swDocumentTypes_e.swDocPART Or CurrentDocument.GetType = SolidWorks.Interop.swconst.swDocumentTypes_e.swDocASSEMBLY Then
-            Dim userAnswer As MsgBoxResult = MsgBox(String.Format(myLangStrSuppressHoles.MsgBox_DoYouWantToContinue.ts(), myLangStrSuppressHoles.NoHolesConfigurationName), MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Information, My.Application.Info.ProductName)
+            Dim userAnswer As MsgBoxResult = MsgBox(String.Format(myLangStrSuppressHoles.MsgBox_DoYouWantToContinue.ts(), myLangStrSuppressHoles.NoHolesConfigurationName.ts()), MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Information, My.Application.Info.ProductName)
             ' Any answer other than Yes, including Cancel, leaves the documents unchanged. Other
             ' document types skip the question and only reach the rebuild at the end.
             If userAnswer <> MsgBoxResult.Yes Then Exit Sub
