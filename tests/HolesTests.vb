@@ -100,6 +100,30 @@ Public Class HolesTests
     Private Const SimpleDiameter As Integer = 11, SimpleSegments As Integer = 12, SimpleStart As Integer = 13, SimpleEnd As Integer = 14, SimpleExtGroup As Integer = 2
     Private Const AdvDiameter As Integer = 11, AdvSegments As Integer = 12, AdvFace As Integer = 13, AdvOffset As Integer = 14, AdvDepth As Integer = 15, AdvOffsetGroup As Integer = 4
 
+    ''' <summary>A cut through all on the top face with the given profile sketch (a user's own cut).</summary>
+    Private Shared Function UserCut(Part As PartDoc, Draw As Action(Of SketchManager)) As CutFeature
+        Part.ClearSelection2(True)
+        Face(Part, {0, 0, 1}).Select4(False, Nothing)
+        Part.SketchManager.InsertSketch(True)
+        Draw(Part.SketchManager)
+        Return CType(Part.FeatureManager.FeatureCut3(True, False, False, 1, 0, 0, 0, False, False, False, False, 0, 0, False, False, False, False, False, False, True, False, True, True, 0, 0, False), CutFeature)
+    End Function
+
+    ''' <summary>A plate with a round cut, a rectangular cut, a wizard hole and another feature.</summary>
+    Private Shared Function PlateWithHoles(ByRef Round As Feature, ByRef Square As Feature, ByRef Wizard As Feature, ByRef Other As Feature) As PartDoc
+        Dim Part As PartDoc = Plate()
+        Other = Part.AddFeature(New Feature With {.Name = "Boss-Extrude1", .TypeName = "Extrusion"})
+        Round = UserCut(Part, Sub(M) M.CreateCircleByRadius(0.02, 0.02, 0, 0.004))
+        Square = UserCut(Part, Sub(M)
+                                   M.CreateLine(0.05, 0.05, 0, 0.06, 0.05, 0) : M.CreateLine(0.06, 0.05, 0, 0.06, 0.06, 0)
+                                   M.CreateLine(0.06, 0.06, 0, 0.05, 0.06, 0) : M.CreateLine(0.05, 0.06, 0, 0.05, 0.05, 0)
+                               End Sub)
+        Wizard = Part.AddFeature(New Feature With {.Name = "CBORE1", .TypeName = "HoleWzd"})
+        Return Part
+    End Function
+
+    ' The four jobs.
+
     <Fact>
     Public Sub NormalHolesCutsBlindHolesIntoTheFaceAtEachPoint()
         Dim Part As PartDoc = Plate()
@@ -126,6 +150,95 @@ Public Class HolesTests
         Next
         Assert.All(Part.Features.OfType(Of RefPlane)(), Sub(p) Assert.False(p.Visible))
     End Sub
+
+    <Fact>
+    Public Sub SimpleHolesCutAlongEachLineAndSplineWithExtensions()
+        Dim Part As PartDoc = Plate()
+        Dim A As Double() = {0.02, 0.02, 0.03}, B As Double() = {0.02, 0.02, -0.01}
+        Dim C As Double() = {0.05, 0.05, 0.02}, D As Double() = {0.07, 0.05, -0.02}
+        Dim S As Sketch = LineSketch(Part, New Double() {A(0), A(1), A(2), B(0), B(1), B(2)}, New Double() {C(0), C(1), C(2), D(0), D(1), D(2)})
+        Dim Spline As SketchSpline = S.AddSpline(New Double()() {New Double() {0.08, 0.08, 0.03}, New Double() {0.08, 0.085, 0.015}, New Double() {0.08, 0.09, -0.005}})
+
+        App.ClickCommand("Simple Holes along vector")
+        Dim Page = App.ActivePage
+        For Each Segment As SketchSegment In S.Segments
+            Assert.True(Page.Pick(SimpleSegments, Segment))
+        Next
+        Page.SetNumber(SimpleDiameter, 0.005)
+        Page.SetGroupCheck(SimpleExtGroup, True)
+        Page.SetNumber(SimpleStart, 0.002)
+        Page.SetNumber(SimpleEnd, 0.003)
+        Page.PressOk()
+
+        Dim Made As List(Of CutFeature) = Cuts(Part)
+        Assert.Equal(3, Made.Count)
+        CheckCut(Made(0), A, 0.005, Unit(A, B), 0.002, Distance(A, B) + 0.003)
+        CheckCut(Made(1), C, 0.005, Unit(C, D), 0.002, Distance(C, D) + 0.003)
+        ' A spline's cut leaves along its first span; its depth is the straight distance between its ends.
+        Dim P0 As Double() = {0.08, 0.08, 0.03}, P1 As Double() = {0.08, 0.085, 0.015}, P2 As Double() = {0.08, 0.09, -0.005}
+        CheckCut(Made(2), P0, 0.005, Unit(P0, P1), 0.002, Distance(P0, P2) + 0.003)
+        Assert.All(Made, Sub(m) Assert.False(m.SingleEnded))
+    End Sub
+
+    <Fact>
+    Public Sub AdvancedHolesCutFromTheFarEndToADepthPastTheFace()
+        Dim Part As PartDoc = Plate()
+        ' The first line meets the top face near its end, the second near its start.
+        Dim A As Double() = {0.02, 0.02, 0.04}, B As Double() = {0.02, 0.02, 0.005}
+        Dim C As Double() = {0.05, 0.06, 0.008}, D As Double() = {0.07, 0.06, 0.05}
+        Dim S As Sketch = LineSketch(Part, New Double() {A(0), A(1), A(2), B(0), B(1), B(2)}, New Double() {C(0), C(1), C(2), D(0), D(1), D(2)})
+
+        App.ClickCommand("Advanced Holes along vector")
+        Dim Page = App.ActivePage
+        For Each Segment As SketchSegment In S.Segments
+            Assert.True(Page.Pick(AdvSegments, Segment))
+        Next
+        Assert.True(Page.Pick(AdvFace, Face(Part, {0, 0, 1})))
+        Page.SetNumber(AdvDiameter, 0.003)
+        Page.SetNumber(AdvDepth, 0.004)
+        Page.PressOk()
+
+        Dim Made As List(Of CutFeature) = Cuts(Part)
+        Assert.Equal(2, Made.Count)
+        ' Where each line meets the plane z = 10 mm.
+        Dim I1 As Double() = {0.02, 0.02, 0.01}
+        Dim I2 As Double() = {0.05 + 0.02 * (0.002 / 0.042), 0.06, 0.01}
+        CheckCut(Made(0), A, 0.003, Unit(A, I1), 0, Distance(A, I1) + 0.004)
+        CheckCut(Made(1), D, 0.003, Unit(D, I2), 0, Distance(D, I2) + 0.004)
+        Near(I1, CType(Made(0).EndSurface, RefPlane).Origin)
+        Near(I2, CType(Made(1).EndSurface, RefPlane).Origin)
+        Near(Unit(A, I1), Made(0).Direction)
+        Near(Unit(D, I2), Made(1).Direction)
+        Assert.Equal(swEndConditions_e.swEndCondOffsetFromSurface, CType(Made(0).EndCondition1, swEndConditions_e))
+        Near(0.004, Made(0).Depth1)
+        ' SWGeneralToolkit gives back the sketch settings it changed for the work.
+        Assert.False(Part.SketchManager.AddToDB)
+        Assert.True(Part.SketchManager.DisplayWhenAdded)
+    End Sub
+
+    <Fact>
+    Public Sub SuppressHolesAddsAConfigurationWithTheRoundHolesSuppressed()
+        Dim Round As Feature = Nothing, Square As Feature = Nothing, Wizard As Feature = Nothing, Other As Feature = Nothing
+        Dim Part As PartDoc = PlateWithHoles(Round, Square, Wizard, Other)
+        Dim Question As String = Nothing
+        AnswerNextDialog(Sub(f)
+                             Question = MessageText(f)
+                             Press(f, "Yes")
+                         End Sub)
+
+        App.ClickCommand("Suppress Holes")
+
+        Assert.Contains("configuration Holes_Suppressed will", Question)
+        Assert.Equal({"Default", "Holes_Suppressed"}, Part.Configurations.Select(Function(c) c.Name))
+        Assert.Equal("Holes_Suppressed", CType(Part.GetActiveConfiguration(), Configuration).Name)
+        Assert.True(Round.IsSuppressedIn("Holes_Suppressed"))
+        Assert.True(Wizard.IsSuppressedIn("Holes_Suppressed"))
+        Assert.False(Square.IsSuppressedIn("Holes_Suppressed"))
+        Assert.False(Other.IsSuppressedIn("Holes_Suppressed"))
+        Assert.All(Part.AllFeatures(), Sub(f) Assert.False(f.IsSuppressedIn("Default")))
+    End Sub
+
+    ' The rules they rest on.
 
     <Fact>
     Public Sub NormalHolesThroughAllWithStartOffsetFromAWholeSketchOnASideFace()
@@ -168,35 +281,6 @@ Public Class HolesTests
     End Sub
 
     <Fact>
-    Public Sub SimpleHolesCutAlongEachLineAndSplineWithExtensions()
-        Dim Part As PartDoc = Plate()
-        Dim A As Double() = {0.02, 0.02, 0.03}, B As Double() = {0.02, 0.02, -0.01}
-        Dim C As Double() = {0.05, 0.05, 0.02}, D As Double() = {0.07, 0.05, -0.02}
-        Dim S As Sketch = LineSketch(Part, New Double() {A(0), A(1), A(2), B(0), B(1), B(2)}, New Double() {C(0), C(1), C(2), D(0), D(1), D(2)})
-        Dim Spline As SketchSpline = S.AddSpline(New Double()() {New Double() {0.08, 0.08, 0.03}, New Double() {0.08, 0.085, 0.015}, New Double() {0.08, 0.09, -0.005}})
-
-        App.ClickCommand("Simple Holes along vector")
-        Dim Page = App.ActivePage
-        For Each Segment As SketchSegment In S.Segments
-            Assert.True(Page.Pick(SimpleSegments, Segment))
-        Next
-        Page.SetNumber(SimpleDiameter, 0.005)
-        Page.SetGroupCheck(SimpleExtGroup, True)
-        Page.SetNumber(SimpleStart, 0.002)
-        Page.SetNumber(SimpleEnd, 0.003)
-        Page.PressOk()
-
-        Dim Made As List(Of CutFeature) = Cuts(Part)
-        Assert.Equal(3, Made.Count)
-        CheckCut(Made(0), A, 0.005, Unit(A, B), 0.002, Distance(A, B) + 0.003)
-        CheckCut(Made(1), C, 0.005, Unit(C, D), 0.002, Distance(C, D) + 0.003)
-        ' A spline's cut leaves along its first span; its depth is the straight distance between its ends.
-        Dim P0 As Double() = {0.08, 0.08, 0.03}, P1 As Double() = {0.08, 0.085, 0.015}, P2 As Double() = {0.08, 0.09, -0.005}
-        CheckCut(Made(2), P0, 0.005, Unit(P0, P1), 0.002, Distance(P0, P2) + 0.003)
-        Assert.All(Made, Sub(m) Assert.False(m.SingleEnded))
-    End Sub
-
-    <Fact>
     Public Sub SimpleHolesFromAWholeSketchWithoutExtensionsRunEndToEnd()
         Dim Part As PartDoc = Plate()
         Dim A As Double() = {0.03, 0.04, 0.02}, B As Double() = {0.03, 0.04, -0.01}
@@ -213,39 +297,6 @@ Public Class HolesTests
         Assert.Equal(2, Made.Count)
         CheckCut(Made(0), A, 0.004, Unit(A, B), 0, Distance(A, B))
         CheckCut(Made(1), C, 0.004, Unit(C, D), 0, Distance(C, D))
-    End Sub
-
-    <Fact>
-    Public Sub AdvancedHolesCutFromTheFarEndToADepthPastTheFace()
-        Dim Part As PartDoc = Plate()
-        ' The first line meets the top face near its end, the second near its start.
-        Dim A As Double() = {0.02, 0.02, 0.04}, B As Double() = {0.02, 0.02, 0.005}
-        Dim C As Double() = {0.05, 0.06, 0.008}, D As Double() = {0.07, 0.06, 0.05}
-        Dim S As Sketch = LineSketch(Part, New Double() {A(0), A(1), A(2), B(0), B(1), B(2)}, New Double() {C(0), C(1), C(2), D(0), D(1), D(2)})
-
-        App.ClickCommand("Advanced Holes along vector")
-        Dim Page = App.ActivePage
-        For Each Segment As SketchSegment In S.Segments
-            Assert.True(Page.Pick(AdvSegments, Segment))
-        Next
-        Assert.True(Page.Pick(AdvFace, Face(Part, {0, 0, 1})))
-        Page.SetNumber(AdvDiameter, 0.003)
-        Page.SetNumber(AdvDepth, 0.004)
-        Page.PressOk()
-
-        Dim Made As List(Of CutFeature) = Cuts(Part)
-        Assert.Equal(2, Made.Count)
-        ' Where each line meets the plane z = 10 mm.
-        Dim I1 As Double() = {0.02, 0.02, 0.01}
-        Dim I2 As Double() = {0.05 + 0.02 * (0.002 / 0.042), 0.06, 0.01}
-        CheckCut(Made(0), A, 0.003, Unit(A, I1), 0, Distance(A, I1) + 0.004)
-        CheckCut(Made(1), D, 0.003, Unit(D, I2), 0, Distance(D, I2) + 0.004)
-        Near(I1, CType(Made(0).EndSurface, RefPlane).Origin)
-        Near(I2, CType(Made(1).EndSurface, RefPlane).Origin)
-        Near(Unit(A, I1), Made(0).Direction)
-        Near(Unit(D, I2), Made(1).Direction)
-        Assert.Equal(swEndConditions_e.swEndCondOffsetFromSurface, CType(Made(0).EndCondition1, swEndConditions_e))
-        Near(0.004, Made(0).Depth1)
     End Sub
 
     <Fact>
@@ -267,50 +318,6 @@ Public Class HolesTests
         Dim Made As CutFeature = Cuts(Part).Single()
         CheckCut(Made, A, 0.005, {0, 0, -1}, 0.002, 0.02 + 0.003)
         Near(0.002, Made.StartOffset)
-    End Sub
-
-    ''' <summary>A cut through all on the top face with the given profile sketch (a user's own cut).</summary>
-    Private Shared Function UserCut(Part As PartDoc, Draw As Action(Of SketchManager)) As CutFeature
-        Part.ClearSelection2(True)
-        Face(Part, {0, 0, 1}).Select4(False, Nothing)
-        Part.SketchManager.InsertSketch(True)
-        Draw(Part.SketchManager)
-        Return CType(Part.FeatureManager.FeatureCut3(True, False, False, 1, 0, 0, 0, False, False, False, False, 0, 0, False, False, False, False, False, False, True, False, True, True, 0, 0, False), CutFeature)
-    End Function
-
-    ''' <summary>A plate with a round cut, a rectangular cut, a wizard hole and another feature.</summary>
-    Private Shared Function PlateWithHoles(ByRef Round As Feature, ByRef Square As Feature, ByRef Wizard As Feature, ByRef Other As Feature) As PartDoc
-        Dim Part As PartDoc = Plate()
-        Other = Part.AddFeature(New Feature With {.Name = "Boss-Extrude1", .TypeName = "Extrusion"})
-        Round = UserCut(Part, Sub(M) M.CreateCircleByRadius(0.02, 0.02, 0, 0.004))
-        Square = UserCut(Part, Sub(M)
-                                   M.CreateLine(0.05, 0.05, 0, 0.06, 0.05, 0) : M.CreateLine(0.06, 0.05, 0, 0.06, 0.06, 0)
-                                   M.CreateLine(0.06, 0.06, 0, 0.05, 0.06, 0) : M.CreateLine(0.05, 0.06, 0, 0.05, 0.05, 0)
-                               End Sub)
-        Wizard = Part.AddFeature(New Feature With {.Name = "CBORE1", .TypeName = "HoleWzd"})
-        Return Part
-    End Function
-
-    <Fact>
-    Public Sub SuppressHolesAddsAConfigurationWithTheRoundHolesSuppressed()
-        Dim Round As Feature = Nothing, Square As Feature = Nothing, Wizard As Feature = Nothing, Other As Feature = Nothing
-        Dim Part As PartDoc = PlateWithHoles(Round, Square, Wizard, Other)
-        Dim Question As String = Nothing
-        AnswerNextDialog(Sub(f)
-                             Question = MessageText(f)
-                             Press(f, "Yes")
-                         End Sub)
-
-        App.ClickCommand("Suppress Holes")
-
-        Assert.Contains("configuration Holes_Suppressed will", Question)
-        Assert.Equal({"Default", "Holes_Suppressed"}, Part.Configurations.Select(Function(c) c.Name))
-        Assert.Equal("Holes_Suppressed", CType(Part.GetActiveConfiguration(), Configuration).Name)
-        Assert.True(Round.IsSuppressedIn("Holes_Suppressed"))
-        Assert.True(Wizard.IsSuppressedIn("Holes_Suppressed"))
-        Assert.False(Square.IsSuppressedIn("Holes_Suppressed"))
-        Assert.False(Other.IsSuppressedIn("Holes_Suppressed"))
-        Assert.All(Part.AllFeatures(), Sub(f) Assert.False(f.IsSuppressedIn("Default")))
     End Sub
 
     <Fact>
