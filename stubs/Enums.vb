@@ -41,8 +41,8 @@ Namespace SolidWorks.Interop.swconst
     End Enum
 
     Public Enum swControlType_e
-        swControlType_Numberbox = 1
-        swControlType_Selectionbox = 2
+        swControlType_Numberbox = swPropertyManagerPageControlType_e.swControlType_Numberbox
+        swControlType_Selectionbox = swPropertyManagerPageControlType_e.swControlType_Selectionbox
     End Enum
 
     Public Enum swDimensionType_e
@@ -57,8 +57,9 @@ Namespace SolidWorks.Interop.swconst
     End Enum
 
     Public Enum swEndConditions_e
-        swEndCondBlind = 1
-        swEndCondOffsetFromSurface = 2
+        swEndCondBlind = 0
+        swEndCondThroughAll = 1
+        swEndCondOffsetFromSurface = 5
     End Enum
 
     Public Enum swExportDataFileType_e
@@ -222,7 +223,8 @@ Namespace SolidWorks.Interop.swconst
     End Enum
 
     Public Enum swStartConditions_e
-        swStartOffset = 1
+        swStartSketchPlane = 0
+        swStartOffset = 3
     End Enum
 
     Public Enum swTolType_e
