@@ -24,14 +24,6 @@ Namespace SolidWorks.Interop.sldworks
     End Class
 
     Partial Public Class IModelDoc2
-        Private private_ActiveView As New ModelView
-
-        Public ReadOnly Property ActiveView As Object
-            Get
-                Return private_ActiveView
-            End Get
-        End Property
-
         ''' <summary>
         ''' The host inserts a coordinate system whose axes and origin are given by Transform
         ''' (coordinate system to model space), at the end of the feature tree.
@@ -40,15 +32,6 @@ Namespace SolidWorks.Interop.sldworks
             Dim Data As New CoordinateSystemFeatureData With {.Transform = Transform}
             Return AddFeature(New Feature With {.Name = Name, .TypeName = "CoordSys", .Definition = Data})
         End Function
-    End Class
-
-    Partial Public Class IModelView
-        ''' <summary>How often the view was redrawn.</summary>
-        Public RedrawCount As Integer
-
-        Public Sub GraphicsRedraw(RECT As Object)
-            RedrawCount += 1
-        End Sub
     End Class
 
     Partial Public Class IComponent2
