@@ -12,6 +12,7 @@ Imports SolidWorks.Interop.swpublished
 <ComVisible(True), ProgId("SolidWorks.IxraRix.Utilities.SwAddin"), Guid("6d1c2f3a-8e0b-4c55-9a0e-3f1b7d2c9e41")>
 Public Class SwAddin
     Implements ISwAddin
+    Implements SwComFeature
 
     Public Const mainCmdGroupID As Integer = 0
 
@@ -193,6 +194,101 @@ Public Class SwAddin
     Public Sub DetachModelEventHandler(ByVal Doc As ModelDoc2)
         openDocs.Remove(Doc)
     End Sub
+#End Region
+
+#Region "SwComFeature: the Bounding macro feature"
+    ''' <summary>
+    ''' Reopens the Bounding page on the feature; its OK writes the changed settings back.
+    ''' </summary>
+    Public Function Edit(ByVal app As Object, ByVal modelDoc As Object, ByVal feature As Object) As Object Implements SwComFeature.Edit
+        Dim d As New BoundingDialogBox
+        d.Init(app, modelDoc, Me, feature, MyConst.swMyPageCmdState.swCmdEdit)
+        d.Show()
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Rebuilds the bounding figures from the feature's stored parameters and selections and redraws
+    ''' its sub-sketches (box, points, cylinder). For solid or surface output it returns the body of
+    ''' the chosen shape made from the figures.
+    ''' </summary>
+    Public Function Regenerate(ByVal app As Object, ByVal modelDoc As Object, ByVal feature As Object) As Object Implements SwComFeature.Regenerate
+        Dim swApp As SldWorks = app
+        Dim Part As ModelDoc2 = modelDoc
+        Dim Feat As Feature = feature
+        Dim Settings As MyBoundingDlgSettigs = ReadBoundingParameters(Feat.GetDefinition, Part.GetType)
+
+        ' The sub-features were made in the order box, points, cylinder.
+        Dim SubFeats(2) As Feature
+        Dim SubFeat As Feature = Feat.GetFirstSubFeature
+        For i As Integer = 0 To 2
+            If SubFeat Is Nothing Then Exit For
+            SubFeats(i) = SubFeat
+            SubFeat = SubFeat.GetNextSubFeature
+        Next
+
+        Dim MakesBody As Boolean = (Settings.GeneratedGeometry = MyConst.myGeneratedGeometry.SolidBody Or Settings.GeneratedGeometry = MyConst.myGeneratedGeometry.SurfaceBody)
+        If Not New BoundingClass().Update3Dsketch(swApp, Part, SubFeats(0), SubFeats(1), SubFeats(2), Settings, Feat) Then
+            If MakesBody Then Return "Bounding: no body to bound"
+            Return True
+        End If
+        If Not MakesBody Then Return True
+
+        Dim swModeler As Modeler = swApp.GetModeler
+        Dim Result As Body2
+        If Settings.BoundingShape = MyConst.myBoundaryShapeType.Cylinder Then
+            Result = swModeler.CreateBodyFromCyl(New Double() {DataContainer.public_Cyl_CentX, DataContainer.public_Cyl_CentY, DataContainer.public_Cyl_CentZ,
+                                                              DataContainer.public_Cyl_VecX, DataContainer.public_Cyl_VecY, DataContainer.public_Cyl_VecZ,
+                                                              DataContainer.public_Cyl_Radius, DataContainer.public_CylHeight})
+        Else
+            ' The box is made in the bounding frame, its base face centred on the frame's Zmin level,
+            ' and then placed into the document by the frame's transform.
+            Result = swModeler.CreateBodyFromBox(New Double() {(DataContainer.public_Box_Xmin + DataContainer.public_Box_Xmax) / 2,
+                                                              (DataContainer.public_Box_Ymin + DataContainer.public_Box_Ymax) / 2,
+                                                              DataContainer.public_Box_Zmin, 0, 0, 1,
+                                                              DataContainer.public_Box_Xmax - DataContainer.public_Box_Xmin,
+                                                              DataContainer.public_Box_Ymax - DataContainer.public_Box_Ymin,
+                                                              DataContainer.public_Box_Zmax - DataContainer.public_Box_Zmin})
+            Result.ApplyTransform(DataContainer.public_Box_swXform)
+        End If
+        Return Result
+    End Function
+
+    Public Function Security(ByVal app As Object, ByVal modelDoc As Object, ByVal feature As Object) As Object Implements SwComFeature.Security
+        Return swMacroFeatureSecurityOptions_e.swMacroFeatureSecurityByDefault
+    End Function
+
+    ''' <summary>
+    ''' The Bounding settings stored in the feature's parameters, over the defaults for the document
+    ''' type. Booleans were stored as 1 on create and as -1 on edit, so any non-zero value is True.
+    ''' </summary>
+    Private Shared Function ReadBoundingParameters(ByVal FeatData As MacroFeatureData, ByVal DocType As swDocumentTypes_e) As MyBoundingDlgSettigs
+        Dim Settings As New MyBoundingDlgSettigs
+        Settings.Init(DocType)
+        Dim IntValue As Integer
+        Dim Text As String = ""
+
+        If FeatData.GetIntegerByName("BoundingShape", IntValue) Then Settings.BoundingShape = IntValue
+        If FeatData.GetIntegerByName("AllParts", IntValue) Then Settings.AllParts = (IntValue <> 0)
+        If FeatData.GetIntegerByName("InputGeometry", IntValue) Then Settings.InputGeometry = IntValue
+        If FeatData.GetIntegerByName("WhereToCreateFeature", IntValue) Then Settings.WhereToCreateFeature = IntValue
+        If FeatData.GetIntegerByName("BoundingOrientation", IntValue) Then Settings.BoundingOrientation = IntValue
+        If FeatData.GetStringByName("ViewMatrix", Text) Then Settings.ViewMatrix.SetString = Text
+        If FeatData.GetIntegerByName("GeneratedGeometry", IntValue) Then Settings.GeneratedGeometry = IntValue
+        If FeatData.GetIntegerByName("HideGeometry", IntValue) Then Settings.HideGeometry = (IntValue <> 0)
+        If FeatData.GetIntegerByName("UseExtensions", IntValue) Then Settings.UseExtensions = (IntValue <> 0)
+        If FeatData.GetStringByName("Xplus", Text) Then Settings.Xplus = Val(Replace(Text, ",", "."))
+        If FeatData.GetStringByName("Xminus", Text) Then Settings.Xminus = Val(Replace(Text, ",", "."))
+        If FeatData.GetStringByName("Yplus", Text) Then Settings.Yplus = Val(Replace(Text, ",", "."))
+        If FeatData.GetStringByName("Yminus", Text) Then Settings.Yminus = Val(Replace(Text, ",", "."))
+        If FeatData.GetStringByName("Zplus", Text) Then Settings.Zplus = Val(Replace(Text, ",", "."))
+        If FeatData.GetStringByName("Zminus", Text) Then Settings.Zminus = Val(Replace(Text, ",", "."))
+        If FeatData.GetStringByName("Radius", Text) Then Settings.Radius = Val(Replace(Text, ",", "."))
+        If FeatData.GetIntegerByName("RoundDimensionsUp", IntValue) Then Settings.RoundDimensionsUp = (IntValue <> 0)
+        If FeatData.GetStringByName("RoundStepValue", Text) Then Settings.RoundStepValue = Val(Replace(Text, ",", "."))
+        If FeatData.GetIntegerByName("AlwaysAtEnd", IntValue) Then Settings.AlwaysAtEnd = (IntValue <> 0)
+        Return Settings
+    End Function
 #End Region
 
 #Region "Command callbacks"

@@ -99,15 +99,6 @@ Namespace SolidWorks.Interop.sldworks
     End Class
 
     Partial Public Class IFace2
-        '@ IFace2.MaterialPropertyValues
-        Public Property MaterialPropertyValues(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IFace2.MaterialPropertyValues")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IFace2.MaterialPropertyValues")
-            End Set
-        End Property
         '@ IFace2.RemoveMaterialProperty2
         Public Function RemoveMaterialProperty2(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IFace2.RemoveMaterialProperty2")
@@ -115,41 +106,6 @@ Namespace SolidWorks.Interop.sldworks
     End Class
 
     Partial Public Class IFeature
-        '@ IFeature.ExcludeFromCutList
-        Public Property ExcludeFromCutList(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IFeature.ExcludeFromCutList")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IFeature.ExcludeFromCutList")
-            End Set
-        End Property
-        '@ IFeature.GetDefinition
-        Public Property GetDefinition(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IFeature.GetDefinition")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IFeature.GetDefinition")
-            End Set
-        End Property
-        '@ IFeature.MakeSubFeature
-        Public Function MakeSubFeature(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IFeature.MakeSubFeature")
-        End Function
-        '@ IFeature.ModifyDefinition
-        Public Property ModifyDefinition(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IFeature.ModifyDefinition")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IFeature.ModifyDefinition")
-            End Set
-        End Property
-        '@ IFeature.SetUIState
-        Public Function SetUIState(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IFeature.SetUIState")
-        End Function
         '@ IFeature.GetFaces
         Public Function GetFaces(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IFeature.GetFaces")
@@ -294,10 +250,6 @@ Namespace SolidWorks.Interop.sldworks
         Public Function BlankRefGeom(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.BlankRefGeom")
         End Function
-        '@ IModelDoc2.BlankSketch
-        Public Function BlankSketch(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.BlankSketch")
-        End Function
         '@ IModelDoc2.ConfigurationManager
         Public Property ConfigurationManager(ParamArray args() As Object) As Object
             Get
@@ -325,17 +277,9 @@ Namespace SolidWorks.Interop.sldworks
                 Throw New NotImplementedException("IModelDoc2.CreatePlanePerCurveAndPassPoint3")
             End Set
         End Property
-        '@ IModelDoc2.EditDelete
-        Public Function EditDelete(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.EditDelete")
-        End Function
         '@ IModelDoc2.EditRebuild3
         Public Function EditRebuild3(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.EditRebuild3")
-        End Function
-        '@ IModelDoc2.EditSketch
-        Public Function EditSketch(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.EditSketch")
         End Function
         '@ IModelDoc2.FeatureByPositionReverse
         Public Property FeatureByPositionReverse(ParamArray args() As Object) As Object
@@ -355,10 +299,6 @@ Namespace SolidWorks.Interop.sldworks
                 Throw New NotImplementedException("IModelDoc2.GetActiveConfiguration")
             End Set
         End Property
-        '@ IModelDoc2.GetBodies2
-        Public Function GetBodies2(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.GetBodies2")
-        End Function
         '@ IModelDoc2.IAddConfiguration3
         Public Function IAddConfiguration3(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.IAddConfiguration3")
@@ -410,26 +350,9 @@ Namespace SolidWorks.Interop.sldworks
                 Throw New NotImplementedException("IModelDoc2.CreatePlaneThruPtParallelToPlane")
             End Set
         End Property
-        '@ IModelDoc2.GetUserPreferenceIntegerValue
-        Public Property GetUserPreferenceIntegerValue(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDoc2.GetUserPreferenceIntegerValue")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDoc2.GetUserPreferenceIntegerValue")
-            End Set
-        End Property
-        '@ IModelDoc2.GraphicsRedraw2
-        Public Function GraphicsRedraw2(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.GraphicsRedraw2")
-        End Function
         '@ IModelDoc2.SketchAddConstraints
         Public Function SketchAddConstraints(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.SketchAddConstraints")
-        End Function
-        '@ IModelDoc2.UnblankSketch
-        Public Function UnblankSketch(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.UnblankSketch")
         End Function
     End Class
 
@@ -531,38 +454,6 @@ Namespace SolidWorks.Interop.sldworks
     End Class
 
     Partial Public Class IMacroFeatureData
-        '@ IMacroFeatureData.AccessSelections
-        Public Function AccessSelections(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IMacroFeatureData.AccessSelections")
-        End Function
-        '@ IMacroFeatureData.GetIntegerByName
-        Public Function GetIntegerByName(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IMacroFeatureData.GetIntegerByName")
-        End Function
-        '@ IMacroFeatureData.GetSelections
-        Public Function GetSelections(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IMacroFeatureData.GetSelections")
-        End Function
-        '@ IMacroFeatureData.GetStringByName
-        Public Function GetStringByName(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IMacroFeatureData.GetStringByName")
-        End Function
-        '@ IMacroFeatureData.ReleaseSelectionAccess
-        Public Function ReleaseSelectionAccess(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IMacroFeatureData.ReleaseSelectionAccess")
-        End Function
-        '@ IMacroFeatureData.SetIntegerByName
-        Public Function SetIntegerByName(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IMacroFeatureData.SetIntegerByName")
-        End Function
-        '@ IMacroFeatureData.SetSelections
-        Public Function SetSelections(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IMacroFeatureData.SetSelections")
-        End Function
-        '@ IMacroFeatureData.SetStringByName
-        Public Function SetStringByName(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IMacroFeatureData.SetStringByName")
-        End Function
     End Class
 
     Partial Public Class IMeasure
@@ -673,35 +564,13 @@ Namespace SolidWorks.Interop.sldworks
     End Class
 
     Partial Public Class IModeler
-        '@ IModeler.CreateBodyFromBox
-        Public Property CreateBodyFromBox(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModeler.CreateBodyFromBox")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModeler.CreateBodyFromBox")
-            End Set
-        End Property
     End Class
 
     Partial Public Class IFeatureManager
-        '@ IFeatureManager.EditRollback
-        Public Function EditRollback(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IFeatureManager.EditRollback")
-        End Function
         '@ IFeatureManager.InsertDeleteBody
         Public Function InsertDeleteBody(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IFeatureManager.InsertDeleteBody")
         End Function
-        '@ IFeatureManager.InsertMacroFeature3
-        Public Property InsertMacroFeature3(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IFeatureManager.InsertMacroFeature3")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IFeatureManager.InsertMacroFeature3")
-            End Set
-        End Property
     End Class
 
     Partial Public Class IModelDocExtension
@@ -744,41 +613,15 @@ Namespace SolidWorks.Interop.sldworks
     End Class
 
     Partial Public Class IComponent2
-        '@ IComponent2.GetChildren
-        Public Property GetChildren(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IComponent2.GetChildren")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IComponent2.GetChildren")
-            End Set
-        End Property
     End Class
 
     Partial Public Class ICustomPropertyManager
-        '@ ICustomPropertyManager.Add3
-        Public Function Add3(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("ICustomPropertyManager.Add3")
-        End Function
     End Class
 
     Partial Public Class IModelDocExtension
-        '@ IModelDocExtension.CustomPropertyManager
-        Public Property CustomPropertyManager(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDocExtension.CustomPropertyManager")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDocExtension.CustomPropertyManager")
-            End Set
-        End Property
     End Class
 
     Partial Public Class ISketchManager
-        '@ ISketchManager.Create3PointArc
-        Public Function Create3PointArc(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("ISketchManager.Create3PointArc")
-        End Function
     End Class
 
 End Namespace
