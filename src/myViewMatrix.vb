@@ -43,7 +43,7 @@ Public Class myViewMatrix
         ' padded "0.0000".
         TextIn = TextIn.Replace("  ", " ")
         TextIn = TextIn.Replace("  ", " ")
-        TextIn = TextIn.Replace(vbCrLf, " ")
+        TextIn = TextIn.Replace(vbCrLf, " ").Replace(vbLf, " ")
 
         ' The limit of 12 leaves any trailing text on token 11, which Val then ignores.
         Dim ItemOut() As String = Split(TextIn, " ", 12)
