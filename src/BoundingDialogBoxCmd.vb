@@ -495,7 +495,7 @@ Public Class BoundingDialogBoxCmd
                     If Not m_3dSketchPointsSel Is Nothing Then
                         m_feature.MakeSubFeature(m_3dSketchPointsSel)
                         m_3dSketchPointsSel.SetUIState(1, True) '1 - visible
-                        m_3dSketchCylSel.Select2(False, 0)
+                        m_3dSketchPointsSel.Select2(False, 0)
                         m_Part.BlankSketch()
                         m_Part.ClearSelection2(True)
                     End If
