@@ -327,13 +327,13 @@ Public Class BoundingDialogBoxCmd
                 m_coordsysSel.Select2(True, m_coordsysSelMark)
             End If
             If Not m_3dSketchBoxSel Is Nothing Then
-                m_3dSketchBoxSel.Select2(True, 0)
+                m_3dSketchBoxSel.Select2(True, m_3dSketchBoxSelMark)
             End If
             If Not m_3dSketchPointsSel Is Nothing Then
-                m_3dSketchPointsSel.Select2(True, 0)
+                m_3dSketchPointsSel.Select2(True, m_3dSketchPointsSelMark)
             End If
             If Not m_3dSketchCylSel Is Nothing Then
-                m_3dSketchCylSel.Select2(True, 0)
+                m_3dSketchCylSel.Select2(True, m_3dSketchCylSelMark)
             End If
             If m_componentSel.Count > 0 Then
                 Dim i As Integer
