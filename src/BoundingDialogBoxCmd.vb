@@ -132,6 +132,7 @@ Public Class BoundingDialogBoxCmd
         m_featData.GetStringByName("ViewMatrix", mergedAxisInfo)
         _DlgSettigs.ViewMatrix.SetString = mergedAxisInfo
         m_featData.GetIntegerByName("GeneratedGeometry", _DlgSettigs.GeneratedGeometry)
+        m_featData.GetIntegerByName("HideGeometry", _DlgSettigs.HideGeometry)
         m_featData.GetIntegerByName("UseExtensions", _DlgSettigs.UseExtensions)
 
         ' The numbers are stored as strings written with the current culture. Val only accepts "."
@@ -240,6 +241,7 @@ Public Class BoundingDialogBoxCmd
             m_featData.SetIntegerByName("BoundingOrientation", _DlgSettigs.BoundingOrientation)
             m_featData.SetStringByName("ViewMatrix", _DlgSettigs.ViewMatrix.GetString)
             m_featData.SetIntegerByName("GeneratedGeometry", _DlgSettigs.GeneratedGeometry)
+            m_featData.SetIntegerByName("HideGeometry", _DlgSettigs.HideGeometry)
             m_featData.SetIntegerByName("UseExtensions", _DlgSettigs.UseExtensions)
 
             ' Written with the current culture's ToString. ReadFeatureDlgSettings swaps "," for
@@ -391,6 +393,13 @@ Public Class BoundingDialogBoxCmd
             Names.Add("GeneratedGeometry") ' option variable name
             Marks.Add(2)  'How the variable is used in the dialog box
             Values.Add(_DlgSettigs.GeneratedGeometry)         ' option value (in string format)   
+            Names.Add("HideGeometry") ' option variable name
+            Marks.Add(2)   'How the variable is used in the dialog box
+            If _DlgSettigs.HideGeometry Then
+                Values.Add("1")
+            Else
+                Values.Add("0")
+            End If
             Names.Add("UseExtensions") ' option variable name
             Marks.Add(2)   'How the variable is used in the dialog box
             If _DlgSettigs.UseExtensions Then
