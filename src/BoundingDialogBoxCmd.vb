@@ -86,7 +86,7 @@ Public Class BoundingDialogBoxCmd
         Dim mergedAxisInfo As String = ""
         ' Selections and selectionMarks are parallel arrays. The mark, not the position, tells
         ' which slot an entry fills.
-        m_featData.GetSelections(Selections, selectionMarks, selectionData)
+        m_featData.GetSelections(Selections, selectionData, selectionMarks)
         If (Not Selections Is Nothing) Then
             For i = 0 To UBound(Selections)
                 If Not Selections(i) Is Nothing Then

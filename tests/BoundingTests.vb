@@ -281,6 +281,13 @@ Public Class BoundingTests
         AssertBox({0.3, 0, 0}, {0.32, 0.01, 0.03})
         Dim Feat As Feature = MacroFeatures(Assembly).Single()
         Assert.Equal(BoxCorners({0.3, 0, 0}, {0.32, 0.01, 0.03}), Corners(Feat.SubFeatures(0)))
+
+        ' Edit shows the picked component again and keeps it.
+        Feat.EditByUser()
+        Page = App.ActivePage
+        Assert.True(Page.IsOkEnabled)
+        Page.PressOk()
+        AssertBox({0.3, 0, 0}, {0.32, 0.01, 0.03})
     End Sub
 
     <Fact>
