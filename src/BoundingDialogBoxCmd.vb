@@ -124,7 +124,8 @@ Public Class BoundingDialogBoxCmd
 
         ''' ----- Read all other data -----------
         m_featData.GetIntegerByName("BoundingShape", _DlgSettigs.BoundingShape)
-        ' Booleans are stored as "1"/"0" on create, so they read back here as 1 or 0.
+        ' Booleans are stored as "1"/"0" on create and as -1 on edit (SetIntegerByName of a Boolean);
+        ' any non-zero value reads back as True.
         m_featData.GetIntegerByName("AllParts", _DlgSettigs.AllParts)
         m_featData.GetIntegerByName("InputGeometry", _DlgSettigs.InputGeometry)
         m_featData.GetIntegerByName("WhereToCreateFeature", _DlgSettigs.WhereToCreateFeature)
