@@ -65,6 +65,19 @@ Public Class BoundingTests
         Return App.ActivePage
     End Function
 
+    ''' <summary>The limits, along the frame's axes from its origin, of the corners of the box Min..Max.</summary>
+    Private Shared Sub FrameLimits(Axes As Double()(), Origin As Double(), Min As Double(), Max As Double(), ByRef Lo As Double(), ByRef Hi As Double())
+        Lo = New Double() {Double.MaxValue, Double.MaxValue, Double.MaxValue}
+        Hi = New Double() {Double.MinValue, Double.MinValue, Double.MinValue}
+        For i As Integer = 0 To 7
+            Dim P As Double() = {If((i And 1) = 0, Min(0), Max(0)) - Origin(0), If((i And 2) = 0, Min(1), Max(1)) - Origin(1), If((i And 4) = 0, Min(2), Max(2)) - Origin(2)}
+            For k As Integer = 0 To 2
+                Dim L As Double = P(0) * Axes(k)(0) + P(1) * Axes(k)(1) + P(2) * Axes(k)(2)
+                Lo(k) = Math.Min(Lo(k), L) : Hi(k) = Math.Max(Hi(k), L)
+            Next
+        Next
+    End Sub
+
     Private Shared Function MacroFeatures(Doc As ModelDoc2) As List(Of Feature)
         Return Doc.Features.FindAll(Function(f) f.TypeName = "MacroFeature")
     End Function
@@ -110,16 +123,9 @@ Public Class BoundingTests
         Assert.True(Page.Pick(11, CoordSys)) ' the page's only selection box
         Page.PressOk()
 
-        ' Expected: the body's corners in the system, their limits, and those corners back in the part.
-        Dim Lo As Double() = {Double.MaxValue, Double.MaxValue, Double.MaxValue}
-        Dim Hi As Double() = {Double.MinValue, Double.MinValue, Double.MinValue}
-        For i As Integer = 0 To 7
-            Dim P As Double() = {If((i And 1) = 0, 0, 0.1) - Origin(0), If((i And 2) = 0, 0, 0.02) - Origin(1), If((i And 4) = 0, 0, 0.03) - Origin(2)}
-            For k As Integer = 0 To 2
-                Dim L As Double = P(0) * Axes(k)(0) + P(1) * Axes(k)(1) + P(2) * Axes(k)(2)
-                Lo(k) = Math.Min(Lo(k), L) : Hi(k) = Math.Max(Hi(k), L)
-            Next
-        Next
+        ' Expected: the limits of the body's corners in the system, and those corners back in the part.
+        Dim Lo As Double() = Nothing, Hi As Double() = Nothing
+        FrameLimits(Axes, Origin, {0, 0, 0}, {0.1, 0.02, 0.03}, Lo, Hi)
         Dim Expected As New SortedSet(Of String)
         For i As Integer = 0 To 7
             Dim L As Double() = {If((i And 1) = 0, Lo(0), Hi(0)), If((i And 2) = 0, Lo(1), Hi(1)), If((i And 4) = 0, Lo(2), Hi(2))}
@@ -211,6 +217,26 @@ Public Class BoundingTests
         Assert.Equal("141.421", Props("BCylinder D"))
         Assert.Equal("50.000", Props("BCylinder H"))
         Assert.Equal("D 141.421 x H 50.000", Props("Bounding string"))
+    End Sub
+
+    <Fact>
+    Public Sub ReferenceCoordinateSystemOrientsTheFeatureBox()
+        Dim Part As PartDoc = NewPart({0, 0, 0, 0.1, 0.02, 0.03})
+        Dim C As Double = Math.Cos(Math.PI / 6), S As Double = Math.Sin(Math.PI / 6)
+        Dim Axes As Double()() = {New Double() {C, S, 0}, New Double() {-S, C, 0}, New Double() {0, 0, 1}}
+        Dim Data As Double() = {C, S, 0, -S, C, 0, 0, 0, 1, 0.01, 0.005, 0, 1, 0, 0, 0}
+        Dim CoordSys As Feature = Part.AddCoordinateSystem(New MathTransform(Data))
+        Dim Ids As BoundingDialogBox = Nothing
+        Dim Page As PropertyManagerPage2 = OpenBoundingPage(Ids)
+        Page.SelectComboItem(Ids.m_IDCombobox_BoundingOrientation, 2) ' reference coordinate system
+        Assert.False(Page.IsOkEnabled)
+        Assert.True(Page.Pick(Ids.m_IDSelectionbox_CoordinateSystem, CoordSys))
+        Page.PressOk()
+
+        Dim Lo As Double() = Nothing, Hi As Double() = Nothing
+        FrameLimits(Axes, {0.01, 0.005, 0}, {0, 0, 0}, {0.1, 0.02, 0.03}, Lo, Hi)
+        AssertBox(Lo, Hi)
+        Assert.Equal(Key(Data), Key(CType(DataContainer.public_Box_swXform.ArrayData, Double())))
     End Sub
 #End Region
 
