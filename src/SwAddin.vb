@@ -251,6 +251,8 @@ Public Class SwAddin
                                                               DataContainer.public_Box_Zmax - DataContainer.public_Box_Zmin})
             Result.ApplyTransform(DataContainer.public_Box_swXform)
         End If
+        ' Surface output is a sheet of the figure's faces.
+        If Settings.GeneratedGeometry = MyConst.myGeneratedGeometry.SurfaceBody Then Result = swModeler.CreateSheetFromFaces(Result.GetFaces)
         Return Result
     End Function
 

@@ -443,6 +443,16 @@ Namespace SolidWorks.Interop.sldworks
             Return Body
         End Function
 
+        ''' <summary>A sheet (surface) body of connected faces; the faces move to it.</summary>
+        Public Function CreateSheetFromFaces(FaceArr As Object) As Body2
+            Dim Sheet As New Body2 With {.BodyType = swBodyType_e.swSheetBody}
+            For Each F As Face2 In CType(FaceArr, IEnumerable)
+                F.Body = Sheet
+                Sheet.Faces.Add(F)
+            Next
+            Return Sheet
+        End Function
+
         ''' <summary>A cylinder from {base centre (3), axis (3), radius, height}.</summary>
         Public Function CreateBodyFromCyl(CylDimArray As Object) As Object
             Dim D As Double() = IMathUtility.ToDoubles(CylDimArray)

@@ -264,6 +264,25 @@ Public Class BoundingTests
         Body.GetExtremePoint(-1, -1, -1, X, Y, Z)
         Assert.Equal(Key({-0.001, 0, -0.004}), Key({X, Y, Z}))
         Assert.Equal(0.95, CType(CType(Body.GetFirstFace(), Face2).MaterialPropertyValues, Double())(7))
+
+        ' A cylinder grows by the radius and the Z extensions; as a surface body.
+        Part = NewPart({0, 0, 0, 0.1, 0.1, 0.05})
+        Page = OpenBoundingPage(Ids)
+        Page.SetOption(Ids.m_IDOption_Cylinder)
+        Page.SelectComboItem(Ids.m_IDCombobox_GeneratedGeometry, 3) ' surface body
+        Page.SetGroupCheck(Ids.m_IDGroup_Extensions, True)
+        Page.SetNumber(Ids.m_IDNumberbox_Radius, 0.002)
+        Page.SetNumber(Ids.m_IDNumberbox_Zplus, 0.003)
+        Page.SetNumber(Ids.m_IDNumberbox_Zminus, 0.001)
+        Page.PressOk()
+        Assert.Equal(Math.Sqrt(0.005) + 0.002, DataContainer.public_Cyl_Radius, 9)
+        Assert.Equal(0.054, DataContainer.public_CylHeight, 9)
+        Assert.Equal(-0.001, DataContainer.public_Cyl_CentZ, 9)
+        Feat = MacroFeatures(Part).Single()
+        Body = Part.Bodies.Single(Function(b) CType(b.GetFirstFace(), Face2).Feature Is Feat)
+        Assert.Equal(swBodyType_e.swSheetBody, Body.BodyType)
+        Body.GetExtremePoint(1, 0, 0, X, Y, Z)
+        Assert.Equal(0.05 + Math.Sqrt(0.005) + 0.002, X, 9)
     End Sub
 
     <Fact>
