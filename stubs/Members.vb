@@ -237,15 +237,6 @@ Namespace SolidWorks.Interop.sldworks
     End Class
 
     Partial Public Class IModelDoc2
-        '@ IModelDoc2.ActiveView
-        Public Property ActiveView(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDoc2.ActiveView")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDoc2.ActiveView")
-            End Set
-        End Property
         '@ IModelDoc2.BlankRefGeom
         Public Function BlankRefGeom(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.BlankRefGeom")
@@ -364,15 +355,6 @@ Namespace SolidWorks.Interop.sldworks
     End Class
 
     Partial Public Class IPartDoc
-        '@ IPartDoc.ActiveView
-        Public Property ActiveView(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IPartDoc.ActiveView")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IPartDoc.ActiveView")
-            End Set
-        End Property
         '@ IPartDoc.CreateFeatureFromBody3
         Public Property CreateFeatureFromBody3(ParamArray args() As Object) As Object
             Get
@@ -552,15 +534,6 @@ Namespace SolidWorks.Interop.sldworks
     End Class
 
     Partial Public Class IModelView
-        '@ IModelView.Orientation3
-        Public Property Orientation3(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelView.Orientation3")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelView.Orientation3")
-            End Set
-        End Property
     End Class
 
     Partial Public Class IModeler

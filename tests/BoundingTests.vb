@@ -238,6 +238,24 @@ Public Class BoundingTests
         AssertBox(Lo, Hi)
         Assert.Equal(Key(Data), Key(CType(DataContainer.public_Box_swXform.ArrayData, Double())))
     End Sub
+
+    <Fact>
+    Public Sub ViewMatrixOrientsTheFeatureBox()
+        Dim Part As PartDoc = NewPart({0, 0, 0, 0.1, 0.02, 0.03})
+        ' The view's axes in the model: X (0.6, 0.8, 0), Y (-0.8, 0.6, 0), Z (0, 0, 1).
+        Dim Axes As Double()() = {New Double() {0.6, 0.8, 0}, New Double() {-0.8, 0.6, 0}, New Double() {0, 0, 1}}
+        CType(Part.ActiveView, ModelView).Orientation3 = New MathTransform(New Double() {0.6, 0.8, 0, -0.8, 0.6, 0, 0, 0, 1, 0, 0, 0, 1, 0, 0, 0}).Inverse()
+        Dim Ids As BoundingDialogBox = Nothing
+        Dim Page As PropertyManagerPage2 = OpenBoundingPage(Ids)
+        Page.SelectComboItem(Ids.m_IDCombobox_BoundingOrientation, 0) ' model view
+        Page.PressButton(Ids.m_IDButton_CaptureMatrix)
+        Assert.StartsWith("vX:   0.6000   0.8000   0.0000", CType(Page.Control(Ids.m_IDTextbox_Matrix), PropertyManagerPageTextbox).Text)
+        Page.PressOk()
+
+        Dim Lo As Double() = Nothing, Hi As Double() = Nothing
+        FrameLimits(Axes, {0, 0, 0}, {0, 0, 0}, {0.1, 0.02, 0.03}, Lo, Hi)
+        AssertBox(Lo, Hi)
+    End Sub
 #End Region
 
 #Region "Rules"
