@@ -87,11 +87,8 @@ Namespace SolidWorks.Interop.sldworks
 
 #Region "Host"
         ''' <summary>The user inserts a coordinate system placed by Transform (system to model space).</summary>
-        Public Function AddCoordinateSystem(Transform As MathTransform) As Feature
-            Dim Count As Integer = Features.FindAll(Function(x) x.TypeName = "CoordSys").Count
-            Dim F As New Feature With {.Name = "Coordinate System" & (Count + 1), .TypeName = "CoordSys",
-                                       .Definition = New CoordinateSystemFeatureData With {.Transform = Transform}}
-            Return AddFeature(F)
+        Public Function AddCoordinateSystem(Name As String, Transform As MathTransform) As Feature
+            Return AddFeature(New Feature With {.Name = Name, .TypeName = "CoordSys", .Definition = New CoordinateSystemFeatureData With {.Transform = Transform}})
         End Function
 #End Region
     End Class

@@ -115,7 +115,7 @@ Public Class BoundingTests
         Dim C As Double = Math.Cos(Math.PI / 6), S As Double = Math.Sin(Math.PI / 6)
         Dim Axes As Double()() = {New Double() {C, S, 0}, New Double() {-S, C, 0}, New Double() {0, 0, 1}}
         Dim Origin As Double() = {0.01, 0.005, 0}
-        Dim CoordSys As Feature = Part.AddCoordinateSystem(New MathTransform(New Double() {C, S, 0, -S, C, 0, 0, 0, 1, Origin(0), Origin(1), Origin(2), 1, 0, 0, 0}))
+        Dim CoordSys As Feature = Part.AddCoordinateSystem("Coordinate System1", New MathTransform(New Double() {C, S, 0, -S, C, 0, 0, 0, 1, Origin(0), Origin(1), Origin(2), 1, 0, 0, 0}))
 
         Click(DataContainer._LangStr.MainMenu.BoundingBoxCoordSysName)
         Dim Page As PropertyManagerPage2 = App.ActivePage
@@ -225,7 +225,7 @@ Public Class BoundingTests
         Dim C As Double = Math.Cos(Math.PI / 6), S As Double = Math.Sin(Math.PI / 6)
         Dim Axes As Double()() = {New Double() {C, S, 0}, New Double() {-S, C, 0}, New Double() {0, 0, 1}}
         Dim Data As Double() = {C, S, 0, -S, C, 0, 0, 0, 1, 0.01, 0.005, 0, 1, 0, 0, 0}
-        Dim CoordSys As Feature = Part.AddCoordinateSystem(New MathTransform(Data))
+        Dim CoordSys As Feature = Part.AddCoordinateSystem("Coordinate System1", New MathTransform(Data))
         Dim Ids As BoundingDialogBox = Nothing
         Dim Page As PropertyManagerPage2 = OpenBoundingPage(Ids)
         Page.SelectComboItem(Ids.m_IDCombobox_BoundingOrientation, 2) ' reference coordinate system
