@@ -86,7 +86,7 @@ Public Class BoundingDialogBoxCmd
         Dim mergedAxisInfo As String = ""
         ' Selections and selectionMarks are parallel arrays. The mark, not the position, tells
         ' which slot an entry fills.
-        m_featData.GetSelections(Selections, selectionMarks, selectionData)
+        m_featData.GetSelections(Selections, selectionData, selectionMarks)
         If (Not Selections Is Nothing) Then
             For i = 0 To UBound(Selections)
                 If Not Selections(i) Is Nothing Then
@@ -124,7 +124,8 @@ Public Class BoundingDialogBoxCmd
 
         ''' ----- Read all other data -----------
         m_featData.GetIntegerByName("BoundingShape", _DlgSettigs.BoundingShape)
-        ' Booleans are stored as "1"/"0" on create, so they read back here as 1 or 0.
+        ' Booleans are stored as "1"/"0" on create and as -1 on edit (SetIntegerByName of a Boolean);
+        ' any non-zero value reads back as True.
         m_featData.GetIntegerByName("AllParts", _DlgSettigs.AllParts)
         m_featData.GetIntegerByName("InputGeometry", _DlgSettigs.InputGeometry)
         m_featData.GetIntegerByName("WhereToCreateFeature", _DlgSettigs.WhereToCreateFeature)
@@ -132,6 +133,7 @@ Public Class BoundingDialogBoxCmd
         m_featData.GetStringByName("ViewMatrix", mergedAxisInfo)
         _DlgSettigs.ViewMatrix.SetString = mergedAxisInfo
         m_featData.GetIntegerByName("GeneratedGeometry", _DlgSettigs.GeneratedGeometry)
+        m_featData.GetIntegerByName("HideGeometry", _DlgSettigs.HideGeometry)
         m_featData.GetIntegerByName("UseExtensions", _DlgSettigs.UseExtensions)
 
         ' The numbers are stored as strings written with the current culture. Val only accepts "."
@@ -240,6 +242,7 @@ Public Class BoundingDialogBoxCmd
             m_featData.SetIntegerByName("BoundingOrientation", _DlgSettigs.BoundingOrientation)
             m_featData.SetStringByName("ViewMatrix", _DlgSettigs.ViewMatrix.GetString)
             m_featData.SetIntegerByName("GeneratedGeometry", _DlgSettigs.GeneratedGeometry)
+            m_featData.SetIntegerByName("HideGeometry", _DlgSettigs.HideGeometry)
             m_featData.SetIntegerByName("UseExtensions", _DlgSettigs.UseExtensions)
 
             ' Written with the current culture's ToString. ReadFeatureDlgSettings swaps "," for
@@ -327,13 +330,13 @@ Public Class BoundingDialogBoxCmd
                 m_coordsysSel.Select2(True, m_coordsysSelMark)
             End If
             If Not m_3dSketchBoxSel Is Nothing Then
-                m_3dSketchBoxSel.Select2(True, 0)
+                m_3dSketchBoxSel.Select2(True, m_3dSketchBoxSelMark)
             End If
             If Not m_3dSketchPointsSel Is Nothing Then
-                m_3dSketchPointsSel.Select2(True, 0)
+                m_3dSketchPointsSel.Select2(True, m_3dSketchPointsSelMark)
             End If
             If Not m_3dSketchCylSel Is Nothing Then
-                m_3dSketchCylSel.Select2(True, 0)
+                m_3dSketchCylSel.Select2(True, m_3dSketchCylSelMark)
             End If
             If m_componentSel.Count > 0 Then
                 Dim i As Integer
@@ -391,6 +394,13 @@ Public Class BoundingDialogBoxCmd
             Names.Add("GeneratedGeometry") ' option variable name
             Marks.Add(2)  'How the variable is used in the dialog box
             Values.Add(_DlgSettigs.GeneratedGeometry)         ' option value (in string format)   
+            Names.Add("HideGeometry") ' option variable name
+            Marks.Add(2)   'How the variable is used in the dialog box
+            If _DlgSettigs.HideGeometry Then
+                Values.Add("1")
+            Else
+                Values.Add("0")
+            End If
             Names.Add("UseExtensions") ' option variable name
             Marks.Add(2)   'How the variable is used in the dialog box
             If _DlgSettigs.UseExtensions Then
@@ -495,7 +505,7 @@ Public Class BoundingDialogBoxCmd
                     If Not m_3dSketchPointsSel Is Nothing Then
                         m_feature.MakeSubFeature(m_3dSketchPointsSel)
                         m_3dSketchPointsSel.SetUIState(1, True) '1 - visible
-                        m_3dSketchCylSel.Select2(False, 0)
+                        m_3dSketchPointsSel.Select2(False, 0)
                         m_Part.BlankSketch()
                         m_Part.ClearSelection2(True)
                     End If
