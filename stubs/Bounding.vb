@@ -93,18 +93,6 @@ Namespace SolidWorks.Interop.sldworks
 #End Region
     End Class
 
-    Partial Public Class IModelDoc2
-        Private private_ActiveView As ModelView
-
-        ''' <summary>The document's view.</summary>
-        Public ReadOnly Property ActiveView As Object
-            Get
-                If private_ActiveView Is Nothing Then private_ActiveView = New ModelView
-                Return private_ActiveView
-            End Get
-        End Property
-    End Class
-
     Partial Public Class IModelView
         ''' <summary>Model space to view space; the host turns the view by setting it.</summary>
         Public Property Orientation3 As MathTransform = New MathTransform

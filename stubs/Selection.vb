@@ -1,38 +1,10 @@
 ' Stand-in for SolidWorks: what the selection jobs and the coordinate-system matrix use besides the core:
-' coordinate-system features with their definition, features seen through an assembly component, the
-' model view, and the host's removal of a pick from a selection box. It is not SolidWorks.
+' features seen through an assembly component, and the host's removal of a pick from a selection box.
+' It is not SolidWorks.
 Imports System.Linq
 Imports SolidWorks.Interop.swconst
 
 Namespace SolidWorks.Interop.sldworks
-
-    Partial Public Class IFeature
-        ''' <summary>The feature's definition data, returned by GetDefinition (e.g. CoordinateSystemFeatureData).</summary>
-        Public Definition As Object
-
-        ''' <summary>A coordinate system is picked as swSelCOORDSYS.</summary>
-        Protected Overrides ReadOnly Property TypeCode As Integer
-            Get
-                If TypeName = "CoordSys" Then Return swSelectType_e.swSelCOORDSYS
-                Return MyBase.TypeCode
-            End Get
-        End Property
-
-        Public Function GetDefinition() As Object
-            Return Definition
-        End Function
-    End Class
-
-    Partial Public Class IModelDoc2
-        ''' <summary>
-        ''' The host inserts a coordinate system whose axes and origin are given by Transform
-        ''' (coordinate system to model space), at the end of the feature tree.
-        ''' </summary>
-        Public Function AddCoordinateSystem(Name As String, Transform As MathTransform) As Feature
-            Dim Data As New CoordinateSystemFeatureData With {.Transform = Transform}
-            Return AddFeature(New Feature With {.Name = Name, .TypeName = "CoordSys", .Definition = Data})
-        End Function
-    End Class
 
     Partial Public Class IComponent2
         Private ReadOnly private_Features As New Dictionary(Of String, Feature)
