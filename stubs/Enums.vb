@@ -128,8 +128,8 @@ Namespace SolidWorks.Interop.swconst
     End Enum
 
     Public Enum swPropertyManagerPageCloseReasons_e
-        swPropertyManagerPageClose_Cancel = 1
-        swPropertyManagerPageClose_Okay = 2
+        swPropertyManagerPageClose_Cancel = 2
+        swPropertyManagerPageClose_Okay = 1
     End Enum
 
     Public Enum swPropertyManagerPageControlLeftAlign_e
@@ -146,14 +146,14 @@ Namespace SolidWorks.Interop.swconst
     End Enum
 
     Public Enum swPropertyManagerPageControlType_e
-        swControlType_Button = 1
+        swControlType_Button = 3
         swControlType_Checkbox = 2
-        swControlType_Combobox = 3
-        swControlType_Label = 4
-        swControlType_Numberbox = 5
-        swControlType_Option = 6
-        swControlType_Selectionbox = 7
-        swControlType_Textbox = 8
+        swControlType_Combobox = 7
+        swControlType_Label = 1
+        swControlType_Numberbox = 8
+        swControlType_Option = 4
+        swControlType_Selectionbox = 9
+        swControlType_Textbox = 5
     End Enum
 
     Public Enum swPropertyManagerPageGroupOptions_e
@@ -185,10 +185,10 @@ Namespace SolidWorks.Interop.swconst
     End Enum
 
     Public Enum swRefPlaneReferenceConstraints_e
-        swRefPlaneReferenceConstraint_Coincident = 1
-        swRefPlaneReferenceConstraint_Distance = 2
-        swRefPlaneReferenceConstraint_OptionFlip = 3
-        swRefPlaneReferenceConstraint_Parallel = 4
+        swRefPlaneReferenceConstraint_Coincident = 4
+        swRefPlaneReferenceConstraint_Distance = 8
+        swRefPlaneReferenceConstraint_OptionFlip = 256
+        swRefPlaneReferenceConstraint_Parallel = 1
     End Enum
 
     Public Enum swSaveAsVersion_e

@@ -57,13 +57,14 @@ Namespace SolidWorks.Interop.sldworks
         End Function
 
         Public Function PointAt(T As Double) As Double()
+            If Spline IsNot Nothing Then Return Spline(T)
             If Not IsCircleCurve Then Return Add(Origin, Scale(Direction, T))
             Dim V As Double() = Cross(Direction, RefDir)
             Return Add(Origin, Add(Scale(RefDir, Radius * Math.Cos(T)), Scale(V, Radius * Math.Sin(T))))
         End Function
 
         Public Function IsLine() As Boolean
-            Return Not IsCircleCurve
+            Return Not IsCircleCurve AndAlso Spline Is Nothing
         End Function
 
         Public Function IsCircle() As Boolean
@@ -71,7 +72,7 @@ Namespace SolidWorks.Interop.sldworks
         End Function
 
         Public Function IsBcurve() As Boolean
-            Return False
+            Return Spline IsNot Nothing
         End Function
 
         ''' <summary>Centre (3), axis (3), radius.</summary>
@@ -100,10 +101,12 @@ Namespace SolidWorks.Interop.sldworks
             Dim P As Double() = PointAt(T)
             Dim Tangent As Double() = Direction
             If IsCircleCurve Then Tangent = Unit(Cross(Direction, Subtract(P, Origin)))
+            If Spline IsNot Nothing Then Tangent = SplineTangent(T)
             Return New Double() {P(0), P(1), P(2), Tangent(0), Tangent(1), Tangent(2)}
         End Function
 
         Public Function GetLength3(StartParam As Double, EndParam As Double) As Double
+            If Spline IsNot Nothing Then Return SplineLength(StartParam, EndParam)
             Return If(IsCircleCurve, Radius, 1) * Math.Abs(EndParam - StartParam)
         End Function
 
@@ -139,6 +142,7 @@ Namespace SolidWorks.Interop.sldworks
 
         ''' <summary>Outward normal (3) at the point, then the point itself (3).</summary>
         Public Function EvaluateAtPoint(X As Double, Y As Double, Z As Double) As Object
+            If Ruled IsNot Nothing Then Return Ruled.EvaluateAt(New Double() {X, Y, Z})
             Dim P As Double() = {X, Y, Z}
             Dim N As Double() = Normal
             If IsCylinderSurface Then
@@ -233,6 +237,7 @@ Namespace SolidWorks.Interop.sldworks
         ''' <summary>Closest point on the face's surface (ignoring its boundary).</summary>
         Public Function GetClosestPointOn(X As Double, Y As Double, Z As Double) As Object
             Dim P As Double() = {X, Y, Z}
+            If Surface.Ruled IsNot Nothing Then Return Surface.Ruled.ClosestPoint(P)
             Dim D As Double() = Subtract(P, Surface.Origin)
             Dim C As Double()
             If Surface.IsCylinderSurface Then

@@ -150,10 +150,6 @@ Namespace SolidWorks.Interop.sldworks
         Public Function SetUIState(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IFeature.SetUIState")
         End Function
-        '@ IFeature.GetFaces
-        Public Function GetFaces(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IFeature.GetFaces")
-        End Function
         '@ IFeature.GetFirstDisplayDimension
         Public Property GetFirstDisplayDimension(ParamArray args() As Object) As Object
             Get
@@ -209,15 +205,6 @@ Namespace SolidWorks.Interop.sldworks
             End Get
             Set(value As Object)
                 Throw New NotImplementedException("IFeatureManager.InsertFeatureTreeFolder2")
-            End Set
-        End Property
-        '@ IFeatureManager.InsertRefPlane
-        Public Property InsertRefPlane(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IFeatureManager.InsertRefPlane")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IFeatureManager.InsertRefPlane")
             End Set
         End Property
         '@ IFeatureManager.FeatureCut
@@ -290,14 +277,6 @@ Namespace SolidWorks.Interop.sldworks
                 Throw New NotImplementedException("IModelDoc2.ActiveView")
             End Set
         End Property
-        '@ IModelDoc2.BlankRefGeom
-        Public Function BlankRefGeom(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.BlankRefGeom")
-        End Function
-        '@ IModelDoc2.BlankSketch
-        Public Function BlankSketch(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.BlankSketch")
-        End Function
         '@ IModelDoc2.ConfigurationManager
         Public Property ConfigurationManager(ParamArray args() As Object) As Object
             Get
@@ -325,17 +304,9 @@ Namespace SolidWorks.Interop.sldworks
                 Throw New NotImplementedException("IModelDoc2.CreatePlanePerCurveAndPassPoint3")
             End Set
         End Property
-        '@ IModelDoc2.EditDelete
-        Public Function EditDelete(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.EditDelete")
-        End Function
         '@ IModelDoc2.EditRebuild3
         Public Function EditRebuild3(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.EditRebuild3")
-        End Function
-        '@ IModelDoc2.EditSketch
-        Public Function EditSketch(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.EditSketch")
         End Function
         '@ IModelDoc2.FeatureByPositionReverse
         Public Property FeatureByPositionReverse(ParamArray args() As Object) As Object
@@ -355,10 +326,6 @@ Namespace SolidWorks.Interop.sldworks
                 Throw New NotImplementedException("IModelDoc2.GetActiveConfiguration")
             End Set
         End Property
-        '@ IModelDoc2.GetBodies2
-        Public Function GetBodies2(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.GetBodies2")
-        End Function
         '@ IModelDoc2.IAddConfiguration3
         Public Function IAddConfiguration3(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.IAddConfiguration3")
@@ -372,17 +339,9 @@ Namespace SolidWorks.Interop.sldworks
                 Throw New NotImplementedException("IModelDoc2.InsertDeleteFace2")
             End Set
         End Property
-        '@ IModelDoc2.InsertLoftRefSurface2
-        Public Function InsertLoftRefSurface2(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.InsertLoftRefSurface2")
-        End Function
         '@ IModelDoc2.InsertOffsetSurface
         Public Function InsertOffsetSurface(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.InsertOffsetSurface")
-        End Function
-        '@ IModelDoc2.InsertSketch2
-        Public Function InsertSketch2(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.InsertSketch2")
         End Function
         '@ IModelDoc2.MaterialPropertyValues
         Public Property MaterialPropertyValues(ParamArray args() As Object) As Object
@@ -393,14 +352,6 @@ Namespace SolidWorks.Interop.sldworks
                 Throw New NotImplementedException("IModelDoc2.MaterialPropertyValues")
             End Set
         End Property
-        '@ IModelDoc2.Sketch3DIntersections
-        Public Function Sketch3DIntersections(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.Sketch3DIntersections")
-        End Function
-        '@ IModelDoc2.SketchConvertIsoCurves
-        Public Function SketchConvertIsoCurves(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.SketchConvertIsoCurves")
-        End Function
         '@ IModelDoc2.CreatePlaneThruPtParallelToPlane
         Public Property CreatePlaneThruPtParallelToPlane(ParamArray args() As Object) As Object
             Get
@@ -486,23 +437,10 @@ Namespace SolidWorks.Interop.sldworks
     End Class
 
     Partial Public Class ISketchManager
-        '@ ISketchManager.CreateSpline2
-        Public Function CreateSpline2(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("ISketchManager.CreateSpline2")
-        End Function
         '@ ISketchManager.InsertSketch
         Public Function InsertSketch(ParamArray args() As Object) As Object
             Throw New NotImplementedException("ISketchManager.InsertSketch")
         End Function
-        '@ ISketchManager.SketchUseEdge2
-        Public Property SketchUseEdge2(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("ISketchManager.SketchUseEdge2")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("ISketchManager.SketchUseEdge2")
-            End Set
-        End Property
         '@ ISketchManager.CreateCenterRectangle
         Public Property CreateCenterRectangle(ParamArray args() As Object) As Object
             Get
@@ -512,22 +450,9 @@ Namespace SolidWorks.Interop.sldworks
                 Throw New NotImplementedException("ISketchManager.CreateCenterRectangle")
             End Set
         End Property
-        '@ ISketchManager.CreateEquationSpline2
-        Public Function CreateEquationSpline2(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("ISketchManager.CreateEquationSpline2")
-        End Function
     End Class
 
     Partial Public Class ISketchSpline
-        '@ ISketchSpline.GetPoints2
-        Public Property GetPoints2(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("ISketchSpline.GetPoints2")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("ISketchSpline.GetPoints2")
-            End Set
-        End Property
     End Class
 
     Partial Public Class IMacroFeatureData
@@ -566,19 +491,6 @@ Namespace SolidWorks.Interop.sldworks
     End Class
 
     Partial Public Class IMeasure
-        '@ IMeasure.Calculate
-        Public Function Calculate(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IMeasure.Calculate")
-        End Function
-        '@ IMeasure.Distance
-        Public Property Distance(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IMeasure.Distance")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IMeasure.Distance")
-            End Set
-        End Property
     End Class
 
     Partial Public Class IModelDocExtension
@@ -705,15 +617,6 @@ Namespace SolidWorks.Interop.sldworks
     End Class
 
     Partial Public Class IModelDocExtension
-        '@ IModelDocExtension.CreateMeasure
-        Public Property CreateMeasure(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDocExtension.CreateMeasure")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDocExtension.CreateMeasure")
-            End Set
-        End Property
         '@ IModelDocExtension.GetObjectByPersistReference3
         Public Property GetObjectByPersistReference3(ParamArray args() As Object) As Object
             Get
@@ -730,15 +633,6 @@ Namespace SolidWorks.Interop.sldworks
             End Get
             Set(value As Object)
                 Throw New NotImplementedException("IModelDocExtension.GetPersistReference3")
-            End Set
-        End Property
-        '@ IModelDocExtension.SelectByID2
-        Public Property SelectByID2(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDocExtension.SelectByID2")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDocExtension.SelectByID2")
             End Set
         End Property
     End Class

@@ -177,7 +177,10 @@ Namespace SolidWorks.Interop.sldworks
         ''' <summary>Opens a new sketch with the given sketch-to-model transform, or closes the open one.</summary>
         Public Function ToggleSketch(Is3D As Boolean, Transform As MathTransform) As Sketch
             If private_ActiveSketch IsNot Nothing Then
+                ' The closed sketch is left selected, as SolidWorks does.
+                Dim Closed As Sketch = private_ActiveSketch
                 private_ActiveSketch = Nothing
+                Closed.Select2(False, 0)
                 Return Nothing
             End If
             private_SketchCount += 1
