@@ -137,7 +137,8 @@ Public Class GenerateSectionsClass
         Dim upperLimit As Double = EndOffsetValue
         Dim stepValue As Double = dblStepValue
 
-        For dist As Double = lowerLimit To upperLimit Step stepValue
+        For i As Integer = 0 To CInt(Math.Floor((upperLimit - lowerLimit) / stepValue + 0.000000001))
+            Dim dist As Double = lowerLimit + i * stepValue
             ' Negative distances are handled by the flip flag inside CreatePlaneAtOffset.
             CurrentPlane = CreatePlaneAtOffset(BasePlanePassed, BaseFacePassed, dist)
             Part.ClearSelection2(True)
