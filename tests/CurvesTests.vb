@@ -8,8 +8,14 @@ Imports SolidWorks.IxraRix.Utilities
 ''' </summary>
 Public Class CurvesTests
 
-    Private ReadOnly App As SldWorks = CurvesHost.Start()
+    Private ReadOnly App As SldWorks
     Private Const Tol As Integer = 9
+
+    Public Sub New()
+        Host.Reset()
+        StartAddin()
+        App = Host.App
+    End Sub
 
 #Region "Helpers"
     Private Shared Function Menu(Name As Item) As String
@@ -398,15 +404,5 @@ End Class
 Friend Module Vec3
     Public Function Dist(A As Double(), B As Double()) As Double
         Return Math.Sqrt((A(0) - B(0)) ^ 2 + (A(1) - B(1)) ^ 2 + (A(2) - B(2)) ^ 2)
-    End Function
-End Module
-
-''' <summary>Temporary start-up until the shared Host is in place.</summary>
-Friend Module CurvesHost
-    Public Function Start() As SldWorks
-        Dim App As New SldWorks
-        Dim Addin As Object = SldWorks.CreateObject("SolidWorks.IxraRix.Utilities.SwAddin")
-        Addin.ConnectToSW(App, 0)
-        Return App
     End Function
 End Module
