@@ -529,6 +529,30 @@ Namespace SolidWorks.Interop.sldworks
     End Class
 #End Region
 
+#Region "Components"
+    Partial Public Class IComponent2
+        Private ReadOnly private_SeenBodies As New Dictionary(Of Body2, Body2)
+
+        ''' <summary>
+        ''' The part's bodies as the assembly sees them through this component: the same faces (in part
+        ''' coordinates) and the component set, so that a pick selects them in the assembly.
+        ''' </summary>
+        Private Function SeenThrough(Bodies As Object) As Object
+            If Bodies Is Nothing Then Return Nothing
+            Dim Result As New List(Of Body2)
+            For Each B As Body2 In CType(Bodies, IEnumerable)
+                If Not private_SeenBodies.ContainsKey(B) Then
+                    Dim Seen As New Body2 With {.Name = B.Name, .BodyType = B.BodyType, .Visible = B.Visible, .Doc = B.Doc, .Component = CType(Me, Component2)}
+                    Seen.Faces.AddRange(B.Faces)
+                    private_SeenBodies(B) = Seen
+                End If
+                Result.Add(private_SeenBodies(B))
+            Next
+            Return Result.ToArray()
+        End Function
+    End Class
+#End Region
+
 #Region "Reference planes"
     Partial Public Class IRefPlane
         ''' <summary>A point of the plane and its unit normal, in model coordinates.</summary>

@@ -379,9 +379,9 @@ Namespace SolidWorks.Interop.sldworks
             Return Model
         End Function
 
-        ''' <summary>The bodies of the component's part, in the part's own coordinates.</summary>
+        ''' <summary>The bodies of the component's part, in the part's own coordinates, seen through the component.</summary>
         Public Function GetBodies2(BodyType As Integer) As Object
-            Return CType(Model, PartDoc).GetBodies2(BodyType, False)
+            Return SeenThrough(CType(Model, PartDoc).GetBodies2(BodyType, False))
         End Function
     End Class
 

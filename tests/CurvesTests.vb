@@ -383,6 +383,32 @@ Public Class CurvesTests
     End Sub
 
     <Fact>
+    Public Sub GenerateSections_InAnAssembly_CutsTheBodiesOfEveryComponent()
+        Dim Box As New PartDoc With {.Title = "Box"}
+        Box.AddBody(Body2.MakeBox(P(0, 0, 0), P(0.1, 0.05, 0.3)))
+        Dim Assy As AssemblyDoc = CType(App.OpenDocument(New AssemblyDoc), AssemblyDoc)
+        Assy.AddComponent(Box, New MathTransform)
+        Assy.AddComponent(Box, New MathTransform(New Double() {1, 0, 0, 0, 1, 0, 0, 0, 1, 0.2, 0, 0, 1, 0, 0, 0}))
+        Dim Base As New RefPlane With {.Name = "Front Plane", .TypeName = "RefPlane"}
+        Assy.AddFeature(Base)
+
+        App.ClickCommand(Menu(DataContainer._LangStr.MainMenu.GenerateSectionsName))
+        Dim Page As PropertyManagerPage2 = App.ActivePage
+        Page.Pick(10, Base)
+        Page.SetGroupCheck(2, True)
+        Page.SetNumber(12, 0.1)
+        Page.SetNumber(13, 0.1)
+        Page.PressOk()
+
+        ' One level; its sketch outlines both boxes, the second moved 0.2 along x.
+        Dim Section As Sketch = Sketches(Assy).Single()
+        Assert.Equal(2, Section.IntersectedBodies.Count)
+        Assert.Equal(8, Section.Segments.Count)
+        Dim Xs As Double() = Section.Segments.Cast(Of SketchLine)().SelectMany(Function(l) {l.StartPoint.ModelPoint(0), l.EndPoint.ModelPoint(0)}).Select(Function(x) Math.Round(x, 6)).Distinct().OrderBy(Function(x) x).ToArray()
+        Assert.Equal({0, 0.1, 0.2, 0.3}, Xs)
+    End Sub
+
+    <Fact>
     Public Sub GenerateSections_Cancel_MakesNothing()
         Dim Base As RefPlane = Nothing
         Dim Doc As PartDoc = BoxPart(Base)
