@@ -312,11 +312,14 @@ Public Class GenerateSectionsClass
             ' False returns components at every level, not only the top level.
             vComponents = swAssy.GetComponents(False)
 
+            Dim AllBodies As New List(Of Object)
             For Each vComponent In vComponents
                 Dim swComponent As Component2
                 swComponent = vComponent
                 vBodies = swComponent.GetBodies2(swBodyType_e.swAllBodies)
+                If Not vBodies Is Nothing Then AllBodies.AddRange(vBodies)
             Next
+            vBodies = AllBodies.ToArray()
         End If
 
         ' With no bodies, the sketch still opens and closes empty.
