@@ -44,27 +44,28 @@ Namespace SolidWorks.Interop.sldworks
         Private ReadOnly Lengths As New List(Of Double)
         Public Reversed As Boolean
 
-        ''' <summary>Adds a piece (a function of t in [0, 1]), flipping it so that it follows the chain.</summary>
+        ''' <summary>Adds a piece (a function of t in [0, 1]), turned so that it starts where the chain ends.</summary>
         Public Sub AddPiece(Piece As Func(Of Double, Double()), PieceLength As Double)
+            If Pieces.Count = 1 Then
+                ' The first piece is turned to run towards the second.
+                Dim First As Func(Of Double, Double()) = Pieces(0)
+                If Nearest(Piece, First(0)) < Nearest(Piece, First(1)) Then Pieces(0) = Function(t) First(1 - t)
+            End If
             If Pieces.Count > 0 Then
-                Dim Last As Func(Of Double, Double()) = Pieces(Pieces.Count - 1)
-                Dim EndOfChain As Double() = Last(1)
-                If Length(Subtract(Piece(1), EndOfChain)) < Length(Subtract(Piece(0), EndOfChain)) Then
+                Dim Joint As Double() = Pieces(Pieces.Count - 1)(1)
+                If Length(Subtract(Piece(1), Joint)) < Length(Subtract(Piece(0), Joint)) Then
                     Dim Orig As Func(Of Double, Double()) = Piece
                     Piece = Function(t) Orig(1 - t)
-                End If
-                If Pieces.Count = 1 AndAlso Math.Min(Length(Subtract(Piece(0), Last(0))), Length(Subtract(Piece(1), Last(0)))) < Math.Min(Length(Subtract(Piece(0), EndOfChain)), Length(Subtract(Piece(1), EndOfChain))) Then
-                    ' The first piece runs the other way round.
-                    Pieces(0) = Function(t) Last(1 - t)
-                    If Length(Subtract(Piece(1), Pieces(0)(1))) < Length(Subtract(Piece(0), Pieces(0)(1))) Then
-                        Dim Orig As Func(Of Double, Double()) = Piece
-                        Piece = Function(t) Orig(1 - t)
-                    End If
                 End If
             End If
             Pieces.Add(Piece)
             Lengths.Add(PieceLength)
         End Sub
+
+        ''' <summary>Distance from P to the nearer end of a piece.</summary>
+        Private Shared Function Nearest(Piece As Func(Of Double, Double()), P As Double()) As Double
+            Return Math.Min(Length(Subtract(Piece(0), P)), Length(Subtract(Piece(1), P)))
+        End Function
 
         Public ReadOnly Property Count As Integer
             Get
@@ -243,9 +244,9 @@ Namespace SolidWorks.Interop.sldworks
             private_ActiveSketch = S
         End Sub
 
-        Public Function CreateEquationSpline2(XExpression As String, YExpression As String, ZExpression As String, RangeStart As String, RangeEnd As String, IsAngleRange As Boolean, RotationAngle As Double, XOffset As Double, YOffset As Double, LockStart As Boolean, LockEnd As Boolean) As SketchSegment
+        Public Function CreateEquationSpline2(XExpression As String, YExpression As String, ZExpression As String, RangeStart As String, RangeEnd As String, IsAngleRange As Boolean, RotationAngle As Double, XOffset As Double, YOffset As Double, LockStart As Boolean, LockEnd As Boolean) As SketchSpline
             If private_ActiveSketch Is Nothing Then Return Nothing
-            Return private_ActiveSketch.AddSegment(New SketchSpline With {.XExpression = XExpression, .YExpression = YExpression, .ZExpression = ZExpression, .RangeStart = RangeStart, .RangeEnd = RangeEnd})
+            Return CType(private_ActiveSketch.AddSegment(New SketchSpline With {.XExpression = XExpression, .YExpression = YExpression, .ZExpression = ZExpression, .RangeStart = RangeStart, .RangeEnd = RangeEnd}), SketchSpline)
         End Function
 
         ''' <summary>A spline through the points (x, y, z triples in sketch coordinates).</summary>

@@ -86,10 +86,9 @@ Public Class CurvesTests
 #End Region
 
 #Region "Involute curve"
-    ''' <summary>Evaluates an expression in t with + - * / ^, brackets, pi, sin, cos, tan and sqrt.</summary>
+    ''' <summary>Evaluates an expression in t with + - *, brackets, numbers, pi, sin and cos.</summary>
     Private Class Expr
-        Private ReadOnly S As String
-        Private ReadOnly T As Double
+        Private ReadOnly S As String, T As Double
         Private Pos As Integer
 
         Public Shared Function Eval(Text As String, T As Double) As Double
@@ -117,51 +116,34 @@ Public Class CurvesTests
         End Function
 
         Private Function Product() As Double
-            Dim V As Double = Power()
-            While Peek() = "*"c OrElse Peek() = "/"c
+            Dim V As Double = Factor()
+            While Peek() = "*"c
                 Pos += 1
-                V = If(S(Pos - 1) = "*"c, V * Power(), V / Power())
+                V *= Factor()
             End While
             Return V
         End Function
 
-        Private Function Power() As Double
-            Dim V As Double = Unary()
-            If Peek() = "^"c Then Pos += 1 : V = Math.Pow(V, Power())
-            Return V
-        End Function
-
-        Private Function Unary() As Double
-            If Peek() = "-"c Then Pos += 1 : Return -Unary()
+        Private Function Factor() As Double
+            Dim Start As Integer = Pos
+            If Peek() = "-"c Then Pos += 1 : Return -Factor()
             If Peek() = "("c Then
                 Pos += 1
                 Dim V As Double = Sum()
                 Pos += 1
                 Return V
             End If
-            Dim Start As Integer = Pos
-            If Char.IsDigit(Peek()) OrElse Peek() = "."c Then
-                While Char.IsDigit(Peek()) OrElse Peek() = "."c OrElse Peek() = "e"c
-                    Pos += 1
-                End While
-                Return Double.Parse(S.Substring(Start, Pos - Start), CultureInfo.InvariantCulture)
-            End If
-            While Char.IsLetter(Peek())
+            While Char.IsLetterOrDigit(Peek()) OrElse Peek() = "."c
                 Pos += 1
             End While
-            Dim Name As String = S.Substring(Start, Pos - Start)
-            Select Case Name
+            Dim Word As String = S.Substring(Start, Pos - Start)
+            Select Case Word
                 Case "t" : Return T
                 Case "pi" : Return Math.PI
+                Case "sin" : Return Math.Sin(Factor())
+                Case "cos" : Return Math.Cos(Factor())
             End Select
-            Dim Arg As Double = Unary()
-            Select Case Name
-                Case "sin" : Return Math.Sin(Arg)
-                Case "cos" : Return Math.Cos(Arg)
-                Case "tan" : Return Math.Tan(Arg)
-                Case "sqrt" : Return Math.Sqrt(Arg)
-            End Select
-            Throw New FormatException("Unknown function " & Name)
+            Return Double.Parse(Word, CultureInfo.InvariantCulture)
         End Function
     End Class
 
@@ -234,7 +216,7 @@ Public Class CurvesTests
             AssertPoint(P(0.025 * k, 0.05, 0.02), Ends(1))
         Next
         ' The loft surface is hidden, as the page's default asks.
-        Assert.False(Doc.Bodies.Single(Function(b) b.BodyType = 1).Visible)
+        Assert.False(Doc.Bodies.Single(Function(b) b.BodyType = SolidWorks.Interop.swconst.swBodyType_e.swSheetBody).Visible)
     End Sub
 
     <Fact>
