@@ -137,7 +137,8 @@ Public Class GenerateSectionsClass
         Dim upperLimit As Double = EndOffsetValue
         Dim stepValue As Double = dblStepValue
 
-        For dist As Double = lowerLimit To upperLimit Step stepValue
+        For i As Integer = 0 To CInt(Math.Floor((upperLimit - lowerLimit) / stepValue + 0.000000001))
+            Dim dist As Double = lowerLimit + i * stepValue
             ' Negative distances are handled by the flip flag inside CreatePlaneAtOffset.
             CurrentPlane = CreatePlaneAtOffset(BasePlanePassed, BaseFacePassed, dist)
             Part.ClearSelection2(True)
@@ -311,11 +312,14 @@ Public Class GenerateSectionsClass
             ' False returns components at every level, not only the top level.
             vComponents = swAssy.GetComponents(False)
 
+            Dim AllBodies As New List(Of Object)
             For Each vComponent In vComponents
                 Dim swComponent As Component2
                 swComponent = vComponent
                 vBodies = swComponent.GetBodies2(swBodyType_e.swAllBodies)
+                If Not vBodies Is Nothing Then AllBodies.AddRange(vBodies)
             Next
+            vBodies = AllBodies.ToArray()
         End If
 
         ' With no bodies, the sketch still opens and closes empty.

@@ -105,10 +105,6 @@ Namespace SolidWorks.Interop.sldworks
     End Class
 
     Partial Public Class IFeature
-        '@ IFeature.GetFaces
-        Public Function GetFaces(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IFeature.GetFaces")
-        End Function
         '@ IFeature.GetFirstDisplayDimension
         Public Property GetFirstDisplayDimension(ParamArray args() As Object) As Object
             Get
@@ -148,35 +144,10 @@ Namespace SolidWorks.Interop.sldworks
                 Throw New NotImplementedException("IFeatureManager.InsertFeatureTreeFolder2")
             End Set
         End Property
-        '@ IFeatureManager.InsertRefPlane
-        Public Property InsertRefPlane(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IFeatureManager.InsertRefPlane")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IFeatureManager.InsertRefPlane")
-            End Set
-        End Property
         '@ IFeatureManager.InsertDeleteBody
         Public Function InsertDeleteBody(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IFeatureManager.InsertDeleteBody")
         End Function
-    End Class
-
-    Partial Public Class IMeasure
-        '@ IMeasure.Calculate
-        Public Function Calculate(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IMeasure.Calculate")
-        End Function
-        '@ IMeasure.Distance
-        Public Property Distance(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IMeasure.Distance")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IMeasure.Distance")
-            End Set
-        End Property
     End Class
 
     Partial Public Class IModelDoc2
@@ -198,17 +169,9 @@ Namespace SolidWorks.Interop.sldworks
                 Throw New NotImplementedException("IModelDoc2.InsertDeleteFace2")
             End Set
         End Property
-        '@ IModelDoc2.InsertLoftRefSurface2
-        Public Function InsertLoftRefSurface2(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.InsertLoftRefSurface2")
-        End Function
         '@ IModelDoc2.InsertOffsetSurface
         Public Function InsertOffsetSurface(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.InsertOffsetSurface")
-        End Function
-        '@ IModelDoc2.InsertSketch2
-        Public Function InsertSketch2(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.InsertSketch2")
         End Function
         '@ IModelDoc2.MaterialPropertyValues
         Public Property MaterialPropertyValues(ParamArray args() As Object) As Object
@@ -219,14 +182,6 @@ Namespace SolidWorks.Interop.sldworks
                 Throw New NotImplementedException("IModelDoc2.MaterialPropertyValues")
             End Set
         End Property
-        '@ IModelDoc2.Sketch3DIntersections
-        Public Function Sketch3DIntersections(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.Sketch3DIntersections")
-        End Function
-        '@ IModelDoc2.SketchConvertIsoCurves
-        Public Function SketchConvertIsoCurves(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.SketchConvertIsoCurves")
-        End Function
     End Class
 
     Partial Public Class IModelDocExtension
@@ -234,24 +189,6 @@ Namespace SolidWorks.Interop.sldworks
         Public Function SaveAs(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDocExtension.SaveAs")
         End Function
-        '@ IModelDocExtension.CreateMeasure
-        Public Property CreateMeasure(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDocExtension.CreateMeasure")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDocExtension.CreateMeasure")
-            End Set
-        End Property
-        '@ IModelDocExtension.SelectByID2
-        Public Property SelectByID2(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDocExtension.SelectByID2")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDocExtension.SelectByID2")
-            End Set
-        End Property
     End Class
 
     Partial Public Class IPartDoc
@@ -312,19 +249,6 @@ Namespace SolidWorks.Interop.sldworks
     End Class
 
     Partial Public Class ISketchManager
-        '@ ISketchManager.CreateSpline2
-        Public Function CreateSpline2(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("ISketchManager.CreateSpline2")
-        End Function
-        '@ ISketchManager.SketchUseEdge2
-        Public Property SketchUseEdge2(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("ISketchManager.SketchUseEdge2")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("ISketchManager.SketchUseEdge2")
-            End Set
-        End Property
         '@ ISketchManager.CreateCenterRectangle
         Public Property CreateCenterRectangle(ParamArray args() As Object) As Object
             Get
@@ -334,10 +258,6 @@ Namespace SolidWorks.Interop.sldworks
                 Throw New NotImplementedException("ISketchManager.CreateCenterRectangle")
             End Set
         End Property
-        '@ ISketchManager.CreateEquationSpline2
-        Public Function CreateEquationSpline2(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("ISketchManager.CreateEquationSpline2")
-        End Function
     End Class
 
     Partial Public Class ISketchParabola
