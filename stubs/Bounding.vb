@@ -341,6 +341,8 @@ Namespace SolidWorks.Interop.sldworks
                 Result.Add(CType(Me, ISketchArc).CenterPoint)
                 Result.Add(CType(Me, ISketchArc).StartPoint)
                 Result.Add(CType(Me, ISketchArc).EndPoint)
+            ElseIf TypeOf Me Is ISketchSpline Then
+                Result.AddRange(CType(Me, ISketchSpline).SplinePoints)
             End If
             Return Result
         End Function

@@ -164,8 +164,6 @@ Namespace SolidWorks.Interop.sldworks
 
 #Region "Sketch entities"
     Partial Public Class ISketch
-        ''' <summary>Set by BlankSketch.</summary>
-        Public Blanked As Boolean
         ''' <summary>The plane or face the sketch was opened on (InsertSketch2).</summary>
         Public PlaneEntity As Object
         ''' <summary>The bodies that Sketch3DIntersections cut with this sketch's plane.</summary>
@@ -239,11 +237,6 @@ Namespace SolidWorks.Interop.sldworks
     End Class
 
     Partial Public Class ISketchManager
-        ''' <summary>Opens an existing sketch for editing (IModelDoc2.EditSketch).</summary>
-        Friend Sub EditExisting(S As Sketch)
-            private_ActiveSketch = S
-        End Sub
-
         Public Function CreateEquationSpline2(XExpression As String, YExpression As String, ZExpression As String, RangeStart As String, RangeEnd As String, IsAngleRange As Boolean, RotationAngle As Double, XOffset As Double, YOffset As Double, LockStart As Boolean, LockEnd As Boolean) As SketchSpline
             If private_ActiveSketch Is Nothing Then Return Nothing
             Return CType(private_ActiveSketch.AddSegment(New SketchSpline With {.XExpression = XExpression, .YExpression = YExpression, .ZExpression = ZExpression, .RangeStart = RangeStart, .RangeEnd = RangeEnd}), SketchSpline)
@@ -358,57 +351,6 @@ Namespace SolidWorks.Interop.sldworks
             Next
             Return Result
         End Function
-
-        ''' <summary>The bodies of a part (IPartDoc.GetBodies2); Nothing for other documents.</summary>
-        Public Function GetBodies2(BodyType As Integer, VisibleOnly As Boolean) As Object
-            If TypeOf Me Is PartDoc Then Return CType(Me, PartDoc).GetBodies2(BodyType, VisibleOnly)
-            Return Nothing
-        End Function
-
-        ''' <summary>Opens the selected sketch for editing.</summary>
-        Public Sub EditSketch()
-            Dim Sketches As List(Of Sketch) = SelectedOf(Of Sketch)()
-            If Sketches.Count > 0 Then SketchManager.EditExisting(Sketches(0))
-        End Sub
-
-        ''' <summary>Deletes the selected sketch segments and sketch points.</summary>
-        Public Sub EditDelete()
-            For Each Item As SelectedItem In SelectionManager.Items.ToArray()
-                If TypeOf Item.Obj Is SketchSegment Then
-                    Dim Seg As SketchSegment = CType(Item.Obj, SketchSegment)
-                    Seg.Sketch.Segments.Remove(Seg)
-                    For Each P As SketchPoint In SegmentPoints(Seg)
-                        Seg.Sketch.Points.Remove(P)
-                    Next
-                ElseIf TypeOf Item.Obj Is SketchPoint Then
-                    CType(Item.Obj, SketchPoint).Sketch.Points.Remove(CType(Item.Obj, SketchPoint))
-                Else
-                    Throw New NotImplementedException("EditDelete of " & TypeName(Item.Obj))
-                End If
-                SelectionManager.Items.Remove(Item)
-            Next
-        End Sub
-
-        Private Shared Function SegmentPoints(Seg As SketchSegment) As List(Of SketchPoint)
-            Dim Result As New List(Of SketchPoint)
-            If TypeOf Seg Is SketchLine Then Result.AddRange({CType(Seg, SketchLine).StartPoint, CType(Seg, SketchLine).EndPoint})
-            If TypeOf Seg Is SketchArc Then Result.AddRange({CType(Seg, SketchArc).CenterPoint, CType(Seg, SketchArc).StartPoint, CType(Seg, SketchArc).EndPoint})
-            If TypeOf Seg Is SketchSpline Then Result.AddRange(CType(Seg, SketchSpline).SplinePoints)
-            Return Result
-        End Function
-
-        Public Sub BlankSketch()
-            For Each S As Sketch In SelectedOf(Of Sketch)()
-                S.Blanked = True
-            Next
-        End Sub
-
-        ''' <summary>Hides the selected reference planes.</summary>
-        Public Sub BlankRefGeom()
-            For Each P As RefPlane In SelectedOf(Of RefPlane)()
-                P.Visible = False
-            Next
-        End Sub
 
         ''' <summary>
         ''' A ruled surface between the two sketches selected with mark 1. A sketch selected with another

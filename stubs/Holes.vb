@@ -21,7 +21,7 @@ Namespace SolidWorks.Interop.sldworks
                 Return New List(Of Double()) From {L.StartPoint.ModelPoint, L.EndPoint.ModelPoint}
             End If
             If TypeOf Obj Is ISketchSpline Then
-                Return CType(Obj, ISketchSpline).FitPoints.ConvertAll(Function(p) p.ModelPoint)
+                Return CType(Obj, ISketchSpline).SplinePoints.ConvertAll(Function(p) p.ModelPoint)
             End If
             If TypeOf Obj Is IEdge AndAlso CType(Obj, IEdge).Curve.IsLine() Then
                 Dim C As Curve = CType(Obj, IEdge).Curve
@@ -87,38 +87,9 @@ Namespace SolidWorks.Interop.sldworks
         End Sub
     End Module
 
-    Partial Public Class IRefPlane
-        ''' <summary>A point of the plane (its origin) and its unit normal, in model coordinates.</summary>
-        Public Origin As Double()
-        Public Normal As Double()
-        ''' <summary>False once hidden with BlankRefGeom.</summary>
-        Public Visible As Boolean = True
-
-        Protected Overrides ReadOnly Property TypeCode As Integer
-            Get
-                Return swSelectType_e.swSelDATUMPLANES
-            End Get
-        End Property
-    End Class
-
     Partial Public Class ISketchPoint
         ''' <summary>The segment the point was made coincident with, if any.</summary>
         Public OnCurve As SketchSegment
-    End Class
-
-    Partial Public Class ISketchSpline
-        ''' <summary>The points the spline passes through, first to last.</summary>
-        Public ReadOnly FitPoints As New List(Of SketchPoint)
-
-        Protected Overrides ReadOnly Property TypeCode As Integer
-            Get
-                Return swSketchSegments_e.swSketchSPLINE
-            End Get
-        End Property
-
-        Public Function GetPoints2() As Object
-            Return FitPoints.ToArray()
-        End Function
     End Class
 
     Partial Public Class ISketch
@@ -126,7 +97,7 @@ Namespace SolidWorks.Interop.sldworks
         Public Function AddSpline(Points As Double()()) As SketchSpline
             Dim S As New SketchSpline
             For Each P As Double() In Points
-                S.FitPoints.Add(NewPoint(P))
+                S.SplinePoints.Add(NewPoint(P))
             Next
             Return CType(AddSegment(S), SketchSpline)
         End Function

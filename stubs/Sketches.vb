@@ -177,10 +177,7 @@ Namespace SolidWorks.Interop.sldworks
         ''' <summary>Opens a new sketch with the given sketch-to-model transform, or closes the open one.</summary>
         Public Function ToggleSketch(Is3D As Boolean, Transform As MathTransform) As Sketch
             If private_ActiveSketch IsNot Nothing Then
-                ' The closed sketch is left selected, as SolidWorks does.
-                Dim Closed As Sketch = private_ActiveSketch
                 private_ActiveSketch = Nothing
-                Closed.Select2(False, 0)
                 Return Nothing
             End If
             private_SketchCount += 1
@@ -190,9 +187,11 @@ Namespace SolidWorks.Interop.sldworks
             Return S
         End Function
 
-        ''' <summary>Opens or closes a 3D sketch.</summary>
+        ''' <summary>Opens or closes a 3D sketch; a closed sketch is left selected, as SolidWorks does.</summary>
         Public Sub Insert3DSketch(UpdateEditRebuild As Boolean)
+            Dim Closed As Sketch = private_ActiveSketch
             ToggleSketch(True, Nothing)
+            If Closed IsNot Nothing Then Closed.Select2(False, 0)
         End Sub
 
         Public Function CreatePoint(X As Double, Y As Double, Z As Double) As SketchPoint
