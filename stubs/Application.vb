@@ -85,6 +85,7 @@ Namespace SolidWorks.Interop.sldworks
         Public Function CloseDoc(Name As String) As Boolean
             Dim Doc As ModelDoc2 = Documents.Find(Function(d) d.GetTitle() = Name OrElse d.GetPathName() = Name)
             If Doc Is Nothing Then Return False
+            If TypeOf Doc Is PartDoc Then CType(Doc, PartDoc).NotifyDestroy()
             Documents.Remove(Doc)
             If private_ActiveDoc Is Doc Then private_ActiveDoc = If(Documents.Count > 0, Documents(Documents.Count - 1), Nothing)
             Return True

@@ -34,6 +34,11 @@ Namespace SolidWorks.Interop.sldworks
         Inherits IPartDoc
         Public Event DestroyNotify()
         Public Event NewSelectionNotify()
+
+        ''' <summary>The part is being closed.</summary>
+        Friend Sub NotifyDestroy()
+            RaiseEvent DestroyNotify()
+        End Sub
     End Class
 
     Partial Public Class IAssemblyDoc

@@ -54,6 +54,24 @@ Public Class StartupTests
     End Sub
 
     <Fact>
+    Public Sub EventHandlingGivesEachOpenPartAHandlerUntilItCloses()
+        DataContainer._UseSWxEventsHandling = True
+        Try
+            App = New SldWorks
+            Dim Part As ModelDoc2 = App.OpenDocument(New PartDoc With {.Title = "P"})
+            App.OpenDocument(New AssemblyDoc)
+            Addin = CType(SldWorks.CreateObject("SolidWorks.IxraRix.Utilities.SwAddin"), SwAddin)
+            Addin.ConnectToSW(App, 1)
+            Dim OpenDocs As Hashtable = GetType(SwAddin).GetField("openDocs", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Addin)
+            Assert.Equal(New Object() {Part}, OpenDocs.Keys.Cast(Of Object)().ToArray())
+            App.CloseDoc("P")
+            Assert.Empty(OpenDocs)
+        Finally
+            DataContainer._UseSWxEventsHandling = False
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub DisconnectRemovesTheGroup()
         StartAddin()
         Assert.True(Addin.DisconnectFromSW())
