@@ -2,32 +2,10 @@
 Namespace SolidWorks.Interop.sldworks
 
     Partial Public Class IAssemblyDoc
-        '@ IAssemblyDoc.EditAssembly
-        Public Function EditAssembly(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IAssemblyDoc.EditAssembly")
-        End Function
-        '@ IAssemblyDoc.EditPart2
-        Public Property EditPart2(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IAssemblyDoc.EditPart2")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IAssemblyDoc.EditPart2")
-            End Set
-        End Property
         '@ IAssemblyDoc.AddComponentConfiguration
         Public Function AddComponentConfiguration(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IAssemblyDoc.AddComponentConfiguration")
         End Function
-        '@ IAssemblyDoc.GetEditTarget
-        Public Property GetEditTarget(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IAssemblyDoc.GetEditTarget")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IAssemblyDoc.GetEditTarget")
-            End Set
-        End Property
         '@ IAssemblyDoc.GetEditTargetComponent
         Public Property GetEditTargetComponent(ParamArray args() As Object) As Object
             Get
@@ -39,80 +17,8 @@ Namespace SolidWorks.Interop.sldworks
         End Property
     End Class
 
-    Partial Public Class IDimension
-        '@ IDimension.SetSystemValue3
-        Public Function SetSystemValue3(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IDimension.SetSystemValue3")
-        End Function
-        '@ IDimension.Tolerance
-        Public Property Tolerance(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IDimension.Tolerance")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IDimension.Tolerance")
-            End Set
-        End Property
-        '@ IDimension.GetSystemValue3
-        Public Property GetSystemValue3(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IDimension.GetSystemValue3")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IDimension.GetSystemValue3")
-            End Set
-        End Property
-    End Class
 
-    Partial Public Class IDimensionTolerance
-        '@ IDimensionTolerance.GetMaxValue
-        Public Property GetMaxValue(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IDimensionTolerance.GetMaxValue")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IDimensionTolerance.GetMaxValue")
-            End Set
-        End Property
-        '@ IDimensionTolerance.GetMinValue
-        Public Property GetMinValue(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IDimensionTolerance.GetMinValue")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IDimensionTolerance.GetMinValue")
-            End Set
-        End Property
-        '@ IDimensionTolerance.SetValues
-        Public Function SetValues(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IDimensionTolerance.SetValues")
-        End Function
-        '@ IDimensionTolerance.Type
-        Public Property Type(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IDimensionTolerance.Type")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IDimensionTolerance.Type")
-            End Set
-        End Property
-    End Class
 
-    Partial Public Class IFace2
-        '@ IFace2.MaterialPropertyValues
-        Public Property MaterialPropertyValues(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IFace2.MaterialPropertyValues")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IFace2.MaterialPropertyValues")
-            End Set
-        End Property
-        '@ IFace2.RemoveMaterialProperty2
-        Public Function RemoveMaterialProperty2(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IFace2.RemoveMaterialProperty2")
-        End Function
-    End Class
 
     Partial Public Class IFeature
         '@ IFeature.ExcludeFromCutList
@@ -154,24 +60,6 @@ Namespace SolidWorks.Interop.sldworks
         Public Function GetFaces(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IFeature.GetFaces")
         End Function
-        '@ IFeature.GetFirstDisplayDimension
-        Public Property GetFirstDisplayDimension(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IFeature.GetFirstDisplayDimension")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IFeature.GetFirstDisplayDimension")
-            End Set
-        End Property
-        '@ IFeature.GetNextDisplayDimension
-        Public Property GetNextDisplayDimension(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IFeature.GetNextDisplayDimension")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IFeature.GetNextDisplayDimension")
-            End Set
-        End Property
         '@ IFeature.ISetSuppression2
         Public Property ISetSuppression2(ParamArray args() As Object) As Object
             Get
@@ -191,24 +79,6 @@ Namespace SolidWorks.Interop.sldworks
             End Get
             Set(value As Object)
                 Throw New NotImplementedException("IFeatureManager.FeatureCut3")
-            End Set
-        End Property
-        '@ IFeatureManager.FeatureExtrusion2
-        Public Property FeatureExtrusion2(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IFeatureManager.FeatureExtrusion2")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IFeatureManager.FeatureExtrusion2")
-            End Set
-        End Property
-        '@ IFeatureManager.InsertFeatureTreeFolder2
-        Public Property InsertFeatureTreeFolder2(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IFeatureManager.InsertFeatureTreeFolder2")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IFeatureManager.InsertFeatureTreeFolder2")
             End Set
         End Property
         '@ IFeatureManager.InsertRefPlane
@@ -231,65 +101,10 @@ Namespace SolidWorks.Interop.sldworks
         End Property
     End Class
 
-    Partial Public Class IConfigurationManager
-        '@ IConfigurationManager.ActiveConfiguration
-        Public Property ActiveConfiguration(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IConfigurationManager.ActiveConfiguration")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IConfigurationManager.ActiveConfiguration")
-            End Set
-        End Property
-    End Class
 
-    Partial Public Class IDisplayDimension
-        '@ IDisplayDimension.GetDimension
-        Public Property GetDimension(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IDisplayDimension.GetDimension")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IDisplayDimension.GetDimension")
-            End Set
-        End Property
-        '@ IDisplayDimension.Type2
-        Public Property Type2(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IDisplayDimension.Type2")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IDisplayDimension.Type2")
-            End Set
-        End Property
-    End Class
 
-    Partial Public Class IDrawingDoc
-        '@ IDrawingDoc.CreateDrawViewFromModelView3
-        Public Function CreateDrawViewFromModelView3(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IDrawingDoc.CreateDrawViewFromModelView3")
-        End Function
-        '@ IDrawingDoc.GetCurrentSheet
-        Public Property GetCurrentSheet(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IDrawingDoc.GetCurrentSheet")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IDrawingDoc.GetCurrentSheet")
-            End Set
-        End Property
-    End Class
 
     Partial Public Class IModelDoc2
-        '@ IModelDoc2.ActiveView
-        Public Property ActiveView(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDoc2.ActiveView")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDoc2.ActiveView")
-            End Set
-        End Property
         '@ IModelDoc2.BlankRefGeom
         Public Function BlankRefGeom(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.BlankRefGeom")
@@ -298,15 +113,6 @@ Namespace SolidWorks.Interop.sldworks
         Public Function BlankSketch(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.BlankSketch")
         End Function
-        '@ IModelDoc2.ConfigurationManager
-        Public Property ConfigurationManager(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDoc2.ConfigurationManager")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDoc2.ConfigurationManager")
-            End Set
-        End Property
         '@ IModelDoc2.CreatePlaneAtSurface3
         Public Property CreatePlaneAtSurface3(ParamArray args() As Object) As Object
             Get
@@ -329,70 +135,14 @@ Namespace SolidWorks.Interop.sldworks
         Public Function EditDelete(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.EditDelete")
         End Function
-        '@ IModelDoc2.EditRebuild3
-        Public Function EditRebuild3(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.EditRebuild3")
-        End Function
         '@ IModelDoc2.EditSketch
         Public Function EditSketch(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.EditSketch")
         End Function
-        '@ IModelDoc2.FeatureByPositionReverse
-        Public Property FeatureByPositionReverse(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDoc2.FeatureByPositionReverse")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDoc2.FeatureByPositionReverse")
-            End Set
-        End Property
-        '@ IModelDoc2.GetActiveConfiguration
-        Public Property GetActiveConfiguration(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDoc2.GetActiveConfiguration")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDoc2.GetActiveConfiguration")
-            End Set
-        End Property
-        '@ IModelDoc2.GetBodies2
-        Public Function GetBodies2(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.GetBodies2")
-        End Function
-        '@ IModelDoc2.IAddConfiguration3
-        Public Function IAddConfiguration3(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.IAddConfiguration3")
-        End Function
-        '@ IModelDoc2.InsertDeleteFace2
-        Public Property InsertDeleteFace2(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDoc2.InsertDeleteFace2")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDoc2.InsertDeleteFace2")
-            End Set
-        End Property
         '@ IModelDoc2.InsertLoftRefSurface2
         Public Function InsertLoftRefSurface2(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.InsertLoftRefSurface2")
         End Function
-        '@ IModelDoc2.InsertOffsetSurface
-        Public Function InsertOffsetSurface(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.InsertOffsetSurface")
-        End Function
-        '@ IModelDoc2.InsertSketch2
-        Public Function InsertSketch2(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDoc2.InsertSketch2")
-        End Function
-        '@ IModelDoc2.MaterialPropertyValues
-        Public Property MaterialPropertyValues(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelDoc2.MaterialPropertyValues")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelDoc2.MaterialPropertyValues")
-            End Set
-        End Property
         '@ IModelDoc2.Sketch3DIntersections
         Public Function Sketch3DIntersections(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IModelDoc2.Sketch3DIntersections")
@@ -433,57 +183,8 @@ Namespace SolidWorks.Interop.sldworks
         End Function
     End Class
 
-    Partial Public Class IModelView
-        '@ IModelView.GraphicsRedraw
-        Public Function GraphicsRedraw(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelView.GraphicsRedraw")
-        End Function
-    End Class
 
-    Partial Public Class IPartDoc
-        '@ IPartDoc.ActiveView
-        Public Property ActiveView(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IPartDoc.ActiveView")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IPartDoc.ActiveView")
-            End Set
-        End Property
-        '@ IPartDoc.CreateFeatureFromBody3
-        Public Property CreateFeatureFromBody3(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IPartDoc.CreateFeatureFromBody3")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IPartDoc.CreateFeatureFromBody3")
-            End Set
-        End Property
-        '@ IPartDoc.EditRebuild
-        Public Function EditRebuild(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IPartDoc.EditRebuild")
-        End Function
-        '@ IPartDoc.InsertSketch2
-        Public Function InsertSketch2(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IPartDoc.InsertSketch2")
-        End Function
-        '@ IPartDoc.ViewZoomtofit2
-        Public Function ViewZoomtofit2(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IPartDoc.ViewZoomtofit2")
-        End Function
-    End Class
 
-    Partial Public Class ISketch
-        '@ ISketch.AutoDimension2
-        Public Property AutoDimension2(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("ISketch.AutoDimension2")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("ISketch.AutoDimension2")
-            End Set
-        End Property
-    End Class
 
     Partial Public Class ISketchManager
         '@ ISketchManager.CreateSpline2
@@ -501,15 +202,6 @@ Namespace SolidWorks.Interop.sldworks
             End Get
             Set(value As Object)
                 Throw New NotImplementedException("ISketchManager.SketchUseEdge2")
-            End Set
-        End Property
-        '@ ISketchManager.CreateCenterRectangle
-        Public Property CreateCenterRectangle(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("ISketchManager.CreateCenterRectangle")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("ISketchManager.CreateCenterRectangle")
             End Set
         End Property
         '@ ISketchManager.CreateEquationSpline2
@@ -581,12 +273,6 @@ Namespace SolidWorks.Interop.sldworks
         End Property
     End Class
 
-    Partial Public Class IModelDocExtension
-        '@ IModelDocExtension.SaveAs
-        Public Function SaveAs(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IModelDocExtension.SaveAs")
-        End Function
-    End Class
 
     Partial Public Class ISketchEllipse
         '@ ISketchEllipse.GetEndPoint2
@@ -630,68 +316,13 @@ Namespace SolidWorks.Interop.sldworks
         End Property
     End Class
 
-    Partial Public Class ISldWorks
-        '@ ISldWorks.GetExportFileData
-        Public Property GetExportFileData(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("ISldWorks.GetExportFileData")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("ISldWorks.GetExportFileData")
-            End Set
-        End Property
-        '@ ISldWorks.NewDocument
-        Public Property NewDocument(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("ISldWorks.NewDocument")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("ISldWorks.NewDocument")
-            End Set
-        End Property
-        '@ ISldWorks.NewPart
-        Public Property NewPart(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("ISldWorks.NewPart")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("ISldWorks.NewPart")
-            End Set
-        End Property
-    End Class
 
-    Partial Public Class IModelView
-        '@ IModelView.Orientation3
-        Public Property Orientation3(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModelView.Orientation3")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModelView.Orientation3")
-            End Set
-        End Property
-    End Class
 
-    Partial Public Class IModeler
-        '@ IModeler.CreateBodyFromBox
-        Public Property CreateBodyFromBox(ParamArray args() As Object) As Object
-            Get
-                Throw New NotImplementedException("IModeler.CreateBodyFromBox")
-            End Get
-            Set(value As Object)
-                Throw New NotImplementedException("IModeler.CreateBodyFromBox")
-            End Set
-        End Property
-    End Class
 
     Partial Public Class IFeatureManager
         '@ IFeatureManager.EditRollback
         Public Function EditRollback(ParamArray args() As Object) As Object
             Throw New NotImplementedException("IFeatureManager.EditRollback")
-        End Function
-        '@ IFeatureManager.InsertDeleteBody
-        Public Function InsertDeleteBody(ParamArray args() As Object) As Object
-            Throw New NotImplementedException("IFeatureManager.InsertDeleteBody")
         End Function
         '@ IFeatureManager.InsertMacroFeature3
         Public Property InsertMacroFeature3(ParamArray args() As Object) As Object
