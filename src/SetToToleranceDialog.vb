@@ -39,8 +39,9 @@ Public Class SetToToleranceDialogHandler
     Public Sub AfterClose() Implements SolidWorks.Interop.swpublished.IPropertyManagerPage2Handler6.AfterClose
 
         Debug.Indent()
-        ' Rebuilds the part so that the changed dimension values are applied to the model.
-        Part.EditRebuild3()
+        ' Rebuilds the part so that the changed dimension values are applied to the model. After
+        ' Cancel no part was passed, so there is nothing to rebuild.
+        If Not Part Is Nothing Then Part.EditRebuild3()
 
     End Sub
 
