@@ -374,10 +374,6 @@ Namespace SolidWorks.Interop.sldworks
 #End Region
 
 #Region "Bodies"
-    Partial Public Class IFace2
-        Public Property MaterialPropertyValues As Object
-    End Class
-
     Partial Public Class IBody2
         ''' <summary>Moves the body by the transform (a row-vector transform, see Math.vb).</summary>
         Public Function ApplyTransform(Transform As MathTransform) As Boolean

@@ -1,6 +1,7 @@
 ' Stand-in for SolidWorks: configurations. A document starts with one configuration, "Default"; a new
 ' configuration starts from the active one and becomes active. Features are suppressed per
-' configuration; components reference one configuration of their part.
+' configuration; values kept per configuration (such as dimension values) are read from the configuration
+' a configuration was made from until it has its own. Components reference one configuration of their part.
 Imports SolidWorks.Interop.swconst
 
 Namespace SolidWorks.Interop.sldworks
@@ -11,6 +12,8 @@ Namespace SolidWorks.Interop.sldworks
         Public Property AlternateName As String
         ''' <summary>The document that holds the configuration.</summary>
         Public Doc As ModelDoc2
+        ''' <summary>The configuration that was active when this one was made, or Nothing.</summary>
+        Public MadeFrom As Configuration
     End Class
 
     Partial Public Class IConfigurationManager
@@ -19,6 +22,13 @@ Namespace SolidWorks.Interop.sldworks
         Public ReadOnly Property ActiveConfiguration As Configuration
             Get
                 Return CType(Doc.GetActiveConfiguration(), Configuration)
+            End Get
+        End Property
+
+        ''' <summary>The document's configurations, in the order they were added.</summary>
+        Public ReadOnly Property Configurations As List(Of Configuration)
+            Get
+                Return Doc.Configurations
             End Get
         End Property
     End Class
@@ -60,7 +70,7 @@ Namespace SolidWorks.Interop.sldworks
             For Each F As Feature In AllFeatures()
                 If F.SuppressedIn.Contains(Parent) Then F.SuppressedIn.Add(Name)
             Next
-            Dim C As New Configuration With {.Name = Name, .Comment = Comment, .AlternateName = AlternateName, .Doc = Me}
+            Dim C As New Configuration With {.Name = Name, .Comment = Comment, .AlternateName = AlternateName, .Doc = Me, .MadeFrom = private_ActiveConfiguration}
             Configurations.Add(C)
             private_ActiveConfiguration = C
             Return C

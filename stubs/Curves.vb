@@ -410,7 +410,10 @@ Namespace SolidWorks.Interop.sldworks
             Return Done
         End Function
 
-        ''' <summary>Closes the open sketch, or opens a new sketch on the selected plane or planar face.</summary>
+        ''' <summary>
+        ''' Closes the open sketch, or opens a new sketch on the selected plane or planar face, or on the
+        ''' Front plane (XY) when nothing planar is selected.
+        ''' </summary>
         Public Sub InsertSketch2(UpdateEditRebuild As Boolean)
             If SketchManager.ActiveSketch IsNot Nothing Then
                 SketchManager.ToggleSketch(False, Nothing)
@@ -425,9 +428,11 @@ Namespace SolidWorks.Interop.sldworks
                 End If
                 If Base IsNot Nothing Then Exit For
             Next
-            If Base Is Nothing Then Exit Sub
-            Dim X As Double() = Vec.Normal(Normal), Y As Double() = Cross(Normal, X)
-            Dim T As New MathTransform(New Double() {X(0), X(1), X(2), Y(0), Y(1), Y(2), Normal(0), Normal(1), Normal(2), Origin(0), Origin(1), Origin(2), 1, 0, 0, 0})
+            Dim T As New MathTransform
+            If Base IsNot Nothing Then
+                Dim X As Double() = Vec.Normal(Normal), Y As Double() = Cross(Normal, X)
+                T = New MathTransform(New Double() {X(0), X(1), X(2), Y(0), Y(1), Y(2), Normal(0), Normal(1), Normal(2), Origin(0), Origin(1), Origin(2), 1, 0, 0, 0})
+            End If
             Dim S As Sketch = SketchManager.ToggleSketch(False, T)
             S.PlaneEntity = Base
         End Sub
