@@ -12,6 +12,9 @@ Public Class ModelTests
         App.UserPreferenceStrings(swUserPreferenceStringValue_e.swDefaultTemplatePart) = "C:\ProgramData\SolidWorks\templates\Part.prtdot"
         App.UserPreferenceStrings(swUserPreferenceStringValue_e.swDefaultTemplateDrawing) = "C:\ProgramData\SolidWorks\templates\Drawing.drwdot"
         Menu = DataContainer._LangStr.MainMenu
+        ' A save dialog opens on the desktop unless it knows a last folder; this machine has no
+        ' desktop folder, so the test's folder stands for it.
+        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", DataContainer._TempFolderPath)
     End Sub
 
 #Region "Helpers"
