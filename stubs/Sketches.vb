@@ -164,6 +164,44 @@ Namespace SolidWorks.Interop.sldworks
         End Function
     End Class
 
+    Partial Public Class ISketchEllipse
+        Public StartPoint As SketchPoint
+        Public EndPoint As SketchPoint
+
+        Protected Overrides ReadOnly Property TypeCode As Integer
+            Get
+                Return swSketchSegments_e.swSketchELLIPSE
+            End Get
+        End Property
+
+        Public Function GetStartPoint2() As Object
+            Return StartPoint
+        End Function
+
+        Public Function GetEndPoint2() As Object
+            Return EndPoint
+        End Function
+    End Class
+
+    Partial Public Class ISketchParabola
+        Public StartPoint As SketchPoint
+        Public EndPoint As SketchPoint
+
+        Protected Overrides ReadOnly Property TypeCode As Integer
+            Get
+                Return swSketchSegments_e.swSketchPARABOLA
+            End Get
+        End Property
+
+        Public Function GetStartPoint2() As Object
+            Return StartPoint
+        End Function
+
+        Public Function GetEndPoint2() As Object
+            Return EndPoint
+        End Function
+    End Class
+
     Partial Public Class ISketchManager
         Private private_ActiveSketch As Sketch
         Private private_SketchCount As Integer
