@@ -1,7 +1,7 @@
 ' Stand-in for SolidWorks: curves, iso lines and sections. Equation and point splines, converting edges
-' into a sketch, a ruled loft between two sections and its iso curves, editing and deleting sketch
-' entities, reference planes from a base and a point or an offset, sketches on planes and their
-' intersection with bodies, and measuring a point against a plane.
+' into a sketch, a ruled loft between two sections and its iso curves, reference planes from a base and
+' a point or an offset, sketches on planes and their intersection with bodies, and measuring a point
+' against a plane.
 Imports System.Linq
 Imports SolidWorks.Interop.swconst
 

@@ -1,7 +1,6 @@
-' Stand-in for SolidWorks: new documents, box bodies (sketched rectangle extruded, or a modeler box),
+' Stand-in for SolidWorks: new documents, box bodies (sketched rectangle extruded, or a modeler body),
 ' offset surfaces, face and body deletion, feature folders, material colours of documents and faces,
-' display dimensions with tolerances, the model view, edit-in-context of assembly parts, saving to a
-' file and drawings with views. It is not SolidWorks; it holds only what the add-in calls.
+' display dimensions with tolerances, saving to a file and drawings with views. It is not SolidWorks; it holds only what the add-in calls.
 Imports SolidWorks.Interop.swconst
 
 Namespace SolidWorks.Interop.sldworks
