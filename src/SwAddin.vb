@@ -21,12 +21,6 @@ Public Class SwAddin
     Private addinID As Integer
     Private openDocs As New Hashtable
 
-    Public ReadOnly Property SwApp() As SldWorks
-        Get
-            Return iSwApp
-        End Get
-    End Property
-
     ''' <summary>
     ''' The commands in menu order: the menu strings' Name, Hint and Tooltip, and the callback, which is
     ''' the name of the method below that starts the command.

@@ -157,12 +157,6 @@ Namespace SolidWorks.Interop.sldworks
             Return CommandGroups(UserID)
         End Function
 
-        Public Function GetCommandGroup(UserID As Integer) As CommandGroup
-            Dim Group As CommandGroup = Nothing
-            CommandGroups.TryGetValue(UserID, Group)
-            Return Group
-        End Function
-
         Public Function RemoveCommandGroup(UserID As Integer) As Boolean
             Return CommandGroups.Remove(UserID)
         End Function

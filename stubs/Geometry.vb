@@ -82,12 +82,6 @@ Namespace SolidWorks.Interop.sldworks
             End Get
         End Property
 
-        Public ReadOnly Property LineParams As Object
-            Get
-                Return New Double() {Origin(0), Origin(1), Origin(2), Direction(0), Direction(1), Direction(2)}
-            End Get
-        End Property
-
         Public Function GetEndParams(ByRef StartParam As Double, ByRef EndParam As Double, ByRef IsClosed As Boolean, ByRef IsPeriodic As Boolean) As Boolean
             StartParam = Me.StartParam
             EndParam = Me.EndParam

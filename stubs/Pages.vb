@@ -88,11 +88,6 @@ Namespace SolidWorks.Interop.sldworks
             Handler.OnGroupCheck(Id, Checked)
         End Sub
 
-        Public Sub SetText(Id As Integer, Text As String)
-            CType(Controls(Id), PropertyManagerPageTextbox).Text = Text
-            Handler.OnTextboxChanged(Id, Text)
-        End Sub
-
         Public Sub SelectComboItem(Id As Integer, Item As Integer)
             CType(Controls(Id), PropertyManagerPageCombobox).CurrentSelection = CShort(Item)
             Handler.OnComboboxSelectionChanged(Id, Item)
