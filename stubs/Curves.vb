@@ -420,19 +420,14 @@ Namespace SolidWorks.Interop.sldworks
                 Exit Sub
             End If
             Dim Origin As Double() = Nothing, Normal As Double() = Nothing, Base As Object = Nothing
-            For Each Item As SelectedItem In SelectionManager.Items
-                If TypeOf Item.Obj Is RefPlane Then
-                    Base = Item.Obj : Origin = CType(Base, RefPlane).Origin : Normal = CType(Base, RefPlane).Normal
-                ElseIf TypeOf Item.Obj Is Face2 AndAlso CType(Item.Obj, Face2).Surface.IsPlane() Then
-                    Base = Item.Obj : Origin = CType(Base, Face2).Surface.Origin : Normal = CType(Base, Face2).Surface.Normal
-                End If
-                If Base IsNot Nothing Then Exit For
-            Next
             Dim T As New MathTransform
-            If Base IsNot Nothing Then
-                Dim X As Double() = Vec.Normal(Normal), Y As Double() = Cross(Normal, X)
-                T = New MathTransform(New Double() {X(0), X(1), X(2), Y(0), Y(1), Y(2), Normal(0), Normal(1), Normal(2), Origin(0), Origin(1), Origin(2), 1, 0, 0, 0})
-            End If
+            For Each Item As SelectedItem In SelectionManager.Items
+                If PlaneOf(Item.Obj, Origin, Normal) Then
+                    Base = Item.Obj
+                    T = PlaneTransform(Origin, Normal)
+                    Exit For
+                End If
+            Next
             Dim S As Sketch = SketchManager.ToggleSketch(False, T)
             S.PlaneEntity = Base
         End Sub
