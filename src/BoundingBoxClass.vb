@@ -184,6 +184,14 @@ Public Class BoundingBoxClass
 
                 End If
 
+                ' The body answers in its component's space, so each direction is turned into it.
+                If Not ComponentTransfrom Is Nothing Then
+                    Dim ToComponent As MathTransform = ComponentTransfrom.Inverse
+                    XVector = iswApp.GetMathUtility.CreateVector(XVector).MultiplyTransform(ToComponent).ArrayData
+                    YVector = iswApp.GetMathUtility.CreateVector(YVector).MultiplyTransform(ToComponent).ArrayData
+                    ZVector = iswApp.GetMathUtility.CreateVector(ZVector).MultiplyTransform(ToComponent).ArrayData
+                End If
+
                 ' GetExtremePoint returns the body point farthest along the given direction, so
                 ' the negated direction gives the opposite side. The points come back in the
                 ' body's own space and must be converted before use.

@@ -74,7 +74,7 @@ Public Class BoundingClass
         End If
 
         ReadSelections(DlgSettingsIn, CoordSysFeat, PickedComponents)
-        private_Frame = GetFrame(DlgSettingsIn, CoordSysFeat)
+        private_Frame = GetFrame(DlgSettingsIn, CoordSysFeat, PickedComponents)
         CollectBodies(DlgSettingsIn, PickedComponents)
 
         If private_Bodies.Count = 0 Then Return False
@@ -320,13 +320,19 @@ Public Class BoundingClass
     End Sub
 
     ''' <summary>
-    ''' The frame of the chosen orientation. The part and assembly systems, and a reference system
-    ''' that was not picked, give the document's own axes.
+    ''' The frame of the chosen orientation. The part system is the first picked component's own
+    ''' axes. The assembly system, the part system with no component picked and a reference system
+    ''' that was not picked give the document's own axes.
     ''' </summary>
-    Private Function GetFrame(ByVal DlgSettingsIn As MyBoundingDlgSettigs, ByVal CoordSysFeat As IFeature) As Double()
+    Private Function GetFrame(ByVal DlgSettingsIn As MyBoundingDlgSettigs, ByVal CoordSysFeat As IFeature, ByVal PickedComponents As List(Of Component2)) As Double()
         Dim Frame As Double() = IdentityArray()
 
         Select Case DlgSettingsIn.BoundingOrientation
+            Case MyConst.myBoundingOrientation.PartCoordSys
+                If PickedComponents.Count > 0 Then
+                    Frame = ToArray16(PickedComponents(0).Transform2.ArrayData)
+                End If
+
             Case MyConst.myBoundingOrientation.SldRefCoordSys
                 If Not CoordSysFeat Is Nothing Then
                     Dim CoordSysTransform As MathTransform = CType(CoordSysFeat.GetDefinition, CoordinateSystemFeatureData).Transform

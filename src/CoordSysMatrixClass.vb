@@ -162,14 +162,10 @@ Public Class CoordSysMatrixClass
         Dim rx1 As Double
         Dim ry1 As Double
         Dim rz1 As Double
-        If Math.Abs(nz) = 1.0 Then
-            rx1 = 0.0
-            ry1 = 1.0
-            rz1 = 0.0
-        ElseIf nz <> 0.0 Then
+        If nz <> 0.0 Then
             ' Setting x to 0 and y to 1 gives a vector perpendicular to Z, because ny*1 +
             ' nz*(-ny/nz) = 0. For example, Z = (0, 0.6, 0.8) gives (0, 1, -0.75), which
-            ' normalises to (0, 0.8, -0.6).
+            ' normalises to (0, 0.8, -0.6). An exact Z = (0, 0, 1) gives (0, 1, 0).
             rx1 = 0.0
             ry1 = 1.0
             rz1 = -ny * ry1 / nz

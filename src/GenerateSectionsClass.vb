@@ -138,7 +138,8 @@ Public Class GenerateSectionsClass
         Dim stepValue As Double = dblStepValue
 
         For i As Integer = 0 To CInt(Math.Floor((upperLimit - lowerLimit) / stepValue + 0.000000001))
-            Dim dist As Double = lowerLimit + i * stepValue
+            ' The first level is the start offset itself, also for 0 levels, whose step is infinite.
+            Dim dist As Double = If(i = 0, lowerLimit, lowerLimit + i * stepValue)
             ' Negative distances are handled by the flip flag inside CreatePlaneAtOffset.
             CurrentPlane = CreatePlaneAtOffset(BasePlanePassed, BaseFacePassed, dist)
             Part.ClearSelection2(True)

@@ -54,6 +54,9 @@ Public Class HolesAlongVectorsClass ' Member Function Only
     For SegmentCounter = 0 To UBound(vSelectedSketchSegments)
       'Check that each segment is not construction geometry.
       SwSketchSegment = vSelectedSketchSegments(SegmentCounter)
+      ' Cleared for each segment, so one that is neither a line nor a spline makes no hole.
+      FirstPointSk = Nothing
+      LastPointSk = Nothing
       SwType = SwSketchSegment.GetType
       If SwSketchSegment.ConstructionGeometry = False Then
         'Find out if segment is a line or spline.

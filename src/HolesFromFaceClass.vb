@@ -76,6 +76,8 @@ Public Class HolesFromFaceClass
             Dim swSketchSegment As SketchSegment
 
             swSketchSegment = vSelectedSketchSegments(SegmentIndex)
+            ' Cleared for each segment, so one that is neither a line nor a spline makes no hole.
+            SketchPosistionPoint = Nothing
 
             SketchSegmentType = swSketchSegment.GetType()
             If swSketchSegment.ConstructionGeometry = False Then 'skip existing construction segments

@@ -43,9 +43,9 @@ Public Class SaveToAIClass
             End If
             DesiredAIFileName = OpenFileDialog1.FileName()
         End If
-        ' The proposed name is the text before the first dot, cut to its last path segment:
-        ' "C:\Work\bracket.SLDPRT" becomes "bracket" and is offered as "bracket.ai".
-        FileNameSplit = Split(Split(DesiredAIFileName, ".")(0), "\")
+        ' The proposed name is the file name without its extension, cut to its last path segment:
+        ' "C:\Work\rev.2\bracket.SLDPRT" becomes "bracket" and is offered as "bracket.ai".
+        FileNameSplit = Split(IO.Path.GetFileNameWithoutExtension(DesiredAIFileName), "\")
 
         PartExt = Part.Extension
         Dim myBoolVar As Long

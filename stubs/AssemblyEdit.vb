@@ -1,5 +1,6 @@
 ' Stand-in for SolidWorks: editing a component's part in the context of an assembly, the document's
-' view and rebuild. Switching between part and assembly editing clears the selection.
+' view and rebuild, which regenerates the macro features. Switching between part and assembly editing
+' clears the selection.
 Imports SolidWorks.Interop.swconst
 
 Namespace SolidWorks.Interop.sldworks
@@ -63,9 +64,14 @@ Namespace SolidWorks.Interop.sldworks
             End Get
         End Property
 
+        ''' <summary>Rebuilds the document: each macro feature is regenerated, in feature order.</summary>
         Public Function EditRebuild3() As Boolean
             RebuildCount += 1
-            Return True
+            Dim Rebuilt As Boolean = True
+            For Each Feat As Feature In Features.FindAll(Function(f) f.TypeName = "MacroFeature")
+                Rebuilt = Feat.Regenerate() AndAlso Rebuilt
+            Next
+            Return Rebuilt
         End Function
     End Class
 

@@ -309,11 +309,11 @@ Namespace SolidWorks.Interop.sldworks
     End Class
 
     Partial Public Class IModelDocExtension
-        ''' <summary>Selects a feature by its name (the type is not checked).</summary>
+        ''' <summary>Selects a feature by its name (the type is not checked), picked at (X, Y, Z).</summary>
         Public Function SelectByID2(Name As String, Type As String, X As Double, Y As Double, Z As Double, Append As Boolean, Mark As Integer, Callout As Object, SelectOption As Integer) As Boolean
             Dim Feat As Feature = Doc.Features.Find(Function(f) String.Equals(f.Name, Name, StringComparison.OrdinalIgnoreCase))
             If Feat Is Nothing Then Return False
-            Return Feat.Select2(Append, Mark)
+            Return Feat.SelectAt(Append, Mark, New Double() {X, Y, Z})
         End Function
 
         Public Function CreateMeasure() As Measure

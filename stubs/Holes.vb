@@ -69,6 +69,25 @@ Namespace SolidWorks.Interop.sldworks
         End Function
 
         ''' <summary>
+        ''' Where the line through A and B meets a cylindrical surface: of two such points the one
+        ''' nearer the segment A-B. Nothing when the line misses it.
+        ''' </summary>
+        Public Function LineCylinder(A As Double(), B As Double(), Cylinder As Surface, ByRef T As Double) As Double()
+            ' Across the axis the line runs W + t D, which must be Radius from the axis.
+            Dim Axis As Double() = Unit(Cylinder.Normal)
+            Dim D As Double() = Subtract(B, A), W As Double() = Subtract(A, Cylinder.Origin)
+            D = Subtract(D, Scale(Axis, Dot(D, Axis)))
+            W = Subtract(W, Scale(Axis, Dot(W, Axis)))
+            Dim Qa As Double = Dot(D, D), Qb As Double = 2 * Dot(W, D), Qc As Double = Dot(W, W) - Cylinder.Radius ^ 2
+            Dim Disc As Double = Qb * Qb - 4 * Qa * Qc
+            If Qa < 0.000000000001 OrElse Disc < 0 Then Return Nothing
+            Dim T1 As Double = (-Qb - Math.Sqrt(Disc)) / (2 * Qa), T2 As Double = (-Qb + Math.Sqrt(Disc)) / (2 * Qa)
+            Dim Outside As Func(Of Double, Double) = Function(x) Math.Max(0, Math.Max(-x, x - 1))
+            T = If(Outside(T2) < Outside(T1), T2, T1)
+            Return Add(A, Scale(Subtract(B, A), T))
+        End Function
+
+        ''' <summary>
         ''' Plane to model transform: z along the normal, x along the model x axis laid onto the plane
         ''' (the model y axis when the normal is near x), origin at Origin.
         ''' </summary>
@@ -189,8 +208,8 @@ Namespace SolidWorks.Interop.sldworks
         ''' <summary>
         ''' Adds a relation between the selected sketch point and the other picks, and moves the point to
         ''' satisfy it. "sgATINTERSECT" (a line and a face or plane): where the line, extended, meets the
-        ''' face's surface. "sgCOINCIDENT" with a curve: onto the curve; with a face: onto its surface,
-        ''' where the point's curve meets it when the point is already on a curve.
+        ''' face's surface (a plane or a cylinder). "sgCOINCIDENT" with a curve: onto the curve; with a
+        ''' face: where the point's curve meets its surface, or, on no curve, onto the plane.
         ''' </summary>
         Public Sub SketchAddConstraints(IdStr As String)
             Dim Pt As ISketchPoint = CType(FirstSelected(Function(o) TypeOf o Is ISketchPoint), ISketchPoint)
@@ -199,29 +218,32 @@ Namespace SolidWorks.Interop.sldworks
             Dim Origin As Double() = Nothing, Normal As Double() = Nothing
             Dim PlaneObj As Object = FirstSelected(Function(o) PlaneOf(o, Origin, Normal))
             If PlaneObj IsNot Nothing Then PlaneOf(PlaneObj, Origin, Normal)
+            Dim CylinderFace As IFace2 = CType(FirstSelected(Function(o) TypeOf o Is IFace2 AndAlso CType(o, IFace2).Surface.IsCylinderSurface), IFace2)
             Dim T As Double
+            ' Where the line through A and B meets the plane, or else the cylinder face.
+            Dim Meet As Func(Of Double(), Double(), Double()) = Function(A, B) If(PlaneObj IsNot Nothing, LinePlane(A, B, Origin, Normal, T), LineCylinder(A, B, CylinderFace.Surface, T))
             Select Case IdStr
                 Case "sgATINTERSECT"
-                    If CurveObj Is Nothing OrElse PlaneObj Is Nothing Then Exit Sub
+                    If CurveObj Is Nothing OrElse (PlaneObj Is Nothing AndAlso CylinderFace Is Nothing) Then Exit Sub
                     Dim Poly As List(Of Double()) = PolylineOf(CurveObj)
-                    Dim X As Double() = LinePlane(Poly(0), Poly(Poly.Count - 1), Origin, Normal, T)
+                    Dim X As Double() = Meet(Poly(0), Poly(Poly.Count - 1))
                     If X IsNot Nothing Then MovePoint(Pt, X)
                 Case "sgCOINCIDENT"
                     If CurveObj IsNot Nothing Then
                         Dim Tangent As Double() = Nothing
                         Pt.OnCurve = CType(CurveObj, SketchSegment)
                         MovePoint(Pt, ClosestOnPolyline(PolylineOf(CurveObj), Pt.ModelPoint, Tangent))
-                    ElseIf PlaneObj IsNot Nothing Then
+                    ElseIf PlaneObj IsNot Nothing OrElse CylinderFace IsNot Nothing Then
                         If Pt.OnCurve IsNot Nothing Then
                             Dim Poly As List(Of Double()) = PolylineOf(Pt.OnCurve)
                             For i As Integer = 0 To Poly.Count - 2
-                                Dim X As Double() = LinePlane(Poly(i), Poly(i + 1), Origin, Normal, T)
+                                Dim X As Double() = Meet(Poly(i), Poly(i + 1))
                                 If X IsNot Nothing AndAlso T >= 0 AndAlso T <= 1 Then
                                     MovePoint(Pt, X)
                                     Exit Sub
                                 End If
                             Next
-                        Else
+                        ElseIf PlaneObj IsNot Nothing Then
                             Dim P As Double() = Pt.ModelPoint
                             MovePoint(Pt, Subtract(P, Scale(Normal, Dot(Subtract(P, Origin), Normal))))
                         End If

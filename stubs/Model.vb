@@ -31,6 +31,11 @@ Namespace SolidWorks.Interop.sldworks
 
         ''' <summary>MarkOrData is the mark, or a SelectData that carries it.</summary>
         Public Function Select2(Append As Boolean, MarkOrData As Object) As Boolean
+            Return SelectAt(Append, MarkOrData, Nothing)
+        End Function
+
+        ''' <summary>Select2 with the point where the entity was picked (Nothing: a point on it).</summary>
+        Friend Function SelectAt(Append As Boolean, MarkOrData As Object, At As Double()) As Boolean
             Dim Mark As Integer = 0
             If TypeOf MarkOrData Is ISelectData Then
                 Mark = CType(MarkOrData, ISelectData).Mark
@@ -38,7 +43,7 @@ Namespace SolidWorks.Interop.sldworks
                 Mark = CInt(MarkOrData)
             End If
             If Not Append Then SelectionDoc.SelectionManager.Items.Clear()
-            SelectionDoc.SelectionManager.Add(Me, Mark)
+            SelectionDoc.SelectionManager.Add(Me, Mark, At)
             If SelectionDoc.App IsNot Nothing AndAlso SelectionDoc.App.ActivePage IsNot Nothing Then SelectionDoc.App.ActivePage.SelectedWithMark(Mark)
             Return True
         End Function
@@ -57,6 +62,8 @@ Namespace SolidWorks.Interop.sldworks
         Public Obj As Object
         Public Mark As Integer
         Public Type As Integer
+        ''' <summary>Where the entity was picked, in model coordinates.</summary>
+        Public Point As Double()
     End Class
 
     Partial Public Class ISelectData
@@ -71,9 +78,28 @@ Namespace SolidWorks.Interop.sldworks
             Return 0
         End Function
 
-        Public Sub Add(Obj As Object, Mark As Integer)
-            Items.Add(New SelectedItem With {.Obj = Obj, .Mark = Mark, .Type = SelectTypeOf(Obj)})
+        ''' <summary>
+        ''' Lists a pick at the point At (Nothing: a point on the entity). An entity is listed once: a
+        ''' new pick of a listed one gives it the new mark and point.
+        ''' </summary>
+        Public Sub Add(Obj As Object, Mark As Integer, Optional At As Double() = Nothing)
+            Dim Item As SelectedItem = Items.Find(Function(i) i.Obj Is Obj)
+            If Item Is Nothing Then
+                Item = New SelectedItem With {.Obj = Obj, .Type = SelectTypeOf(Obj)}
+                Items.Add(Item)
+            End If
+            Item.Mark = Mark
+            Item.Point = If(At, PointOn(Obj))
         End Sub
+
+        ''' <summary>A point on the entity: the start of a sketch segment or edge, a point itself; else the origin.</summary>
+        Private Shared Function PointOn(Obj As Object) As Double()
+            If TypeOf Obj Is ISketchLine Then Return CType(Obj, ISketchLine).StartPoint.ModelPoint
+            If TypeOf Obj Is ISketchArc Then Return CType(Obj, ISketchArc).StartPoint.ModelPoint
+            If TypeOf Obj Is ISketchSpline AndAlso CType(Obj, ISketchSpline).SplinePoints.Count > 0 Then Return CType(Obj, ISketchSpline).SplinePoints(0).ModelPoint
+            If TypeOf Obj Is IEdge Then Return CType(Obj, IEdge).Curve.PointAt(CType(Obj, IEdge).Curve.StartParam)
+            Return If(PointOf(Obj), New Double() {0, 0, 0})
+        End Function
 
         Public Sub RemoveMark(Mark As Integer)
             Items.RemoveAll(Function(i) i.Mark = Mark)
@@ -114,7 +140,8 @@ Namespace SolidWorks.Interop.sldworks
         End Function
 
         Public Function GetSelectionPoint2(Index As Integer, Mark As Integer) As Object
-            Return New Double() {0, 0, 0}
+            Dim I As SelectedItem = Item(Index, Mark)
+            Return If(I Is Nothing, Nothing, I.Point.Clone())
         End Function
 
         Public Function DeSelect2(Index As Integer, Mark As Integer) As Integer

@@ -99,9 +99,10 @@ Namespace SolidWorks.Interop.sldworks
 
         ''' <summary>
         ''' The user picks an entity while this selection box has the focus: the box's filter and the
-        ''' handler's OnSubmitSelection decide; an accepted pick is selected with the box's mark.
+        ''' handler's OnSubmitSelection decide; an accepted pick is selected with the box's mark, at the
+        ''' point At where the user clicked it (Nothing: a point on the entity).
         ''' </summary>
-        Public Function Pick(Id As Integer, Entity As Object) As Boolean
+        Public Function Pick(Id As Integer, Entity As Object, Optional At As Double() = Nothing) As Boolean
             Dim Box As PropertyManagerPageSelectionbox = CType(Controls(Id), PropertyManagerPageSelectionbox)
             Dim SelType As Integer = SelectionMgr.SelectTypeOf(Entity)
             If Box.Filters IsNot Nothing AndAlso Array.IndexOf(Box.Filters, SelType) < 0 Then Return False
@@ -109,7 +110,7 @@ Namespace SolidWorks.Interop.sldworks
             If Not Handler.OnSubmitSelection(Id, Entity, SelType, ItemText) Then Return False
             Dim Doc As ModelDoc2 = App.ActiveDoc
             If Box.SingleEntityOnly Then Doc.SelectionManager.RemoveMark(Box.Mark)
-            Doc.SelectionManager.Add(Entity, Box.Mark)
+            Doc.SelectionManager.Add(Entity, Box.Mark, At)
             Handler.OnSelectionboxListChanged(Id, Box.ItemCount)
             Return True
         End Function

@@ -157,10 +157,9 @@ Namespace SolidWorks.Interop.sldworks
             Return EndPoint
         End Function
 
-        ''' <summary>A full circle; its curve lies in the sketch plane.</summary>
+        ''' <summary>A full circle in the arc's own plane, about its own axis.</summary>
         Public Overrides Function IGetCurve() As Curve
-            Dim Axis As Double() = Sketch.Transform.Apply(New Double() {0, 0, 1}, False)
-            Return Curve.MakeCircle(CenterPoint.ModelPoint, Axis, Radius)
+            Return Curve.MakeCircle(CenterPoint.ModelPoint, ModelAxis, Radius)
         End Function
     End Class
 

@@ -97,16 +97,17 @@ Public Class BoundingTests
     End Sub
 
     <Fact>
-    Public Sub PartOriginBoxFollowsAMovedComponent()
+    Public Sub PartOriginBoxFollowsATurnedAndMovedComponent()
         Dim Part As New PartDoc
-        Part.AddBody(Body2.MakeBox({0, 0, 0}, {0.1, 0.02, 0.03}))
+        Part.AddBody(Body2.MakeBox({0, 0, 0}, {0.04, 0.025, 0.012}))
         Dim Assembly As New AssemblyDoc
-        Assembly.AddComponent(Part, Shift(0.5, 0.1, -0.2))
+        ' Turned 90 degrees about z, then moved by (100, 200, 0) mm.
+        Assembly.AddComponent(Part, New MathTransform(New Double() {0, 1, 0, -1, 0, 0, 0, 0, 1, 0.1, 0.2, 0, 1, 0, 0, 0}))
         App.OpenDocument(Assembly)
         Click(DataContainer._LangStr.MainMenu.BoundingBoxPartCoordinatesName)
 
         Dim Sketch As Sketch = Assembly.Features.OfType(Of Sketch)().Single()
-        Assert.Equal(BoxCorners({0.5, 0.1, -0.2}, {0.6, 0.12, -0.17}), Corners(Sketch))
+        Assert.Equal(BoxCorners({0.075, 0.2, 0}, {0.1, 0.24, 0.012}), Corners(Sketch))
     End Sub
 
     <Fact>
@@ -181,6 +182,23 @@ Public Class BoundingTests
         Assert.Equal(12, BoxSketch.Segments.Count)
         Assert.Equal("260.000", Props("BBox X"))
         Assert.All(Feat.SubFeatures, Sub(F) Assert.True(CType(F, Sketch).Blanked, F.Name))
+    End Sub
+
+    <Fact>
+    Public Sub BoundingFeatureFollowsAMovedBodyOnRebuild()
+        Dim Part As PartDoc = NewPart({0, 0, 0, 0.1, 0.02, 0.03}, {0.2, -0.05, 0.01, 0.25, 0, 0.04})
+        Dim Ids As BoundingDialogBox = Nothing
+        OpenBoundingPage(Ids).PressOk() ' output: solid body (default)
+        Dim Feat As Feature = MacroFeatures(Part).Single()
+
+        Part.Bodies(1).ApplyTransform(Shift(0, 0, 0.015))
+        Part.EditRebuild3()
+
+        AssertBox({0, -0.05, 0}, {0.25, 0.02, 0.055})
+        Dim Body As Body2 = Part.Bodies.Single(Function(b) CType(b.GetFirstFace(), Face2).Feature Is Feat)
+        Dim X, Y, Z As Double
+        Body.GetExtremePoint(0, 0, 1, X, Y, Z)
+        Assert.Equal(0.055, Z, 9)
     End Sub
 
     <Fact>
@@ -351,6 +369,28 @@ Public Class BoundingTests
         Assert.True(Page.IsOkEnabled)
         Page.PressOk()
         AssertBox({0.3, 0, 0}, {0.32, 0.01, 0.03})
+    End Sub
+
+    <Fact>
+    Public Sub PartCoordinateSystemTakesThePickedComponentsAxes()
+        Dim Part As New PartDoc
+        Part.AddBody(Body2.MakeBox({0, 0, 0}, {0.04, 0.025, 0.012}))
+        Dim Assembly As New AssemblyDoc
+        Dim C As Double = Math.Cos(Math.PI / 6), S As Double = Math.Sin(Math.PI / 6)
+        Dim Picked As Component2 = Assembly.AddComponent(Part, New MathTransform(New Double() {C, S, 0, -S, C, 0, 0, 0, 1, 0.1, 0, 0, 1, 0, 0, 0}))
+        App.OpenDocument(Assembly)
+
+        Dim Ids As BoundingDialogBox = Nothing
+        Dim Page As PropertyManagerPage2 = OpenBoundingPage(Ids)
+        Page.SelectComboItem(Ids.m_IDCombobox_WhereToCreateFeature, 1) ' part or subassembly level
+        Page.SelectComboItem(Ids.m_IDCombobox_BoundingOrientation, 1) ' part coordinate system
+        Page.SelectComboItem(Ids.m_IDCombobox_GeneratedGeometry, 2) ' solid body
+        Page.SetCheck(Ids.m_IDCheckbox_AllParts, False)
+        Assert.True(Page.Pick(Ids.m_IDSelectionbox_Parts, Picked))
+        Page.PressOk()
+
+        ' 40 x 25 x 12 mm in the part's own axes, not the turned part's 47.141 x 41.651 in the assembly's.
+        AssertBox({0, 0, 0}, {0.04, 0.025, 0.012})
     End Sub
 
     <Fact>

@@ -66,11 +66,11 @@ Public Class CurvesTests
     End Function
 
     ''' <summary>Runs the iso lines (or mid spline) command on two picked sections.</summary>
-    Private Sub RunIsoPage(Command As Item, First As Object, Second As Object, Count As Integer, Optional Angle As Double = 0, Optional RemoveInitial As Boolean = True)
+    Private Sub RunIsoPage(Command As Item, First As Object, Second As Object, Count As Integer, Optional Angle As Double = 0, Optional RemoveInitial As Boolean = True, Optional FirstAt As Double() = Nothing, Optional SecondAt As Double() = Nothing)
         App.ClickCommand(Menu(Command))
         Dim Page As PropertyManagerPage2 = App.ActivePage
-        Page.Pick(10, First)
-        Page.Pick(11, Second)
+        Page.Pick(10, First, FirstAt)
+        Page.Pick(11, Second, SecondAt)
         If Command Is DataContainer._LangStr.MainMenu.IsoLinesName Then
             Page.SetNumber(14, Count)
             If Angle <> 0 Then
@@ -224,7 +224,7 @@ Public Class CurvesTests
         Dim Doc As PartDoc = CType(App.OpenDocument(New PartDoc), PartDoc)
         Dim S As Sketch = SketchOf(Doc, {P(0, 0, 0), P(0.1, 0, 0)}, {P(0.05, 0.05, 0), P(0.1, 0.05, 0), P(0, 0.05, 0)})
 
-        RunIsoPage(DataContainer._LangStr.MainMenu.IsoLinesName, S.Segments(0), S.Segments(1), 5)
+        RunIsoPage(DataContainer._LangStr.MainMenu.IsoLinesName, S.Segments(0), S.Segments(1), 5, SecondAt:=P(0.005, 0.06, 0))
 
         Dim Lines As List(Of SketchLine) = LastSketchLines(Doc)
         Assert.Equal(5, Lines.Count)
@@ -234,6 +234,43 @@ Public Class CurvesTests
             Dim Ends As Double()() = LineEnds(Lines(k))
             AssertPoint(P(0.025 * k, 0, 0), Ends(0))
             AssertPoint(P(0.05 + 0.05 * Math.Cos(Angle), 0.05 + 0.05 * Math.Sin(Angle), 0), Ends(1))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub IsoLines_RunBetweenSectionsSketchedOffTheXYPlane()
+        Dim Doc As PartDoc = CType(App.OpenDocument(New PartDoc), PartDoc)
+        ' A sketch on the plane x = 20 mm: sketch x, y are model y, z. A line and a half circle over it.
+        Dim S As Sketch = Doc.SketchManager.ToggleSketch(False, New MathTransform(New Double() {0, 1, 0, 0, 0, 1, 1, 0, 0, 0.02, 0, 0, 1, 0, 0, 0}))
+        Doc.SketchManager.CreateLine(0, 0, 0, 0.1, 0, 0)
+        S.AddSegment(New SketchArc With {.CenterPoint = S.NewPoint(P(0.05, 0.05, 0)), .StartPoint = S.NewPoint(P(0.1, 0.05, 0)), .EndPoint = S.NewPoint(P(0, 0.05, 0)), .Radius = 0.05})
+        Doc.SketchManager.ToggleSketch(False, Nothing)
+
+        RunIsoPage(DataContainer._LangStr.MainMenu.IsoLinesName, S.Segments(0), S.Segments(1), 5)
+
+        ' Each iso line runs in that plane from the line to the half circle.
+        Dim Lines As List(Of SketchLine) = LastSketchLines(Doc)
+        Assert.Equal(5, Lines.Count)
+        For Each L As SketchLine In Lines
+            Dim Ends As Double()() = {L.StartPoint.ModelPoint, L.EndPoint.ModelPoint}.OrderBy(Function(e) e(2)).ToArray()
+            Assert.Equal(0.02, Ends(0)(0), Tol) : Assert.Equal(0, Ends(0)(2), Tol)
+            Assert.Equal(0.02, Ends(1)(0), Tol)
+            Assert.Equal(0.05, Vec3.Dist(Ends(1), P(0.02, 0.05, 0.05)), Tol)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub IsoLines_StartEachSectionAtTheEndNearerWhereItWasPicked()
+        Dim Doc As PartDoc = CType(App.OpenDocument(New PartDoc), PartDoc)
+        Dim S As Sketch = SketchOf(Doc, {P(0, 0, 0), P(0.1, 0, 0)}, {P(0, 0.05, 0), P(0.1, 0.05, 0)})
+
+        ' Both sections are clicked near their ends at x = 100 mm.
+        RunIsoPage(DataContainer._LangStr.MainMenu.IsoLinesName, S.Segments(0), S.Segments(1), 3, FirstAt:=P(0.09, 0.001, 0), SecondAt:=P(0.08, 0.049, 0))
+
+        Dim Lines As List(Of SketchLine) = LastSketchLines(Doc)
+        For k As Integer = 0 To 2
+            AssertPoint(P(0.1 - 0.05 * k, 0, 0), LineEnds(Lines(k))(0))
+            AssertPoint(P(0.1 - 0.05 * k, 0.05, 0), LineEnds(Lines(k))(1))
         Next
     End Sub
 
@@ -263,7 +300,7 @@ Public Class CurvesTests
         Dim Doc As PartDoc = CType(App.OpenDocument(New PartDoc), PartDoc)
         Dim S As Sketch = SketchOf(Doc, {P(0, 0, 0), P(0.1, 0, 0)}, {P(0.05, 0.05, 0), P(0.1, 0.05, 0), P(0, 0.05, 0)})
 
-        RunIsoPage(DataContainer._LangStr.MainMenu.MidSplineName, S.Segments(0), S.Segments(1), 5)
+        RunIsoPage(DataContainer._LangStr.MainMenu.MidSplineName, S.Segments(0), S.Segments(1), 5, SecondAt:=P(0.005, 0.06, 0))
 
         Dim Spline As SketchSpline = CType(Sketches(Doc).Last().Segments.Single(), SketchSpline)
         Dim Points As Object() = CType(Spline.GetPoints2(), Object())
@@ -345,9 +382,10 @@ Public Class CurvesTests
     End Sub
 
     <Theory>
-    <InlineData(16, 14, 0.1)>
-    <InlineData(17, 15, 3)>
-    Public Sub GenerateSections_FromStartToEnd_IncludeBothEnds(ModeOption As Integer, ValueBox As Integer, Value As Double)
+    <InlineData(16, 14, 0.1, 4)>
+    <InlineData(17, 15, 3, 4)>
+    <InlineData(17, 15, 0, 1)>
+    Public Sub GenerateSections_FromStartToEnd_IncludeBothEnds(ModeOption As Integer, ValueBox As Integer, Value As Double, Planes As Integer)
         Dim Base As RefPlane = Nothing
         Dim Doc As PartDoc = BoxPart(Base)
 
@@ -361,7 +399,8 @@ Public Class CurvesTests
         Page.SetNumber(ValueBox, Value)
         Page.PressOk()
 
-        AssertSections(Doc, 0, 0.1, 0.2, 0.3)
+        ' 0 levels give the start plane alone.
+        AssertSections(Doc, New Double() {0, 0.1, 0.2, 0.3}.Take(Planes).ToArray())
     End Sub
 
     <Fact>

@@ -300,6 +300,28 @@ Public Class HolesTests
     End Sub
 
     <Fact>
+    Public Sub HolesAlongVectorSkipACircleAmongTheLines()
+        For Each Command As String In {"Simple Holes along vector", "Advanced Holes along vector"}
+            Dim Part As PartDoc = Plate()
+            Dim S As Sketch = Part.SketchManager.ToggleSketch(True, Nothing)
+            Part.SketchManager.CreateLine(0.02, 0.02, 0.03, 0.02, 0.02, 0.005)
+            Part.SketchManager.CreateCircleByRadius(0.05, 0.05, 0.02, 0.01)
+            Part.SketchManager.CreateLine(0.07, 0.06, 0.03, 0.07, 0.06, 0.005)
+            Part.SketchManager.ToggleSketch(True, Nothing)
+
+            App.ClickCommand(Command)
+            Assert.True(App.ActivePage.Pick(SimpleSegments, S)) ' the segments box has the same ID on both pages
+            If Command.StartsWith("Advanced") Then App.ActivePage.Pick(AdvFace, Face(Part, {0, 0, 1}))
+            App.ActivePage.SetNumber(SimpleDiameter, 0.004)
+            App.ActivePage.PressOk()
+
+            ' One cut per line, from its start; the circle makes none.
+            Assert.Equal({0.02, 0.07}, Cuts(Part).Select(Function(c) Math.Round(c.Centers().Single()(0), 9)))
+            Assert.False(Part.SketchManager.AddToDB)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub AdvancedHolesStartOffsetExtendsTheHoleBeyondTheFarEnd()
         Dim Part As PartDoc = Plate()
         Dim A As Double() = {0.04, 0.03, 0.03}, B As Double() = {0.04, 0.03, 0.002}
@@ -318,6 +340,28 @@ Public Class HolesTests
         Dim Made As CutFeature = Cuts(Part).Single()
         CheckCut(Made, A, 0.005, {0, 0, -1}, 0.002, 0.02 + 0.003)
         Near(0.002, Made.StartOffset)
+    End Sub
+
+    <Fact>
+    Public Sub AdvancedHolesMeasureTheDepthFromACylinderFace()
+        Dim Part As New PartDoc
+        App.OpenDocument(Part)
+        Dim Side As Face2 = Part.AddBody(Body2.MakeCylinder({0, 0, 0}, {0, 0, 1}, 0.025, 0.03)).Faces.Single(Function(f) f.Surface.IsCylinderSurface)
+        Dim A As Double() = {0.05, 0, 0.01}, B As Double() = {0.01, 0, 0.01}
+        Dim S As Sketch = LineSketch(Part, New Double() {A(0), A(1), A(2), B(0), B(1), B(2)})
+
+        App.ClickCommand("Advanced Holes along vector")
+        Dim Page = App.ActivePage
+        Assert.True(Page.Pick(AdvSegments, S.Segments(0)))
+        Assert.True(Page.Pick(AdvFace, Side))
+        Page.SetNumber(AdvDiameter, 0.003)
+        Page.SetNumber(AdvDepth, 0.004)
+        Page.PressOk()
+
+        ' The radial line meets the face at (25, 0, 10) mm; the cut ends 4 mm past it.
+        Dim Made As CutFeature = Cuts(Part).Single()
+        Near(New Double() {0.025, 0, 0.01}, CType(Made.EndSurface, RefPlane).Origin)
+        CheckCut(Made, A, 0.003, {-1, 0, 0}, 0, 0.025 + 0.004)
     End Sub
 
     <Fact>

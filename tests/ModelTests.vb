@@ -307,8 +307,9 @@ Public Class ModelTests
     End Sub
 
     <Fact>
-    Public Sub SaveToAiOnASavedPartAsksOnlyForTheAiFile()
-        Dim Folder As String = DataContainer._TempFolderPath
+    Public Sub SaveToAiOnASavedPartAsksOnlyForTheAiFileNamedByThePart()
+        ' A dot in a folder name is not the part's extension.
+        Dim Folder As String = Directory.CreateDirectory(Path.Combine(DataContainer._TempFolderPath, "rev.2")).FullName
         Dim P As PartDoc = OpenPart(Box())
         P.PathName = Path.Combine(Folder, "plate.sldprt")
         P.Title = "plate.sldprt"
@@ -318,7 +319,7 @@ Public Class ModelTests
                              Fill(f, "File name:", Path.Combine(Folder, "plate.ai")) : Press(f, "Save")
                          End Sub)
         App.ClickCommand(Menu.SaveToAiName.ts())
-        Assert.EndsWith("plate.ai", Proposed)
+        Assert.Equal("plate.ai", Proposed)
         Assert.True(File.Exists(P.GetPathName()))
         Assert.Contains("of " & P.GetPathName(), File.ReadAllText(Path.Combine(Folder, "plate.ai")))
     End Sub

@@ -224,7 +224,7 @@ Public Class SelectionTests
         Circles(S)(2).Select2(False, 0)
         App.ClickCommand(Menu.SelectEqualCirclesName.ts())
         ' Not the radius 4 circle, the open arc of radius 3, nor the circle of the other sketch.
-        SameItems({Circles(S)(0), Circles(S)(2), Circles(S)(3)}, Selected(Part).Distinct())
+        SameItems({Circles(S)(0), Circles(S)(2), Circles(S)(3)}, Selected(Part))
     End Sub
 
     <Fact>
@@ -234,7 +234,7 @@ Public Class SelectionTests
         Hole(Top(B), 0.003).Select2(False, 0)
         App.ClickCommand(Menu.SelectEqualCircularEdgesName.ts())
         ' Not the radius 4 edge, and not the bottom edges reached through the hole's cylinder.
-        SameItems({Hole(Top(B), 0.003, 0), Hole(Top(B), 0.003, 1)}, Selected(Part).Distinct())
+        SameItems({Hole(Top(B), 0.003, 0), Hole(Top(B), 0.003, 1)}, Selected(Part))
     End Sub
 
     <Fact>
@@ -298,5 +298,14 @@ Public Class SelectionTests
         Dim Comp As Component2 = Assembly.AddComponent(Part, Placement(0, 0, 45, 100, 0, 0))
         Dim C As Double = Math.Cos(Math.PI / 4), S As Double = Math.Sin(Math.PI / 4)
         ShowsShiftAndAngles(MatrixOf(Master, Comp.FeatureByName("Slave"), False), {40 * C + 5 * S + 100 - 10, 40 * S - 5 * C - 20, 12.5 - 30}, {0, 0, 75})
+    End Sub
+
+    <Fact>
+    Public Sub CoordSysMatrixKeepsATiltBelowTheMatrixRounding()
+        Dim Part As PartDoc = App.OpenDocument(New PartDoc)
+        Dim Master As Feature = Part.AddCoordinateSystem("Master", Placement(0, 0, 90, 10, 20, 30))
+        ' Placed relative to the master: its z axis leans 0.4 degrees, under the 4 decimals kept.
+        Dim Slave As Feature = Part.AddCoordinateSystem("Slave", Placement(0.4, 0, 25, -8, 15, 2.5).Multiply(Placement(0, 0, 90, 10, 20, 30)))
+        ShowsShiftAndAngles(MatrixOf(Master, Slave, False), {-8, 15, 2.5}, {0.4, 0, 25})
     End Sub
 End Class
