@@ -174,7 +174,7 @@ Namespace SolidWorks.Interop.sldworks
         ''' <summary>Model axis about which the arc runs counter-clockwise from start to end; Nothing: the sketch's Z.</summary>
         Public Axis As Double()
 
-        Private ReadOnly Property ModelAxis As Double()
+        Friend ReadOnly Property ModelAxis As Double()
             Get
                 Return Unit(If(Axis, Sketch.Transform.Apply(New Double() {0, 0, 1}, False)))
             End Get
@@ -267,8 +267,7 @@ Namespace SolidWorks.Interop.sldworks
                     S.AddSegment(New SketchLine With {.StartPoint = Local(L.StartPoint.ModelPoint), .EndPoint = Local(L.EndPoint.ModelPoint)})
                 ElseIf TypeOf Item.Obj Is SketchArc Then
                     Dim A As SketchArc = CType(Item.Obj, SketchArc)
-                    Dim Axis As Double() = If(A.Axis, A.Sketch.Transform.Apply(New Double() {0, 0, 1}, False))
-                    S.AddSegment(New SketchArc With {.CenterPoint = Local(A.CenterPoint.ModelPoint), .StartPoint = Local(A.StartPoint.ModelPoint), .EndPoint = Local(A.EndPoint.ModelPoint), .Radius = A.Radius, .FullCircle = A.FullCircle, .Axis = Axis})
+                    S.AddSegment(New SketchArc With {.CenterPoint = Local(A.CenterPoint.ModelPoint), .StartPoint = Local(A.StartPoint.ModelPoint), .EndPoint = Local(A.EndPoint.ModelPoint), .Radius = A.Radius, .FullCircle = A.FullCircle, .Axis = A.ModelAxis})
                 ElseIf TypeOf Item.Obj Is Edge Then
                     Dim E As Edge = CType(Item.Obj, Edge)
                     If E.Curve.IsCircleCurve Then
