@@ -509,7 +509,7 @@ Public Class BoundingDialogBox
         End If
 
         'ROUND DIMENSION UP
-        controlType = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox Or swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded)
+        controlType = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox Or swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
         m_Group_RoundDimensionsUp = private_PMPage.AddGroupBox(m_IDGroup_RoundDimensionsUp, sStr.RoundDimensionsUp_GroupName.ts(), controlType)
         m_Group_RoundDimensionsUp.Checked = DlgSettingsIn.RoundDimensionsUp
         m_Group_RoundDimensionsUp.Expanded = True
@@ -534,7 +534,7 @@ Public Class BoundingDialogBox
         End If
 
         'EXTENSIONS
-        controlType = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox Or swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded)
+        controlType = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox Or swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
         m_Group_Extensions = private_PMPage.AddGroupBox(m_IDGroup_Extensions, sStr.Extensions_GroupName.ts(), controlType)
         m_Group_Extensions.Checked = DlgSettingsIn.UseExtensions
         m_Group_Extensions.Expanded = True

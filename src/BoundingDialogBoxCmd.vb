@@ -572,22 +572,25 @@ Public Class BoundingDialogBoxCmd
 
 
             m_feature.ExcludeFromCutList = True
-            ' GetBodies2 is not a ModelDoc2 member, so the call is late-bound through CObj.
-            swBodyEnum = CObj(m_Part).GetBodies2(swBodyType_e.swAllBodies, False)
-            For Each swBody In swBodyEnum
-                If Not swBody Is Nothing Then
-                    ' A body belongs to this feature when its first face's feature has the same
-                    ' name. Only the first match is changed, because of Exit For.
-                    currFeature = CType(swBody.GetFirstFace, Face2).GetFeature
-                    If Not currFeature Is Nothing Then
-                        If currFeature.Name = m_feature.Name Then
-                            SetBodyTransparent(m_Part, swBody)
-                            swBody.HideBody(_DlgSettigs.HideGeometry)
-                            Exit For
+            ' GetBodies2 is a part member, not a ModelDoc2 one, so the call is late-bound through
+            ' CObj and made in a part only. A part without bodies returns Nothing.
+            If m_Part.GetType = swDocumentTypes_e.swDocPART Then swBodyEnum = CObj(m_Part).GetBodies2(swBodyType_e.swAllBodies, False)
+            If Not swBodyEnum Is Nothing Then
+                For Each swBody In swBodyEnum
+                    If Not swBody Is Nothing Then
+                        ' A body belongs to this feature when its first face's feature has the same
+                        ' name. Only the first match is changed, because of Exit For.
+                        currFeature = CType(swBody.GetFirstFace, Face2).GetFeature
+                        If Not currFeature Is Nothing Then
+                            If currFeature.Name = m_feature.Name Then
+                                SetBodyTransparent(m_Part, swBody)
+                                swBody.HideBody(_DlgSettigs.HideGeometry)
+                                Exit For
+                            End If
                         End If
                     End If
-                End If
-            Next
+                Next
+            End If
         End If
         m_Part.GraphicsRedraw2()
 

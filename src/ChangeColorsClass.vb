@@ -166,8 +166,10 @@ Public Class ChangeColorsClass
             GColor = ac.Color.G
             BColor = ac.Color.B
 
+            ac.Dispose()
             Return True
         Else
+            ac.Dispose()
             Return False
         End If
 

@@ -108,13 +108,13 @@ Public Class NormalHolesDialogBox
         'groupTree
         DiameterGroup = ppage.AddGroupBox(ParametersGroupID, sStr.DiameterGroupName.ts, iInt)
         'GroupFour
-        iInt = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded)
+        iInt = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
         ' Depth and Start Offset are checkbox groups. Their checked state is read at close: an
         ' unchecked Depth means a through hole, and an unchecked Start Offset means an offset of
         ' 0.
         DepthGroup = ppage.AddGroupBox(DepthGroupID, sStr.DepthGroupName.ts, iInt)
 
-        iInt = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded)
+        iInt = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
         StartOffsetGroup = ppage.AddGroupBox(StartOffsetGroupID, sStr.StartOffsetGroupName.ts, iInt)
 
         'Add Controls
@@ -336,7 +336,7 @@ Public Class NormalHolesDialogBoxHandler
     Dim NormalHoles As NormalHolesClass
     Dim ParentDlg As NormalHolesDialogBox
     ''' <summary>
-    ''' Set only when OnClose reports OK; AfterClose reads it.
+    ''' Set by OnClose to whether the page closed with OK; AfterClose reads it.
     ''' </summary>
     Dim ConfirmStatus As Boolean = False
     Dim DiameterValue As Double
@@ -407,6 +407,10 @@ Public Class NormalHolesDialogBoxHandler
         If reason = swPropertyManagerPageCloseReasons_e.swPropertyManagerPageClose_Okay Then
 
             ConfirmStatus = True
+
+        Else
+
+            ConfirmStatus = False
 
         End If
         Part = iSwApp.ActiveDoc

@@ -37,7 +37,10 @@ Public Class ConvertSolidToSurfacesClass ' Add member function only - manual mer
     ' selected and foldered at the end.
     BodyFeat = Part.FeatureByPositionReverse(0)
 
-    For Each swBody In Part.GetBodies2(swBodyType_e.swSolidBody, True)
+    Dim SolidBodies As Object = Part.GetBodies2(swBodyType_e.swSolidBody, True)
+    ' A part without solid bodies, such as one already converted, has nothing to convert.
+    If SolidBodies Is Nothing Then Exit Sub
+    For Each swBody In SolidBodies
       For Each Face In swBody.GetFaces
         ' Each face is copied as a zero-distance offset surface, then selected again and deleted
         ' from its solid.

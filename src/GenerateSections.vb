@@ -610,10 +610,11 @@ Public Class GenerateSectionsDilaogBoxHandler
 
         'Case of 1 planar face selected
         If selMgr.GetSelectedObjectCount2(Mark) = 1 Then
-            ' A sketch plane selection is accepted here as a face and then still has to pass the
-            ' planar test below.
+            ' A sketch plane selection is accepted here only when it is a face, and then still has
+            ' to pass the planar test below; any other object gives Nothing.
             If selMgr.GetSelectedObjectType3(1, Mark) = swSelectType_e.swSelFACES Or selMgr.GetSelectedObjectType3(1, Mark) = swSelectType_e.swSketchPlane Then
-                Dim Face As IFace2 = selMgr.GetSelectedObject6(1, Mark)
+                Dim Face As IFace2 = TryCast(selMgr.GetSelectedObject6(1, Mark), IFace2)
+                If Face Is Nothing Then Return Nothing
                 Dim surface As Surface
                 surface = DirectCast(Face.GetSurface(), Surface)
                 ' Only planar surfaces qualify as a base. A curved face returns Nothing even

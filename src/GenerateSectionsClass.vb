@@ -137,7 +137,8 @@ Public Class GenerateSectionsClass
         Dim upperLimit As Double = EndOffsetValue
         Dim stepValue As Double = dblStepValue
 
-        For i As Integer = 0 To CInt(Math.Floor((upperLimit - lowerLimit) / stepValue + 0.000000001))
+        ' A step of 0 (a step-down value of 0, or levels over a zero range) gives the start plane alone.
+        For i As Integer = 0 To If(stepValue = 0, 0, CInt(Math.Floor((upperLimit - lowerLimit) / stepValue + 0.000000001)))
             ' The first level is the start offset itself, also for 0 levels, whose step is infinite.
             Dim dist As Double = If(i = 0, lowerLimit, lowerLimit + i * stepValue)
             ' Negative distances are handled by the flip flag inside CreatePlaneAtOffset.

@@ -199,6 +199,10 @@ Public Class GeometryToolkit
 			Else
 				IsPointBelongsToLine = False
 			End If
+		ElseIf (Double.IsNaN(mValue) And Double.IsNaN(qValue)) Or (Double.IsNaN(nValue) And Double.IsNaN(qValue)) Or (Double.IsNaN(nValue) And Double.IsNaN(mValue)) Then
+			' A line parallel to an axis: 0 / 0 gives NaN on the two coordinates that the line and
+			' the point share, and the point lies on the line.
+			IsPointBelongsToLine = True
 		Else
 			IsPointBelongsToLine = False
 		End If
@@ -246,6 +250,16 @@ Public Class GeometryToolkit
 			IsBetweenPoints = False
 		End If
 
+	End Function
+
+	'Description:  This Function gets the point where an edge's curve starts. A closed edge, such
+	'              as a full circle, has no vertices, and this point stands for both of its ends.
+	'Parameters:   SwEdge - The edge
+	Function EdgeCurveStartPoint(ByRef SwEdge As IEdge) As Object
+		Dim EdgeCurve As ICurve = SwEdge.GetCurve()
+		Dim StartParam, EndParam As Double
+		EdgeCurve.GetEndParams(StartParam, EndParam, Nothing, Nothing)
+		Return EdgeCurve.Evaluate(StartParam)
 	End Function
     '-------------------------------------------------------------------------------
     'Description:

@@ -76,9 +76,9 @@ Public Class HolesAlongVectorsDialogBox
     ParametersGroup = ppage.AddGroupBox(ParametersGroupID, sStr.ParametersGroupName.ts(), options) 'SW2016 Parameters
     options = swAddGroupBoxOptions_e.swGroupBoxOptions_Visible Or swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded
     SelectionGroup = ppage.AddGroupBox(SelectionGroupID, sStr.SelectionGroupName.ts(), options) 'SW2016 Selection
-    ' This group has a checkbox and no Visible flag. SetExtensionGroupStatus keeps its check and
-    ' the two boxes' enabled state in step.
-    options = swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox Or swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded
+    ' This group has a checkbox. SetExtensionGroupStatus keeps its check and the two boxes'
+    ' enabled state in step.
+    options = swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox Or swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible
     ExtensionGroup = ppage.AddGroupBox(ExtensionGroupID, sStr.ExtensionGroupName.ts(), options) 'SW2016 Extension
 
     'Diameter box

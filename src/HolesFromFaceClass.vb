@@ -135,6 +135,8 @@ Public Class HolesFromFaceClass
                     Part.SketchAddConstraints("sgCOINCIDENT")
                     Part.ClearSelection2(True)
 
+                    ' Resolved again, as for a line, because the face pointer changes in an assembly.
+                    SelectedFace = Part.Extension.GetObjectByPersistReference3(vFace2, fError)
                     SelectedFace.Select4(True, SelectData)
                     NewPoint.Select4(True, SelectData)
                     Part.SketchAddConstraints("sgCOINCIDENT")

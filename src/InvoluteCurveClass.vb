@@ -25,23 +25,23 @@ Public Class InvoluteCurveClass
       Part = iSwApp.ActiveDoc
       Part = iSwApp.ActiveDoc
       swSketchManager = Part.SketchManager
-      ' The coefficient is the radius times 1000. For example, Diameter 0.01 gives
-      ' "5*(cos(t)+t*sin(t))".
-      sParameterX = (1000 * Diameter / 2) & "*(cos(t)+t*sin(t))"
-      sParameterY = (1000 * Diameter / 2) & "*(sin(t)-t*cos(t))"
+      ' The coefficient is the radius times 1000, written with a decimal point whatever the
+      ' culture. For example, Diameter 0.01 gives "5*(cos(t)+t*sin(t))".
+      sParameterX = (1000 * Diameter / 2).ToString(Globalization.CultureInfo.InvariantCulture) & "*(cos(t)+t*sin(t))"
+      sParameterY = (1000 * Diameter / 2).ToString(Globalization.CultureInfo.InvariantCulture) & "*(sin(t)-t*cos(t))"
       If CWStatus = False Then
-         sParameterY = (1000 * Diameter / 2) & "*(sin(t)-t*cos(t))"
+         sParameterY = (1000 * Diameter / 2).ToString(Globalization.CultureInfo.InvariantCulture) & "*(sin(t)-t*cos(t))"
       Else
          ' Negating the Y coefficient mirrors the curve about the X axis, which reverses its
          ' winding.
-         sParameterY = (-1000 * Diameter / 2) & "*(sin(t)-t*cos(t))"
+         sParameterY = (-1000 * Diameter / 2).ToString(Globalization.CultureInfo.InvariantCulture) & "*(sin(t)-t*cos(t))"
       End If
 
       ' Radians become a multiple of pi rounded to three places. For example, Math.PI/2 gives
       ' "0.5*pi".
-      sStartAngleString = (Math.Round(StartAngle / (Math.PI), 3)) & "*pi"
+      sStartAngleString = (Math.Round(StartAngle / (Math.PI), 3)).ToString(Globalization.CultureInfo.InvariantCulture) & "*pi"
       ' Each turn adds 2*pi, so 1.5 turns appends "+3*pi".
-      sEndAngleString = sStartAngleString & "+" & RevolutionsNumber * 2 & "*pi"
+      sEndAngleString = sStartAngleString & "+" & (RevolutionsNumber * 2).ToString(Globalization.CultureInfo.InvariantCulture) & "*pi"
 
       swSketchManager.CreateEquationSpline2(sParameterX, sParameterY, "", sStartAngleString, sEndAngleString, False, 0, 0, 0, True, True)
 

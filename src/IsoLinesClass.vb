@@ -579,6 +579,8 @@ Public Class IsoLinesClass
         SketchMgr = Part.SketchManager
 
         CurrentSketch = CurrentSketchFeature.GetSpecificFeature2
+        ' Midpoints of an earlier face or run are dropped, so the spline holds this sketch's only.
+        MidPoints = Nothing
 
         If Not CurrentSketch Is Nothing Then
 

@@ -450,8 +450,15 @@ SelectionEND:
             SwEdge = StartElementEnt
             FirstEdgeVertex = SwEdge.GetStartVertex()
             SecondEdgeVertex = SwEdge.GetEndVertex()
-            FirstPoint = FirstEdgeVertex.GetPoint()
-            SecondPoint = SecondEdgeVertex.GetPoint()
+            If FirstEdgeVertex Is Nothing Then
+                ' A closed edge, such as a full circle, has no vertices: both ends are the start
+                ' of its curve.
+                FirstPoint = GeomToolKit.EdgeCurveStartPoint(SwEdge)
+                SecondPoint = FirstPoint
+            Else
+                FirstPoint = FirstEdgeVertex.GetPoint()
+                SecondPoint = SecondEdgeVertex.GetPoint()
+            End If
 
         End If
 

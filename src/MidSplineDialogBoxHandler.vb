@@ -338,8 +338,15 @@ Public Class MidSplineDialogBoxHandler
             Dim Edge As IEdge = StartElementEnt
             StartVertex = Edge.GetStartVertex()
             EndVertex = Edge.GetEndVertex()
-            StartVertexPos = StartVertex.GetPoint()
-            EndVertexPos = EndVertex.GetPoint()
+            If StartVertex Is Nothing Then
+                ' A closed edge, such as a full circle, has no vertices: both ends are the start
+                ' of its curve.
+                StartVertexPos = GeomToolKit.EdgeCurveStartPoint(Edge)
+                EndVertexPos = StartVertexPos
+            Else
+                StartVertexPos = StartVertex.GetPoint()
+                EndVertexPos = EndVertex.GetPoint()
+            End If
 
 
         End If

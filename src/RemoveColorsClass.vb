@@ -91,7 +91,7 @@ Public Class RemoveColorsClass
                                 ComponentsCounter += 1
                         End Select
                     Next
-                    For positionCounter = 0 To UBound(vTargetComponents)
+                    For positionCounter = 0 To ComponentsCounter - 1
                         ActiveDocument = vTargetComponents(positionCounter).GetModelDoc2
                         ' Components with no loaded model give Nothing here, and subassemblies
                         ' fail the part check, so only loaded parts are cleaned.
@@ -120,7 +120,7 @@ Public Class RemoveColorsClass
                     ' reached as well.
                     vAllComponents = CurrentAssy.GetComponents(False)
 
-                    vAllComponents_counter = UBound(vAllComponents)
+                    vAllComponents_counter = If(vAllComponents Is Nothing, -1, UBound(vAllComponents))
 
                     For positionCounter = 0 To vAllComponents_counter
 

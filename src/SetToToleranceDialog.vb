@@ -40,8 +40,10 @@ Public Class SetToToleranceDialogHandler
 
         Debug.Indent()
         ' Rebuilds the part so that the changed dimension values are applied to the model. After
-        ' Cancel no part was passed, so there is nothing to rebuild.
+        ' Cancel no part was passed, so there is nothing to rebuild; the part is let go once
+        ' rebuilt, so a later Cancel on this page does not rebuild it again.
         If Not Part Is Nothing Then Part.EditRebuild3()
+        Part = Nothing
 
     End Sub
 

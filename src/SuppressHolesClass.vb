@@ -83,7 +83,7 @@ Public Class SuppressHolesClass
 
                     Next
 
-                    For i = 0 To UBound(vTargetComponents)
+                    For i = 0 To ComponentsCounter - 1
                         ActiveDocument = vTargetComponents(i).GetModelDoc2
                         If Not ActiveDocument Is Nothing Then
                             If ActiveDocument.GetType = SolidWorks.Interop.swconst.swDocumentTypes_e.swDocPART Then
@@ -112,7 +112,7 @@ Public Class SuppressHolesClass
                     ' all levels, not only top-level ones.
                     vAllComponents = CurrentAssy.GetComponents(False)
 
-                    For i = 0 To UBound(vAllComponents)
+                    For i = 0 To If(vAllComponents Is Nothing, -1, UBound(vAllComponents))
 
                         ' Components that return no model, and sub-assemblies, are skipped by the
                         ' checks below.

@@ -217,6 +217,7 @@ Public Class UC_AppSettings3
             ' On cancel, go back to the last committed axis.
             ComboBox_CylinderAxis.SelectedIndex = SelectedIndex
         End If
+        frm.Dispose()
     End Sub
 #End Region
 

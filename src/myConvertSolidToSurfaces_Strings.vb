@@ -4,7 +4,7 @@ Public Class myConvertSolidToSurfaces_Strings
 
     Public Sub IntegrityCheck()
         ' The argument is the default text this folder name is registered under.
-        FolderName.IntegrityCheck("Surface to Solid")
+        FolderName.IntegrityCheck("Solid to Surfaces")
     End Sub
 
 End Class

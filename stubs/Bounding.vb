@@ -26,10 +26,10 @@ Namespace SolidWorks.Interop.sldworks
             Return Value
         End Function
 
-        ''' <summary>A part's bodies (PartDoc.GetBodies2); an assembly holds no bodies of its own.</summary>
+        ''' <summary>A part's bodies (PartDoc.GetBodies2); other documents have no such member, as a late-bound call finds.</summary>
         Public Function GetBodies2(BodyType As Integer, VisibleOnly As Boolean) As Object
             If TypeOf Me Is IPartDoc Then Return CType(Me, IPartDoc).GetBodies2(BodyType, VisibleOnly)
-            Return New Object() {}
+            Throw New MissingMemberException(TypeName(Me), "GetBodies2")
         End Function
 
         ''' <summary>The selected sketches.</summary>

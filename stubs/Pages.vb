@@ -83,8 +83,11 @@ Namespace SolidWorks.Interop.sldworks
             Handler.OnOptionCheck(Id)
         End Sub
 
+        ''' <summary>The user ticks a group's check box; a group added without the Visible option is not shown.</summary>
         Public Sub SetGroupCheck(Id As Integer, Checked As Boolean)
-            Groups.Find(Function(g) g.Id = Id).Checked = Checked
+            Dim Group As PropertyManagerPageGroup = Groups.Find(Function(g) g.Id = Id)
+            If (Group.Options And swAddGroupBoxOptions_e.swGroupBoxOptions_Visible) = 0 Then Throw New InvalidOperationException("Group " & Group.Caption & " is not visible")
+            Group.Checked = Checked
             Handler.OnGroupCheck(Id, Checked)
         End Sub
 

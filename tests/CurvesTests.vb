@@ -175,6 +175,17 @@ Public Class CurvesTests
             Assert.Equal(10 * (Math.Cos(T) + T * Math.Sin(T)), Expr.Eval(Spline.XExpression, T), Tol)
             Assert.Equal(10 * (Math.Sin(T) - T * Math.Cos(T)), Expr.Eval(Spline.YExpression, T), Tol)
         Next
+
+        ' Under a culture with a decimal comma the equations still take points: radius 7.5 mm.
+        Dim Culture As CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo("de-DE")
+            Spline = DrawInvolute(0.015, Math.PI / 2, 1, False)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
+        Assert.Equal(Math.PI / 2, Expr.Eval(Spline.RangeStart, 0), Tol)
+        Assert.Equal(7.5 * (Math.Cos(2.0) + 2 * Math.Sin(2.0)), Expr.Eval(Spline.XExpression, 2.0), Tol)
     End Sub
 
     <Fact>
@@ -256,6 +267,30 @@ Public Class CurvesTests
             Assert.Equal(0.02, Ends(0)(0), Tol) : Assert.Equal(0, Ends(0)(2), Tol)
             Assert.Equal(0.02, Ends(1)(0), Tol)
             Assert.Equal(0.05, Vec3.Dist(Ends(1), P(0.02, 0.05, 0.05)), Tol)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub IsoLinesAndMidSpline_RunBetweenTwoClosedCircularEdges()
+        Dim Doc As PartDoc = CType(App.OpenDocument(New PartDoc), PartDoc)
+        ' The end edges of a cylinder of radius 20 mm and height 50 mm: full circles without vertices.
+        Dim Bottom As New Edge With {.Doc = Doc, .Curve = Curve.MakeCircle(P(0, 0, 0), P(0, 0, 1), 0.02)}
+        Dim Top As New Edge With {.Doc = Doc, .Curve = Curve.MakeCircle(P(0, 0, 0.05), P(0, 0, 1), 0.02)}
+
+        ' Each section starts where its curve starts; the lines run up the cylinder at equal steps.
+        RunIsoPage(DataContainer._LangStr.MainMenu.IsoLinesName, Bottom, Top, 4)
+        Dim Lines As List(Of SketchLine) = LastSketchLines(Doc)
+        Assert.Equal(4, Lines.Count)
+        For k As Integer = 0 To 3
+            Dim Ends As Double()() = {Lines(k).StartPoint.ModelPoint, Lines(k).EndPoint.ModelPoint}.OrderBy(Function(e) e(2)).ToArray()
+            AssertPoint(Bottom.Curve.PointAt(2 * Math.PI * k / 3), Ends(0))
+            AssertPoint(Top.Curve.PointAt(2 * Math.PI * k / 3), Ends(1))
+        Next
+
+        RunIsoPage(DataContainer._LangStr.MainMenu.MidSplineName, Bottom, Top, 4)
+        Dim Points As Object() = CType(CType(Sketches(Doc).Last().Segments.Single(), SketchSpline).GetPoints2(), Object())
+        For k As Integer = 0 To 3
+            AssertPoint(Curve.MakeCircle(P(0, 0, 0.025), P(0, 0, 1), 0.02).PointAt(2 * Math.PI * k / 3), CType(Points(k), SketchPoint).ModelPoint)
         Next
     End Sub
 
@@ -385,6 +420,7 @@ Public Class CurvesTests
     <InlineData(16, 14, 0.1, 4)>
     <InlineData(17, 15, 3, 4)>
     <InlineData(17, 15, 0, 1)>
+    <InlineData(16, 14, 0, 1)>
     Public Sub GenerateSections_FromStartToEnd_IncludeBothEnds(ModeOption As Integer, ValueBox As Integer, Value As Double, Planes As Integer)
         Dim Base As RefPlane = Nothing
         Dim Doc As PartDoc = BoxPart(Base)
@@ -399,7 +435,7 @@ Public Class CurvesTests
         Page.SetNumber(ValueBox, Value)
         Page.PressOk()
 
-        ' 0 levels give the start plane alone.
+        ' 0 levels, or a step of 0, give the start plane alone.
         AssertSections(Doc, New Double() {0, 0.1, 0.2, 0.3}.Take(Planes).ToArray())
     End Sub
 

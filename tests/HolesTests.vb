@@ -278,6 +278,17 @@ Public Class HolesTests
 
         Assert.Equal(Before, Part.Features.Count)
         Assert.Null(Part.SketchManager.ActiveSketch)
+
+        ' The same page closed with OK, then shown again, filled and cancelled, cuts only once.
+        App.ClickCommand("Holes normal to surface")
+        Dim Page = App.ActivePage
+        For Each Close As Action In {New Action(AddressOf Page.PressOk), New Action(AddressOf Page.PressCancel)}
+            Page.Show()
+            Page.Pick(NormalFace, Face(Part, {0, 0, 1}))
+            Page.Pick(NormalPoints, S.Points(0))
+            Close()
+        Next
+        Assert.Single(Cuts(Part))
     End Sub
 
     <Fact>
@@ -386,6 +397,12 @@ Public Class HolesTests
         App.OpenDocument(Assembly)
         Dim C1 As Component2 = Assembly.AddComponent(Part1, New MathTransform)
         Dim C2 As Component2 = Assembly.AddComponent(Part2, New MathTransform)
+        ' A selection that holds no component, edge, face or vertex (a plane) changes nothing.
+        Assembly.AddFeature(New RefPlane With {.Name = "Front Plane", .TypeName = "RefPlane"}).Select2(False, 0)
+        AnswerNextDialog(Sub(f) Press(f, "Yes"))
+        App.ClickCommand("Suppress Holes")
+        Assert.Equal("Default", C1.ReferencedConfiguration)
+
         C1.Select4(False, Nothing, False)
         AnswerNextDialog(Sub(f) Press(f, "Yes"))
 

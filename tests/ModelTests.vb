@@ -146,6 +146,11 @@ Public Class ModelTests
         Assert.Equal(DataContainer._LangStr.ConvertSolidToSurfaces_utility.FolderName.ts(), Folder.Name)
         Assert.Equal(12 + 10 + 2, Folder.Contents.Count)
         Assert.Equal(New String() {"Imported1", Folder.Name}, P.Features.Take(2).Select(Function(f) f.Name).ToArray())
+
+        ' Run again on the part that now holds surfaces only: there is nothing to convert.
+        Dim Before As Integer = P.Features.Count
+        App.ClickCommand(Menu.ConvertSolidName.ts())
+        Assert.Equal(Before, P.Features.Count)
     End Sub
 
     <Fact>
@@ -256,6 +261,18 @@ Public Class ModelTests
         Assert.NotNull(Solid.Faces(0).MaterialPropertyValues)
     End Sub
 
+    <Fact>
+    Public Sub RemoveColorsInAnAssemblyWithOnlyAPlaneSelectedChangesNothing()
+        Dim Solid As Body2 = Box()
+        Dim Asm As New AssemblyDoc
+        Asm.AddComponent(OpenPart(Solid), New MathTransform)
+        App.OpenDocument(Asm)
+        Solid.Faces(0).MaterialPropertyValues = New Double() {1, 0, 0, 1, 1, 0.5, 0.3, 0, 0}
+        Asm.AddFeature(New RefPlane With {.Name = "Front Plane", .TypeName = "RefPlane"}).Select2(False, 0)
+        App.ClickCommand(Menu.RemoveColorsName.ts())
+        Assert.NotNull(Solid.Faces(0).MaterialPropertyValues)
+    End Sub
+
     <Theory>
     <InlineData(10, "Min_Tolerance", 0.0099, 0.0, 0.0003)>
     <InlineData(12, "Max_Tolerance", 0.0102, -0.0003, 0.0)>
@@ -322,6 +339,16 @@ Public Class ModelTests
         Assert.Equal("plate.ai", Proposed)
         Assert.True(File.Exists(P.GetPathName()))
         Assert.Contains("of " & P.GetPathName(), File.ReadAllText(Path.Combine(Folder, "plate.ai")))
+
+        ' Once the part can't be saved in place (its folder is gone), nothing is exported.
+        Directory.Delete(Folder, True)
+        Dim Stale As String = Path.Combine(DataContainer._TempFolderPath, "stale.ai")
+        AnswerNextDialog(Sub(f)
+                             Fill(f, "File name:", Stale) : Press(f, "Save")
+                         End Sub)
+        App.ClickCommand(Menu.SaveToAiName.ts())
+        Assert.False(File.Exists(Stale))
+        Assert.Equal(New ModelDoc2() {P}, App.Documents.ToArray())
     End Sub
 #End Region
 
