@@ -87,7 +87,7 @@ Public Class NormalHolesDialogBox
         Dim Errors As New Integer
 
         handler.Init(iSwApp, userAddin, Me)
-        Options = swPropertyManagerPageOptions_e.swPropertyManagerPageOptions_OkayButton Or swPropertyManagerPageOptions_e.swPropertyManagerPageOptions_CancelButton
+        Options = swPropertyManagerPageOptions_e.swPropertyManagerOptions_OkayButton Or swPropertyManagerPageOptions_e.swPropertyManagerOptions_CancelButton
         ppage = iSwApp.CreatePropertyManagerPage(sStr.DialogName.ts, Options, handler, Errors)
     End Sub
 
@@ -96,8 +96,8 @@ Public Class NormalHolesDialogBox
         Dim e As Integer
         Dim leftAlign As Integer
 
-        boolstatus = ppage.SetMessage3(sStr.MessageText.ts, CInt(swPropertyManagerPageMessageVisibility_e.swMessageBoxVisible), _
-                                                            CInt(swPropertyManagerPageMessageExpanded_e.swMessageBoxExpand), sStr.MessageName.ts)
+        boolstatus = ppage.SetMessage3(sStr.MessageText.ts, CInt(swPropertyManagerPageMessageVisibility.swMessageBoxVisible), _
+                                                            CInt(swPropertyManagerPageMessageExpanded.swMessageBoxExpand), sStr.MessageName.ts)
 
         'GroupOne
         iInt = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Visible) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded)
@@ -178,7 +178,7 @@ Public Class NormalHolesDialogBox
             ' Length-unit number boxes work in meters. The range is 0 to 100 inclusive, with steps
             ' of 0.001 (normal), 0.01 (fast) and 0.0001 (slow), and the default is 0.001, which is
             ' 1 mm. Because 0 is inside the inclusive range, a zero value can reach NormalHoles.
-            DiameterBox.SetRange2(CInt(swNumberboxUnitType_e.swNumberBox_LengthUnits), CDbl(0), CDbl(100), True, _
+            DiameterBox.SetRange2(CInt(swNumberboxUnitType_e.swNumberBox_Length), CDbl(0), CDbl(100), True, _
             0.001, 0.01, CDbl(0.0001))
             DiameterBox.Value = CDbl(0.001)
             DiameterBox.SetStandardPictureLabel(swControlBitmapLabelType_e.swBitmapLabel_Diameter)
@@ -193,7 +193,7 @@ Public Class NormalHolesDialogBox
         sStr.DepthBoxName.ts, CShort(leftAlign), iInt, _
         sStr.DepthBoxPrompt.ts)
         If Not DepthBox Is Nothing Then
-            DepthBox.SetRange2(CInt(swNumberboxUnitType_e.swNumberBox_LengthUnits), CDbl(0), CDbl(100), True, _
+            DepthBox.SetRange2(CInt(swNumberboxUnitType_e.swNumberBox_Length), CDbl(0), CDbl(100), True, _
             0.001, 0.01, CDbl(0.0001))
             DepthBox.Value = CDbl(0.001)
             DepthBox.SetStandardPictureLabel(swControlBitmapLabelType_e.swBitmapLabel_Depth)
@@ -208,7 +208,7 @@ Public Class NormalHolesDialogBox
         sStr.StartOffsetBoxName.ts, CShort(leftAlign), iInt, _
         sStr.StartOffsetBoxPrompt.ts)
         If Not StartOffsetBox Is Nothing Then
-            StartOffsetBox.SetRange2(CInt(swNumberboxUnitType_e.swNumberBox_LengthUnits), CDbl(0), CDbl(100), True, _
+            StartOffsetBox.SetRange2(CInt(swNumberboxUnitType_e.swNumberBox_Length), CDbl(0), CDbl(100), True, _
             0.001, 0.01, CDbl(0.0001))
             StartOffsetBox.Value = CDbl(0.001)
             StartOffsetBox.SetStandardPictureLabel(swControlBitmapLabelType_e.swBitmapLabel_Thickness1)

@@ -98,16 +98,16 @@ Public Class GenerateSectionsDialogBox
         boolstatus = ppage.SetMessage3(sStr.MessageText.ts(), 4, 1, sStr.MessageName.ts())
 
         'Groups:
-        tmp = CType(swPropertyManagerPageGroupOptions_e.swGroupBoxOptions_Visible + swPropertyManagerPageGroupOptions_e.swGroupBoxOptions_Expanded, Integer)
+        tmp = CType(swAddGroupBoxOptions_e.swGroupBoxOptions_Visible + swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded, Integer)
         BasePlaneGroup = ppage.AddGroupBox(BasePlaneGroupID, sStr.BasePlaneGroupName.ts(), tmp)
-        tmp = CType(swPropertyManagerPageGroupOptions_e.swGroupBoxOptions_Checkbox + swPropertyManagerPageGroupOptions_e.swGroupBoxOptions_Visible, Integer)
+        tmp = CType(swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox + swAddGroupBoxOptions_e.swGroupBoxOptions_Visible, Integer)
         PointsGroup = ppage.AddGroupBox(PointsGroupID, sStr.PointsGroupName.ts(), tmp)
         ' Points mode is the default. The step-down group is created unchecked.
         If Not PointsGroup Is Nothing Then
             PointsGroup.Checked = True
             PointsGroup.Expanded = True
         End If
-        tmp = CType(swPropertyManagerPageGroupOptions_e.swGroupBoxOptions_Checkbox + swPropertyManagerPageGroupOptions_e.swGroupBoxOptions_Visible, Integer)
+        tmp = CType(swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox + swAddGroupBoxOptions_e.swGroupBoxOptions_Visible, Integer)
         StepDownGroup = ppage.AddGroupBox(StepDownGroupID, sStr.StepDownGroupName.ts(), tmp)
 
         'Selection boxes:
@@ -115,7 +115,7 @@ Public Class GenerateSectionsDialogBox
         Dim SelectionBoxType As Integer = tmp
         tmp = CType(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge, Integer)
         Dim leftalign As Integer = tmp
-        tmp = CType(swPropertyManagerPageControlOptions_e.swControlOptions_Visible + swPropertyManagerPageControlOptions_e.swControlOptions_Enabled, Integer)
+        tmp = CType(swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled, Integer)
         Dim controloptions As Integer = tmp
         '
         PlaneSelectionBox = BasePlaneGroup.AddControl(PlaneSelectionBoxID, SelectionBoxType, sStr.PlaneSelectionBoxName.ts(), leftalign, controloptions, sStr.PlaneSelectionBoxPrompt.ts())
@@ -139,7 +139,7 @@ Public Class GenerateSectionsDialogBox
         '
         SelectionBoxType = swPropertyManagerPageControlType_e.swControlType_Selectionbox
         leftalign = swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge
-        controloptions = swPropertyManagerPageControlOptions_e.swControlOptions_Visible + swPropertyManagerPageControlOptions_e.swControlOptions_Enabled
+        controloptions = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
         '
         PointsSelectionBox = PointsGroup.AddControl(PointsSelectionBoxID, SelectionBoxType, sStr.PointsSelectionBoxName.ts(), leftalign, controloptions, sStr.PointsSelectionBoxPrompt.ts())
         If Not PointsSelectionBox Is Nothing Then
@@ -161,14 +161,14 @@ Public Class GenerateSectionsDialogBox
         Dim OptionType As Integer = tmp
         tmp = CType(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge, Integer)
         Dim Optionleftalign As Integer = tmp
-        tmp = CType(swPropertyManagerPageControlOptions_e.swControlOptions_Visible + swPropertyManagerPageControlOptions_e.swControlOptions_Enabled, Integer)
+        tmp = CType(swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled, Integer)
         Dim Optioncontroloptions As Integer = tmp
         '
         StepDownOption = StepDownGroup.AddControl(StepDownOptionID, OptionType, sStr.StepDownOptionName.ts(), Optionleftalign, Optioncontroloptions, sStr.StepDownOptionPrompt.ts())
         '
         OptionType = swPropertyManagerPageControlType_e.swControlType_Option
         Optionleftalign = swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge
-        Optioncontroloptions = swPropertyManagerPageControlOptions_e.swControlOptions_Visible + swPropertyManagerPageControlOptions_e.swControlOptions_Enabled
+        Optioncontroloptions = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
         '
         NumberLevelsOption = StepDownGroup.AddControl(NumberLevelsOptionID, OptionType, sStr.NumberLevelsOptionName.ts(), Optionleftalign, Optioncontroloptions, sStr.NumberLevelsOptionPrompt.ts())
         '
@@ -182,7 +182,7 @@ Public Class GenerateSectionsDialogBox
         Dim NumberBoxType As Integer = tmp
         tmp = CType(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge, Integer)
         Dim NumberBoxLeftalign As Integer = tmp
-        tmp = CType(swPropertyManagerPageControlOptions_e.swControlOptions_Visible + swPropertyManagerPageControlOptions_e.swControlOptions_Enabled, Integer)
+        tmp = CType(swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled, Integer)
         Dim NumberBoxControloptions As Integer = tmp
         '
         StartOffsetBox = StepDownGroup.AddControl(StartOffsetBoxID, NumberBoxType, sStr.StartOffsetBoxName.ts(), NumberBoxLeftalign, NumberBoxControloptions, sStr.StartOffsetBoxPrompt.ts())
@@ -197,7 +197,7 @@ Public Class GenerateSectionsDialogBox
 
         NumberBoxType = swPropertyManagerPageControlType_e.swControlType_Numberbox
         NumberBoxLeftalign = swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge
-        NumberBoxControloptions = swPropertyManagerPageControlOptions_e.swControlOptions_Visible + swPropertyManagerPageControlOptions_e.swControlOptions_Enabled
+        NumberBoxControloptions = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
         '
         EndOffsetBox = StepDownGroup.AddControl(EndOffsetBoxID, NumberBoxType, sStr.EndOffsetBoxName.ts(), NumberBoxLeftalign, NumberBoxControloptions, sStr.EndOffsetBoxPrompt.ts())
         If Not EndOffsetBox Is Nothing Then
@@ -209,7 +209,7 @@ Public Class GenerateSectionsDialogBox
 
         NumberBoxType = swPropertyManagerPageControlType_e.swControlType_Numberbox
         NumberBoxLeftalign = swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge
-        NumberBoxControloptions = swPropertyManagerPageControlOptions_e.swControlOptions_Visible + swPropertyManagerPageControlOptions_e.swControlOptions_Enabled
+        NumberBoxControloptions = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
         '
         StepDownNumberBox = StepDownGroup.AddControl(StepDownNumberBoxID, NumberBoxType, sStr.StepDownNumberBoxName.ts(), NumberBoxLeftalign, NumberBoxControloptions, sStr.StepDownNumberBoxPrompt.ts())
         If Not StepDownNumberBox Is Nothing Then
@@ -221,7 +221,7 @@ Public Class GenerateSectionsDialogBox
 
         NumberBoxType = swPropertyManagerPageControlType_e.swControlType_Numberbox
         NumberBoxLeftalign = swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge
-        NumberBoxControloptions = swPropertyManagerPageControlOptions_e.swControlOptions_Visible + swPropertyManagerPageControlOptions_e.swControlOptions_Enabled
+        NumberBoxControloptions = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
         '
         NumberLevelsNumberBox = StepDownGroup.AddControl(NumberLevelsNumberBoxID, NumberBoxType, sStr.NumberLevelsNumberBoxName.ts(), NumberBoxLeftalign, NumberBoxControloptions, sStr.NumberLevelsNumberBoxPrompt.ts())
         If Not NumberLevelsNumberBox Is Nothing Then

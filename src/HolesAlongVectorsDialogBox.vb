@@ -59,7 +59,7 @@ Public Class HolesAlongVectorsDialogBox
     ' handler.
     handler = New HolesAlongVectorsDialogBoxHandler
     handler.Init(iSwApp, userAddin, Me)
-    options = swPropertyManagerPageOptions_e.swPropertyManagerPageOptions_OkayButton Or swPropertyManagerPageOptions_e.swPropertyManagerPageOptions_CancelButton
+    options = swPropertyManagerPageOptions_e.swPropertyManagerOptions_OkayButton Or swPropertyManagerPageOptions_e.swPropertyManagerOptions_CancelButton
 
     ppage = iSwApp.CreatePropertyManagerPage(sStr.DialogName.ts(), _
                       options, handler, errors)
@@ -82,7 +82,7 @@ Public Class HolesAlongVectorsDialogBox
     ExtensionGroup = ppage.AddGroupBox(ExtensionGroupID, sStr.ExtensionGroupName.ts(), options) 'SW2016 Extension
 
     'Diameter box
-    Dim Diameterleft = CType(swControlType_e.swControlType_Numberbox, Integer)
+    Dim Diameterleft = CType(swPropertyManagerPageControlType_e.swControlType_Numberbox, Integer)
     Dim Diameterspacing = CType(1, Integer)
     Dim DiameteroptionsBox = swAddControlOptions_e.swControlOptions_Enabled Or swAddControlOptions_e.swControlOptions_Visible
     DiameterBox = ParametersGroup.AddControl(DiameterBoxID, Diameterleft, sStr.DiameterBoxName.ts(), Diameterspacing, DiameteroptionsBox, sStr.DiameterBoxPrompt.ts())  'SW2016
@@ -96,7 +96,7 @@ Public Class HolesAlongVectorsDialogBox
     End If
 
     'Sketch selection box 
-    Dim Selectionleft = CType(swControlType_e.swControlType_Selectionbox, Integer)
+    Dim Selectionleft = CType(swPropertyManagerPageControlType_e.swControlType_Selectionbox, Integer)
     Dim Selectionspacing = CType(1, Integer)
     Dim SelectionoptionsBox = swAddControlOptions_e.swControlOptions_Enabled Or swAddControlOptions_e.swControlOptions_Visible
     SelectionSketchesBox = SelectionGroup.AddControl(SelectionSketchesBoxID, Selectionleft, sStr.SelectionSketchesBoxName.ts(), Selectionspacing, SelectionoptionsBox, sStr.SelectionSketchesBoxPrompt.ts()) 'SW2016 Selection sketch      
@@ -116,7 +116,7 @@ Public Class HolesAlongVectorsDialogBox
     End If
 
     'Start extension
-    Dim StartExtensionleft = CType(swControlType_e.swControlType_Numberbox, Integer)
+    Dim StartExtensionleft = CType(swPropertyManagerPageControlType_e.swControlType_Numberbox, Integer)
     Dim StartExtensionspacing = CType(1, Integer)
     Dim StartExtensionoptionsBox = swAddControlOptions_e.swControlOptions_Enabled Or swAddControlOptions_e.swControlOptions_Visible
     StartExtensionBox = ExtensionGroup.AddControl(StartExtensionBoxID, StartExtensionleft, sStr.StartExtensionBoxName.ts(), StartExtensionspacing, StartExtensionoptionsBox, sStr.StartExtensionBoxPrompt.ts()) 'SW2016
@@ -128,7 +128,7 @@ Public Class HolesAlongVectorsDialogBox
     End If
 
     'End extension
-    Dim EndExtensionleft = CType(swControlType_e.swControlType_Numberbox, Integer)
+    Dim EndExtensionleft = CType(swPropertyManagerPageControlType_e.swControlType_Numberbox, Integer)
     Dim EndExtensionspacing = CType(1, Integer)
     Dim EndExtensionoptionsBox = swAddControlOptions_e.swControlOptions_Enabled Or swAddControlOptions_e.swControlOptions_Visible
     EndExtensionBox = ExtensionGroup.AddControl(EndExtensionBoxID, EndExtensionleft, sStr.EndExtensionBoxName.ts(), EndExtensionspacing, EndExtensionoptionsBox, sStr.EndExtensionBoxPrompt.ts()) 'SW2016

@@ -96,8 +96,8 @@ Public Class HolesFromFaceDialogBox
 
         Dim prpos As Integer
         ' The option values are separate flags, so adding them combines them.
-        prpos = swPropertyManagerOptions_e.swPropertyManagerOptions_OkayButton + _
-                                            swPropertyManagerOptions_e.swPropertyManagerOptions_CancelButton
+        prpos = swPropertyManagerPageOptions_e.swPropertyManagerOptions_OkayButton + _
+                                            swPropertyManagerPageOptions_e.swPropertyManagerOptions_CancelButton
 
 
         ppage = iSwApp.CreatePropertyManagerPage(sStr.DialogName.ts, _

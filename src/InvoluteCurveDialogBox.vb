@@ -58,7 +58,7 @@ Public Class InvoluteCurveDialogBox
       ' The handler gets Me before the page exists so that its OnClose can call the getters below.
       handler.Init(iSwApp, userAddin, Me)
       ' Sets the Options I want.
-      options = swPropertyManagerPageOptions_e.swPropertyManagerOptions_CancelButton Or swPropertyManagerPageOptions_e.swPropertyManagerOptions_OkButton
+      options = swPropertyManagerPageOptions_e.swPropertyManagerOptions_CancelButton Or swPropertyManagerPageOptions_e.swPropertyManagerOptions_OkayButton
       Dim errs As Integer
       ' Creates the PMP.
       ppage = iSwApp.CreatePropertyManagerPage(sStr.DialogName.ts(), options, handler, errs)
@@ -72,7 +72,7 @@ Public Class InvoluteCurveDialogBox
       '-------------------------------------------------------------------
       'Message Area
       '-------------------------------------------------------------------
-      boolstatus = ppage.SetMessage3(sStr.MessageText.ts(), CInt(swPropertyManagerPageMessageVisibility_e.swMessageBoxVisible), CInt(swPropertyManagerPageMessageExpanded_e.swMessageBoxExpand), sStr.MessageName.ts())
+      boolstatus = ppage.SetMessage3(sStr.MessageText.ts(), CInt(swPropertyManagerPageMessageVisibility.swMessageBoxVisible), CInt(swPropertyManagerPageMessageExpanded.swMessageBoxExpand), sStr.MessageName.ts())
 
       '-------------------------------------------------------------------
       'ParametersGroup Creation

@@ -158,7 +158,7 @@ Public Class SelectRangeCircularEdgesDialogBox
         If FromDiameterBox IsNot Nothing Then
             ' Length values are in meters: the range is 0 to 100 m, with steps of 1 mm, 10 mm fast
             ' and 0.1 mm fine.
-            FromDiameterBox.SetRange2(swNumberBoxUnitType_e.swNumberBox_LengthUnit, 0.0, 100.0, True, 0.001, 0.010, 0.0001)
+            FromDiameterBox.SetRange2(swNumberBoxUnitType_e.swNumberBox_Length, 0.0, 100.0, True, 0.001, 0.010, 0.0001)
             ' Both boxes start at 1 mm, so the initial range holds a single diameter.
             FromDiameterBox.Value = 0.001
             FromDiameterBox.SetStandardPictureLabel(swControlBitmapLabelType_e.swBitmapLabel_Diameter)
@@ -187,7 +187,7 @@ Public Class SelectRangeCircularEdgesDialogBox
         options = swAddControlOptions_e.swControlOptions_Visible Or swAddControlOptions_e.swControlOptions_Enabled
         ToDiameterBox = ToGroup.AddControl(ToDiameterBoxID, controlType, sStr.ToDiameterBoxName.ts(), leftAlign, options, sStr.ToDiameterBoxPrompt.ts())
         If ToDiameterBox IsNot Nothing Then
-            ToDiameterBox.SetRange2(swNumberBoxUnitType_e.swNumberBox_LengthUnit, 0.0, 100.0, True, 0.001, 0.010, 0.0001)
+            ToDiameterBox.SetRange2(swNumberBoxUnitType_e.swNumberBox_Length, 0.0, 100.0, True, 0.001, 0.010, 0.0001)
             ToDiameterBox.Value = 0.001
             ToDiameterBox.SetStandardPictureLabel(swControlBitmapLabelType_e.swBitmapLabel_Diameter)
             ToDiameterBox.Style = 32
@@ -298,9 +298,9 @@ Public Class SelectRangeCircularEdgesDialogBox
     ''' </summary>
     Public Sub UpdateOkButton()
         If Me.GetTargetFacesSelectionBoxObjCount() > 0 Then
-            ppage.EnableButton(swPropertyManagerPageButtons_e.swPropertyManagerPageButton_Okay, True)
+            ppage.EnableButton(swPropertyManagerPageButtons_e.swPropertyManagerPageButton_Ok, True)
         Else
-            ppage.EnableButton(swPropertyManagerPageButtons_e.swPropertyManagerPageButton_Okay, False)
+            ppage.EnableButton(swPropertyManagerPageButtons_e.swPropertyManagerPageButton_Ok, False)
         End If
     End Sub
 

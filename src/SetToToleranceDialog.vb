@@ -250,8 +250,8 @@ Public Class SetToToleranceDialog
     Sub AddControls()
 
         boolstatus = ppage.SetMessage3(sStr.MessageText.ts, _
-           swPropertyManagerPageMessageVisibility_e.swMessageBoxVisible, _
-           swPropertyManagerPageMessageExpanded_e.swMessageBoxExpand, _
+           swPropertyManagerPageMessageVisibility.swMessageBoxVisible, _
+           swPropertyManagerPageMessageExpanded.swMessageBoxExpand, _
            sStr.MessageName.ts)
 
         Dim GroupOptions As Integer

@@ -40,11 +40,6 @@ Namespace SolidWorks.Interop.swconst
         swBitmapLabel_SelectEdgeFaceVertex = 14
     End Enum
 
-    Public Enum swControlType_e
-        swControlType_Numberbox = swPropertyManagerPageControlType_e.swControlType_Numberbox
-        swControlType_Selectionbox = swPropertyManagerPageControlType_e.swControlType_Selectionbox
-    End Enum
-
     Public Enum swDimensionType_e
         swDiameter = 1
         swRadial = 2
@@ -90,8 +85,6 @@ Namespace SolidWorks.Interop.swconst
     Public Enum swNumberBoxUnitType_e
         swNumberBox_Angle = 1
         swNumberBox_Length = 2
-        swNumberBox_LengthUnit = 3
-        swNumberBox_LengthUnits = 4
         swNumberBox_UnitlessDouble = 5
         swNumberBox_UnitlessInteger = 6
     End Enum
@@ -118,14 +111,8 @@ Namespace SolidWorks.Interop.swconst
         swTextBoxStyle_ReadOnly = 2
     End Enum
 
-    Public Enum swPropertyManagerOptions_e
-        swPropertyManagerOptions_CancelButton = 1
-        swPropertyManagerOptions_OkayButton = 2
-    End Enum
-
     Public Enum swPropertyManagerPageButtons_e
         swPropertyManagerPageButton_Ok = 1
-        swPropertyManagerPageButton_Okay = 1
     End Enum
 
     Public Enum swPropertyManagerPageCloseReasons_e
@@ -135,11 +122,6 @@ Namespace SolidWorks.Interop.swconst
 
     Public Enum swPropertyManagerPageControlLeftAlign_e
         swControlAlign_LeftEdge = 1
-    End Enum
-
-    Public Enum swPropertyManagerPageControlOptions_e
-        swControlOptions_Enabled = 1
-        swControlOptions_Visible = 2
     End Enum
 
     Public Enum swPropertyManagerPageControlStyle_e
@@ -157,27 +139,10 @@ Namespace SolidWorks.Interop.swconst
         swControlType_Textbox = 5
     End Enum
 
-    Public Enum swPropertyManagerPageGroupOptions_e
-        swGroupBoxOptions_Checkbox = 1
-        swGroupBoxOptions_Expanded = 2
-        swGroupBoxOptions_Visible = 4
-    End Enum
-
-    Public Enum swPropertyManagerPageMessageExpanded_e
-        swMessageBoxExpand = 1
-    End Enum
-
-    Public Enum swPropertyManagerPageMessageVisibility_e
-        swMessageBoxVisible = 1
-    End Enum
-
     Public Enum swPropertyManagerPageOptions_e
         swPropertyManagerOptions_CancelButton = 1
         swPropertyManagerOptions_LockedPage = 2
-        swPropertyManagerOptions_OkButton = 4
         swPropertyManagerOptions_OkayButton = 8
-        swPropertyManagerPageOptions_CancelButton = 16
-        swPropertyManagerPageOptions_OkayButton = 32
     End Enum
 
     Public Enum swPropertyManagerPageTextBoxStyle_e
