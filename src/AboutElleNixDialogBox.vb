@@ -27,10 +27,10 @@ Public Class AboutElleNixDialogBox
         RichTextBox_AppName.SelectionAlignment = HorizontalAlignment.Center
 
         Dim sDV As String = ""
-        If DataContainer._DelelopmentVersionIndex > 0 Then
+        If DataContainer._DevelopmentVersionIndex > 0 Then
             ' Str puts a leading space before positive numbers, hence Trim; index 3 gives "_dev3".
             ' Zero or less adds no suffix.
-            sDV = "_dev" & Str(DataContainer._DelelopmentVersionIndex).Trim
+            sDV = "_dev" & Str(DataContainer._DevelopmentVersionIndex).Trim
         End If
         RichTextBox_AppName.SelectedText = String.Format("{0} v{1}.{2}.{3}{4}", My.Application.Info.ProductName, My.Application.Info.Version.Major.ToString,
                                                          My.Application.Info.Version.Minor.ToString, My.Application.Info.Version.Revision.ToString, sDV)

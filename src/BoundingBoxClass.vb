@@ -114,11 +114,11 @@ Public Class BoundingBoxClass
     End Sub
 
     ''' <summary>
-    ''' A CoordSysTransform of Nothing means world axes. A ComponentTransfrom of Nothing means the
+    ''' A CoordSysTransform of Nothing means world axes. A ComponentTransform of Nothing means the
     ''' body points are already in document space. If AllBodies is Nothing nothing is drawn;
     ''' otherwise each body gets its own sketch.
     ''' </summary>
-    Public Sub CreateBoxForBodies(iswApp As SldWorks, ByRef AllBodies As Object, ByRef CoordSysTransform As MathTransform, ByRef ComponentTransfrom As MathTransform)
+    Public Sub CreateBoxForBodies(iswApp As SldWorks, ByRef AllBodies As Object, ByRef CoordSysTransform As MathTransform, ByRef ComponentTransform As MathTransform)
 
         Dim singleBody As IBody2
         Dim XVector(2) As Double
@@ -185,8 +185,8 @@ Public Class BoundingBoxClass
                 End If
 
                 ' The body answers in its component's space, so each direction is turned into it.
-                If Not ComponentTransfrom Is Nothing Then
-                    Dim ToComponent As MathTransform = ComponentTransfrom.Inverse
+                If Not ComponentTransform Is Nothing Then
+                    Dim ToComponent As MathTransform = ComponentTransform.Inverse
                     XVector = iswApp.GetMathUtility.CreateVector(XVector).MultiplyTransform(ToComponent).ArrayData
                     YVector = iswApp.GetMathUtility.CreateVector(YVector).MultiplyTransform(ToComponent).ArrayData
                     ZVector = iswApp.GetMathUtility.CreateVector(ZVector).MultiplyTransform(ToComponent).ArrayData
@@ -199,12 +199,12 @@ Public Class BoundingBoxClass
                 boolstatus = singleBody.GetExtremePoint(-XVector(0), -XVector(1), -XVector(2), MinXPoint(0), MinXPoint(1), MinXPoint(2))
 
                 'Convert from Part or assy coord to the global coord system
-                If Not ComponentTransfrom Is Nothing Then
+                If Not ComponentTransform Is Nothing Then
                     ' The order matters: component space goes to assembly space first, and only
                     ' then into the coordinate system. Reversing it would apply the coordinate
                     ' system to component-local points.
-                    MaxXPoint = GeomToolKit.ConvertToAssyCoordinates(iswApp, MaxXPoint, ComponentTransfrom)
-                    MinXPoint = GeomToolKit.ConvertToAssyCoordinates(iswApp, MinXPoint, ComponentTransfrom)
+                    MaxXPoint = GeomToolKit.ConvertToAssyCoordinates(iswApp, MaxXPoint, ComponentTransform)
+                    MinXPoint = GeomToolKit.ConvertToAssyCoordinates(iswApp, MinXPoint, ComponentTransform)
 
                 End If
 
@@ -224,9 +224,9 @@ Public Class BoundingBoxClass
                 boolstatus = singleBody.GetExtremePoint(-YVector(0), -YVector(1), -YVector(2), MinYPoint(0), MinYPoint(1), MinYPoint(2))
 
                 ' Convert to Global coordinates from specific component's coordinates
-                If Not ComponentTransfrom Is Nothing Then
-                    MaxYPoint = GeomToolKit.ConvertToAssyCoordinates(iswApp, MaxYPoint, ComponentTransfrom)
-                    MinYPoint = GeomToolKit.ConvertToAssyCoordinates(iswApp, MinYPoint, ComponentTransfrom)
+                If Not ComponentTransform Is Nothing Then
+                    MaxYPoint = GeomToolKit.ConvertToAssyCoordinates(iswApp, MaxYPoint, ComponentTransform)
+                    MinYPoint = GeomToolKit.ConvertToAssyCoordinates(iswApp, MinYPoint, ComponentTransform)
 
                 End If
                 'Convert into Small Coord Sys
@@ -243,9 +243,9 @@ Public Class BoundingBoxClass
                 boolstatus = singleBody.GetExtremePoint(-ZVector(0), -ZVector(1), -ZVector(2), MinZPoint(0), MinZPoint(1), MinZPoint(2))
 
                 'From Loc component sys into Global
-                If Not ComponentTransfrom Is Nothing Then
-                    MaxZPoint = GeomToolKit.ConvertToAssyCoordinates(iswApp, MaxZPoint, ComponentTransfrom)
-                    MinZPoint = GeomToolKit.ConvertToAssyCoordinates(iswApp, MinZPoint, ComponentTransfrom)
+                If Not ComponentTransform Is Nothing Then
+                    MaxZPoint = GeomToolKit.ConvertToAssyCoordinates(iswApp, MaxZPoint, ComponentTransform)
+                    MinZPoint = GeomToolKit.ConvertToAssyCoordinates(iswApp, MinZPoint, ComponentTransform)
 
                 End If
                 'then from Global to Coord - Sys

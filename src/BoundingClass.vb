@@ -61,7 +61,7 @@ Public Class BoundingClass
     ''' </summary>
     Public Function Update3Dsketch(ByVal swApp As SldWorks, ByVal Part As ModelDoc2,
                                    ByVal BoxSketchFeatIn As Feature, ByVal PointsSketchFeatIn As Feature, ByVal CylSketchFeatIn As Feature,
-                                   ByVal DlgSettingsIn As MyBoundingDlgSettigs,
+                                   ByVal DlgSettingsIn As MyBoundingDlgSettings,
                                    Optional ByVal MacroFeatureIn As Feature = Nothing) As Boolean
 
         Dim CoordSysFeat As IFeature = Nothing
@@ -269,7 +269,7 @@ Public Class BoundingClass
     ''' their type, so the order GetSelections returns its arrays in does not matter. Without a
     ''' macro feature the document's selections carrying the page's marks are read instead.
     ''' </summary>
-    Private Sub ReadSelections(ByVal DlgSettingsIn As MyBoundingDlgSettigs, ByRef CoordSysFeat As IFeature, ByRef PickedComponents As List(Of Component2))
+    Private Sub ReadSelections(ByVal DlgSettingsIn As MyBoundingDlgSettings, ByRef CoordSysFeat As IFeature, ByRef PickedComponents As List(Of Component2))
         If Not private_MacroFeature Is Nothing Then
             Dim vObjects As Object = Nothing
             Dim vObjectTypes As Object = Nothing
@@ -324,7 +324,7 @@ Public Class BoundingClass
     ''' axes. The assembly system, the part system with no component picked and a reference system
     ''' that was not picked give the document's own axes.
     ''' </summary>
-    Private Function GetFrame(ByVal DlgSettingsIn As MyBoundingDlgSettigs, ByVal CoordSysFeat As IFeature, ByVal PickedComponents As List(Of Component2)) As Double()
+    Private Function GetFrame(ByVal DlgSettingsIn As MyBoundingDlgSettings, ByVal CoordSysFeat As IFeature, ByVal PickedComponents As List(Of Component2)) As Double()
         Dim Frame As Double() = IdentityArray()
 
         Select Case DlgSettingsIn.BoundingOrientation
@@ -385,7 +385,7 @@ Public Class BoundingClass
     ''' level, or of the picked components and everything below them, each with the component's
     ''' placement. The macro feature's own body is left out.
     ''' </summary>
-    Private Sub CollectBodies(ByVal DlgSettingsIn As MyBoundingDlgSettigs, ByVal PickedComponents As List(Of Component2))
+    Private Sub CollectBodies(ByVal DlgSettingsIn As MyBoundingDlgSettings, ByVal PickedComponents As List(Of Component2))
         private_Bodies.Clear()
         private_BodiesXform.Clear()
 
@@ -517,7 +517,7 @@ Public Class BoundingClass
     ''' Box limits along the frame's axes: the extreme points in the six axis directions, then the
     ''' extensions (+X moves Xmax out, -X moves Xmin out, and so on), then the round-up.
     ''' </summary>
-    Private Function ComputeBox(ByVal DlgSettingsIn As MyBoundingDlgSettigs, ByRef LoOut As Double(), ByRef HiOut As Double()) As Boolean
+    Private Function ComputeBox(ByVal DlgSettingsIn As MyBoundingDlgSettings, ByRef LoOut As Double(), ByRef HiOut As Double()) As Boolean
         Dim Lo(2) As Double
         Dim Hi(2) As Double
         Dim Extreme As Double() = Nothing
@@ -559,7 +559,7 @@ Public Class BoundingClass
     ''' gives the axis position and the radius. Then the extensions (Radius, +Z at the top end, -Z at
     ''' the base end) and the round-up. Base centre and axis are returned in document space.
     ''' </summary>
-    Private Function ComputeCylinder(ByVal DlgSettingsIn As MyBoundingDlgSettigs, ByRef BaseOut As Double(), ByRef AxisOut As Double(),
+    Private Function ComputeCylinder(ByVal DlgSettingsIn As MyBoundingDlgSettings, ByRef BaseOut As Double(), ByRef AxisOut As Double(),
                                      ByRef HeightOut As Double, ByRef RadiusOut As Double) As Boolean
         Dim Axis(2) As Double
         Axis(0) = DataContainer._AppSettings.Bounding.CylinderAxis_Vx

@@ -156,9 +156,9 @@ Public Class BoundingDialogBox
         ' The page must exist before controls are added. AddControls returns without doing
         ' anything if page creation returned Nothing.
         CreatePage(cmdStateIn)
-        ' The settings object passed here is the command's own _DlgSettigs. Tables filled in
+        ' The settings object passed here is the command's own _DlgSettings. Tables filled in
         ' AddControls and the later property accessors therefore all work on the same instance.
-        AddControls(m_swPageCmd._DlgSettigs, cmdStateIn)
+        AddControls(m_swPageCmd._DlgSettings, cmdStateIn)
         private_InDesignTime = False
     End Sub
 
@@ -204,7 +204,7 @@ Public Class BoundingDialogBox
     ''' those tables to map a combobox index back to a value. The caption order in each aItems array
     ''' must match the order of its table.
     ''' </summary>
-    Private Sub AddControls(ByRef DlgSettingsIn As MyBoundingDlgSettigs, ByVal cmdStateIn As MyConst.swMyPageCmdState)
+    Private Sub AddControls(ByRef DlgSettingsIn As MyBoundingDlgSettings, ByVal cmdStateIn As MyConst.swMyPageCmdState)
         If (private_PMPage Is Nothing) Then
             Exit Sub
         End If
@@ -768,7 +768,7 @@ Public Class BoundingDialogBox
     Property Enabled_ExtensionValues() As Boolean
         Get
             Dim mEnabled As Boolean
-            If m_swPageCmd._DlgSettigs.BoundingShape = MyConst.myBoundaryShapeType.Box Then
+            If m_swPageCmd._DlgSettings.BoundingShape = MyConst.myBoundaryShapeType.Box Then
                 m_Numberbox_Xplus.Visible = True
                 m_Numberbox_Xminus.Visible = True
                 m_Numberbox_Yplus.Visible = True
@@ -807,7 +807,7 @@ Public Class BoundingDialogBox
             Return mEnabled
         End Get
         Set(ByVal myValue As Boolean)
-            If m_swPageCmd._DlgSettigs.BoundingShape = MyConst.myBoundaryShapeType.Box Then
+            If m_swPageCmd._DlgSettings.BoundingShape = MyConst.myBoundaryShapeType.Box Then
                 m_Numberbox_Xplus.Visible = True
                 m_Numberbox_Xminus.Visible = True
                 m_Numberbox_Yplus.Visible = True
@@ -895,10 +895,10 @@ Public Class BoundingDialogBox
     Sub Combobox_WhereToCreateFeature_ItemChanged(ByVal itemIn As Short)
         ' WhereToCreateFeature must be stored before the orientation list is rebuilt on the next
         ' lines, because GetListBoundingOrientation reads the settings.
-        m_swPageCmd._DlgSettigs.WhereToCreateFeature = m_swPageCmd._DlgSettigs._WhereToCreateFeatureItems(itemIn)
+        m_swPageCmd._DlgSettings.WhereToCreateFeature = m_swPageCmd._DlgSettings._WhereToCreateFeatureItems(itemIn)
         ' The rebuilt list is produced by GetListBoundingOrientation from the current settings.
         Dim aItems(2) As String
-        m_swPageCmd._DlgSettigs.GetListBoundingOrientation(aItems)
+        m_swPageCmd._DlgSettings.GetListBoundingOrientation(aItems)
         ' The old position is reapplied rather than the old orientation value. If the rebuilt list
         ' differs, the same index can name a different orientation. The ItemChanged call then
         ' stores whatever that index now maps to and resets the dependent controls to match.
@@ -915,7 +915,7 @@ Public Class BoundingDialogBox
     ''' only for Matrix.
     ''' </summary>
     Sub Combobox_BoundingOrientation_ItemChanged(ByVal itemIn As Short)
-        Select Case m_swPageCmd._DlgSettigs._BoundingOrientationItems(itemIn)
+        Select Case m_swPageCmd._DlgSettings._BoundingOrientationItems(itemIn)
             Case MyConst.myBoundingOrientation.SldRefCoordSys
                 m_Button_CaptureMatrix.Visible = False
                 m_Textbox_Matrix.Visible = False
@@ -934,26 +934,26 @@ Public Class BoundingDialogBox
         End Select
         ' The stored orientation is updated after the controls are switched. UpdateOkButton reads
         ' this value to decide whether a coordinate system selection is required.
-        m_swPageCmd._DlgSettigs.BoundingOrientation = m_swPageCmd._DlgSettigs._BoundingOrientationItems(itemIn)
+        m_swPageCmd._DlgSettings.BoundingOrientation = m_swPageCmd._DlgSettings._BoundingOrientationItems(itemIn)
     End Sub
 
     Sub Combobox_InputGeometry_ItemChanged(ByVal itemIn As Short)
-        m_swPageCmd._DlgSettigs.InputGeometry = m_swPageCmd._DlgSettigs._InputGeometryItems(itemIn)
+        m_swPageCmd._DlgSettings.InputGeometry = m_swPageCmd._DlgSettings._InputGeometryItems(itemIn)
     End Sub
 
     Sub Combobox_GeneratedGeometry_ItemChanged(ByVal itemIn As Short)
         ' The checkbox is updated before the new type is stored, using the table entry for itemIn
         ' directly.
-        If m_swPageCmd._DlgSettigs._GeneratedGeometryItems(itemIn) = MyConst.myGeneratedGeometry.None Then
+        If m_swPageCmd._DlgSettings._GeneratedGeometryItems(itemIn) = MyConst.myGeneratedGeometry.None Then
             m_Checkbox_HideGeometry.Checked = False
             m_Checkbox_HideGeometry.Enabled = False
         Else
             ' When leaving None, the checkbox gets back the value kept in the settings rather than
             ' the value it showed before being cleared.
-            m_Checkbox_HideGeometry.Checked = m_swPageCmd._DlgSettigs.HideGeometry
+            m_Checkbox_HideGeometry.Checked = m_swPageCmd._DlgSettings.HideGeometry
             m_Checkbox_HideGeometry.Enabled = True
         End If
-        m_swPageCmd._DlgSettigs.GeneratedGeometry = m_swPageCmd._DlgSettigs._GeneratedGeometryItems(itemIn)
+        m_swPageCmd._DlgSettings.GeneratedGeometry = m_swPageCmd._DlgSettings._GeneratedGeometryItems(itemIn)
     End Sub
 
     Public ReadOnly Property InDesignTime() As Boolean
@@ -969,12 +969,12 @@ Public Class BoundingDialogBox
     ''' </summary>
     Public Sub UpdateOkButton()
         Dim isOk As Boolean = True
-        If m_swPageCmd._DlgSettigs.BoundingOrientation = MyConst.myBoundingOrientation.SldRefCoordSys Then
+        If m_swPageCmd._DlgSettings.BoundingOrientation = MyConst.myBoundingOrientation.SldRefCoordSys Then
             If m_Selectionbox_CoordinateSystem.ItemCount = 0 Then isOk = False
         End If
         ' The ItemCount check is nested inside the AssemblyCase test, so m_Selectionbox_Parts,
         ' which is Nothing for part documents, is never touched outside assemblies.
-        If m_swPageCmd._DlgSettigs.AssemblyCase And Not m_swPageCmd._DlgSettigs.AllParts Then
+        If m_swPageCmd._DlgSettings.AssemblyCase And Not m_swPageCmd._DlgSettings.AllParts Then
             If m_Selectionbox_Parts.ItemCount = 0 Then isOk = False
         End If
         If isOk Then

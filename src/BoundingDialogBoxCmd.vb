@@ -10,7 +10,7 @@ Imports SolidWorks.Interop.swconst
 Public Class BoundingDialogBoxCmd
 
     ''' --------------  Dialog Box Data Members -------------
-    Public _DlgSettigs As MyBoundingDlgSettigs
+    Public _DlgSettings As MyBoundingDlgSettings
     ''' ---------- Selections -------------
     Private m_swApp As SldWorks
     Private m_Part As ModelDoc2
@@ -41,11 +41,11 @@ Public Class BoundingDialogBoxCmd
 
     ''' ---------- Initialization -------------
     Sub Init(ByVal swApp As SldWorks, ByVal part As ModelDoc2)
-        ' Call Init first, because _DlgSettigs only exists after this runs and every other member
+        ' Call Init first, because _DlgSettings only exists after this runs and every other member
         ' uses it.
         m_swApp = swApp
         m_Part = part
-        _DlgSettigs = New MyBoundingDlgSettigs()
+        _DlgSettings = New MyBoundingDlgSettings()
     End Sub
     Sub LoadDefaultDlgSettings(ByVal DocTypeIn As swDocumentTypes_e)
         ' The create state makes OnOk insert a new feature, and makes OnCancel skip releasing
@@ -53,7 +53,7 @@ Public Class BoundingDialogBoxCmd
         m_cmdState = MyConst.swMyPageCmdState.swCmdCreate
 
         ' ---- Update to default for all other --------------
-        _DlgSettigs.Init(DocTypeIn)
+        _DlgSettings.Init(DocTypeIn)
 
     End Sub
     ''' <summary>
@@ -65,7 +65,7 @@ Public Class BoundingDialogBoxCmd
         Dim units As String
         Dim i As Integer
 
-        _DlgSettigs.Init(DocTypeIn)
+        _DlgSettings.Init(DocTypeIn)
 
         ''' --------------- Get Feature Data ----------------------------- 
         m_feature = feature
@@ -93,27 +93,27 @@ Public Class BoundingDialogBoxCmd
                     Dim [type] As Object = selectionMarks(i)
                     ' The mark decides the slot. An entry whose mark matches none of the known
                     ' marks is skipped.
-                    If [type] = _DlgSettigs._SelectionMark_CoordSys Then
+                    If [type] = _DlgSettings._SelectionMark_CoordSys Then
                         ''' ----- Coordinate System ------
                         m_coordsysSel = Selections(i)
                         m_coordsysSelMark = selectionMarks(i)
                         ' Append is True, so each re-selection adds to the earlier ones. Keeping
                         ' the stored mark lets the select handlers find the object by mark again.
                         m_coordsysSel.Select2(True, selectionMarks(i))
-                    ElseIf [type] = _DlgSettigs._SelectionMark_Components Then
+                    ElseIf [type] = _DlgSettings._SelectionMark_Components Then
                         ''' ----- Components ------
                         m_componentSel.Add(Selections(i))
                         m_componentSelMarks.Add(selectionMarks(i))
                         m_componentSel.Last.Select2(True, selectionMarks(i))
-                    ElseIf [type] = _DlgSettigs._SelectionMark_3DsketchBox Then
+                    ElseIf [type] = _DlgSettings._SelectionMark_3DsketchBox Then
                         m_3dSketchBoxSel = Selections(i)
                         m_3dSketchBoxSelMark = selectionMarks(i)
                         m_3dSketchBoxSel.Select2(True, selectionMarks(i))
-                    ElseIf [type] = _DlgSettigs._SelectionMark_3DsketchCyl Then
+                    ElseIf [type] = _DlgSettings._SelectionMark_3DsketchCyl Then
                         m_3dSketchCylSel = Selections(i)
                         m_3dSketchCylSelMark = selectionMarks(i)
                         m_3dSketchCylSel.Select2(True, selectionMarks(i))
-                    ElseIf [type] = _DlgSettigs._SelectionMark_3DsketchPoints Then
+                    ElseIf [type] = _DlgSettings._SelectionMark_3DsketchPoints Then
                         m_3dSketchPointsSel = Selections(i)
                         m_3dSketchPointsSelMark = selectionMarks(i)
                         m_3dSketchPointsSel.Select2(True, selectionMarks(i))
@@ -123,42 +123,42 @@ Public Class BoundingDialogBoxCmd
         End If
 
         ''' ----- Read all other data -----------
-        m_featData.GetIntegerByName("BoundingShape", _DlgSettigs.BoundingShape)
+        m_featData.GetIntegerByName("BoundingShape", _DlgSettings.BoundingShape)
         ' Booleans are stored as "1"/"0" on create and as -1 on edit (SetIntegerByName of a Boolean);
         ' any non-zero value reads back as True.
-        m_featData.GetIntegerByName("AllParts", _DlgSettigs.AllParts)
-        m_featData.GetIntegerByName("InputGeometry", _DlgSettigs.InputGeometry)
-        m_featData.GetIntegerByName("WhereToCreateFeature", _DlgSettigs.WhereToCreateFeature)
-        m_featData.GetIntegerByName("BoundingOrientation", _DlgSettigs.BoundingOrientation)
+        m_featData.GetIntegerByName("AllParts", _DlgSettings.AllParts)
+        m_featData.GetIntegerByName("InputGeometry", _DlgSettings.InputGeometry)
+        m_featData.GetIntegerByName("WhereToCreateFeature", _DlgSettings.WhereToCreateFeature)
+        m_featData.GetIntegerByName("BoundingOrientation", _DlgSettings.BoundingOrientation)
         m_featData.GetStringByName("ViewMatrix", mergedAxisInfo)
-        _DlgSettigs.ViewMatrix.SetString = mergedAxisInfo
-        m_featData.GetIntegerByName("GeneratedGeometry", _DlgSettigs.GeneratedGeometry)
-        m_featData.GetIntegerByName("HideGeometry", _DlgSettigs.HideGeometry)
-        m_featData.GetIntegerByName("UseExtensions", _DlgSettigs.UseExtensions)
+        _DlgSettings.ViewMatrix.SetString = mergedAxisInfo
+        m_featData.GetIntegerByName("GeneratedGeometry", _DlgSettings.GeneratedGeometry)
+        m_featData.GetIntegerByName("HideGeometry", _DlgSettings.HideGeometry)
+        m_featData.GetIntegerByName("UseExtensions", _DlgSettings.UseExtensions)
 
         ' The numbers are stored as strings written with the current culture. Val only accepts "."
         ' as the decimal separator: "12,5" becomes "12.5" and reads as 12.5, while Val("12,5")
         ' alone would give 12.
         m_featData.GetStringByName("Xplus", units)
-        _DlgSettigs.Xplus = Val(Replace(units, ",", "."))
+        _DlgSettings.Xplus = Val(Replace(units, ",", "."))
         m_featData.GetStringByName("Xminus", units)
-        _DlgSettigs.Xminus = Val(Replace(units, ",", "."))
+        _DlgSettings.Xminus = Val(Replace(units, ",", "."))
         m_featData.GetStringByName("Yplus", units)
-        _DlgSettigs.Yplus = Val(Replace(units, ",", "."))
+        _DlgSettings.Yplus = Val(Replace(units, ",", "."))
         m_featData.GetStringByName("Yminus", units)
-        _DlgSettigs.Yminus = Val(Replace(units, ",", "."))
+        _DlgSettings.Yminus = Val(Replace(units, ",", "."))
         m_featData.GetStringByName("Zplus", units)
-        _DlgSettigs.Zplus = Val(Replace(units, ",", "."))
+        _DlgSettings.Zplus = Val(Replace(units, ",", "."))
         m_featData.GetStringByName("Zminus", units)
-        _DlgSettigs.Zminus = Val(Replace(units, ",", "."))
+        _DlgSettings.Zminus = Val(Replace(units, ",", "."))
         m_featData.GetStringByName("Radius", units)
-        _DlgSettigs.Radius = Val(Replace(units, ",", "."))
+        _DlgSettings.Radius = Val(Replace(units, ",", "."))
 
-        m_featData.GetIntegerByName("RoundDimensionsUp", _DlgSettigs.RoundDimensionsUp)
+        m_featData.GetIntegerByName("RoundDimensionsUp", _DlgSettings.RoundDimensionsUp)
         m_featData.GetStringByName("RoundStepValue", units)
-        _DlgSettigs.RoundStepValue = Val(Replace(units, ",", "."))
+        _DlgSettings.RoundStepValue = Val(Replace(units, ",", "."))
         ' '' ----- Bounding data settings ------
-        m_featData.GetIntegerByName("AlwaysAtEnd", _DlgSettigs.AlwaysAtEnd)
+        m_featData.GetIntegerByName("AlwaysAtEnd", _DlgSettings.AlwaysAtEnd)
 
     End Sub
     Sub SetBodyTransparent(ByVal swModelDocIn As SolidWorks.Interop.sldworks.ModelDoc2, ByRef swBodyIn As SolidWorks.Interop.sldworks.Body2)
@@ -235,30 +235,30 @@ Public Class BoundingDialogBoxCmd
             End If
 
             ''' ------------ Set all other data --------------------
-            m_featData.SetIntegerByName("BoundingShape", _DlgSettigs.BoundingShape)
-            m_featData.SetIntegerByName("AllParts", _DlgSettigs.AllParts)
-            m_featData.SetIntegerByName("InputGeometry", _DlgSettigs.InputGeometry)
-            m_featData.SetIntegerByName("WhereToCreateFeature", _DlgSettigs.WhereToCreateFeature)
-            m_featData.SetIntegerByName("BoundingOrientation", _DlgSettigs.BoundingOrientation)
-            m_featData.SetStringByName("ViewMatrix", _DlgSettigs.ViewMatrix.GetString)
-            m_featData.SetIntegerByName("GeneratedGeometry", _DlgSettigs.GeneratedGeometry)
-            m_featData.SetIntegerByName("HideGeometry", _DlgSettigs.HideGeometry)
-            m_featData.SetIntegerByName("UseExtensions", _DlgSettigs.UseExtensions)
+            m_featData.SetIntegerByName("BoundingShape", _DlgSettings.BoundingShape)
+            m_featData.SetIntegerByName("AllParts", _DlgSettings.AllParts)
+            m_featData.SetIntegerByName("InputGeometry", _DlgSettings.InputGeometry)
+            m_featData.SetIntegerByName("WhereToCreateFeature", _DlgSettings.WhereToCreateFeature)
+            m_featData.SetIntegerByName("BoundingOrientation", _DlgSettings.BoundingOrientation)
+            m_featData.SetStringByName("ViewMatrix", _DlgSettings.ViewMatrix.GetString)
+            m_featData.SetIntegerByName("GeneratedGeometry", _DlgSettings.GeneratedGeometry)
+            m_featData.SetIntegerByName("HideGeometry", _DlgSettings.HideGeometry)
+            m_featData.SetIntegerByName("UseExtensions", _DlgSettings.UseExtensions)
 
             ' Written with the current culture's ToString. ReadFeatureDlgSettings swaps "," for
             ' "." so the value survives a comma locale.
-            m_featData.SetStringByName("Xplus", _DlgSettigs.Xplus.ToString)
-            m_featData.SetStringByName("Xminus", _DlgSettigs.Xminus.ToString)
-            m_featData.SetStringByName("Yplus", _DlgSettigs.Yplus.ToString)
-            m_featData.SetStringByName("Yminus", _DlgSettigs.Yminus.ToString)
-            m_featData.SetStringByName("Zplus", _DlgSettigs.Zplus.ToString)
-            m_featData.SetStringByName("Zminus", _DlgSettigs.Zminus.ToString)
-            m_featData.SetStringByName("Radius", _DlgSettigs.Radius.ToString)
+            m_featData.SetStringByName("Xplus", _DlgSettings.Xplus.ToString)
+            m_featData.SetStringByName("Xminus", _DlgSettings.Xminus.ToString)
+            m_featData.SetStringByName("Yplus", _DlgSettings.Yplus.ToString)
+            m_featData.SetStringByName("Yminus", _DlgSettings.Yminus.ToString)
+            m_featData.SetStringByName("Zplus", _DlgSettings.Zplus.ToString)
+            m_featData.SetStringByName("Zminus", _DlgSettings.Zminus.ToString)
+            m_featData.SetStringByName("Radius", _DlgSettings.Radius.ToString)
 
-            m_featData.SetIntegerByName("RoundDimensionsUp", _DlgSettigs.RoundDimensionsUp)
-            m_featData.SetStringByName("RoundStepValue", _DlgSettigs.RoundStepValue.ToString)
+            m_featData.SetIntegerByName("RoundDimensionsUp", _DlgSettings.RoundDimensionsUp)
+            m_featData.SetStringByName("RoundStepValue", _DlgSettings.RoundStepValue.ToString)
             ' '----- Bounding data settings ------
-            m_featData.SetIntegerByName("AlwaysAtEnd", _DlgSettigs.AlwaysAtEnd)
+            m_featData.SetIntegerByName("AlwaysAtEnd", _DlgSettings.AlwaysAtEnd)
 
             ' Finally, execute the feature definition modification.
             ' ---------------- Release Access ---------------
@@ -285,7 +285,7 @@ Public Class BoundingDialogBoxCmd
             Dim OutPoints As SolidWorks.Interop.sldworks.Sketch
             ' Three 3D sketches are created in order: box, points, then cylinder. The cylinder
             ' call takes OutPoints, so the points sketch must exist first.
-            If _DlgSettigs.GeneratedGeometry = MyConst.myGeneratedGeometry.Sketch Then
+            If _DlgSettings.GeneratedGeometry = MyConst.myGeneratedGeometry.Sketch Then
 
                 ' -------------- Not Focus to the sketch  ------------- 
                 m_Part.ClearSelection2(True)
@@ -299,7 +299,7 @@ Public Class BoundingDialogBoxCmd
                 m_3dSketchBoxSel = OutBox
                 m_Part.ClearSelection2(True)
 
-                m_3dSketchBoxSelMark = _DlgSettigs._SelectionMark_3DsketchBox
+                m_3dSketchBoxSelMark = _DlgSettings._SelectionMark_3DsketchBox
 
                 m_Part.ClearSelection2(True)
                 swSketchMgr.Insert3DSketch(False)
@@ -310,7 +310,7 @@ Public Class BoundingDialogBoxCmd
                 '' Save the sub-feature Instances
                 m_3dSketchPointsSel = OutPoints
                 m_Part.ClearSelection2(True)
-                m_3dSketchPointsSelMark = _DlgSettigs._SelectionMark_3DsketchPoints
+                m_3dSketchPointsSelMark = _DlgSettings._SelectionMark_3DsketchPoints
 
                 m_Part.ClearSelection2(True)
                 swSketchMgr.Insert3DSketch(False)
@@ -320,7 +320,7 @@ Public Class BoundingDialogBoxCmd
                 '' Save the sub-feature Instances
                 m_3dSketchCylSel = OutCyl
                 m_Part.ClearSelection2(True)
-                m_3dSketchCylSelMark = _DlgSettigs._SelectionMark_3DsketchCyl
+                m_3dSketchCylSelMark = _DlgSettings._SelectionMark_3DsketchCyl
 
             End If
 
@@ -360,13 +360,13 @@ Public Class BoundingDialogBoxCmd
             ' Mark 2 is used for values read back with GetIntegerByName. Mark 0 is used for those
             ' read with GetStringByName.
             Marks.Add(2)   'How the variable is used in the dialog box
-            Values.Add(_DlgSettigs.BoundingShape)         ' option value (in string format)   
+            Values.Add(_DlgSettings.BoundingShape)         ' option value (in string format)   
 
             ' ----- Bounding Geometry Settings -----
             Names.Add("AllParts") ' option variable name
             Marks.Add(2)
             ' Stored as "1"/"0" so GetIntegerByName returns 1 or 0.
-            If _DlgSettigs.AllParts Then
+            If _DlgSettings.AllParts Then
                 Values.Add("1")
             Else
                 Values.Add("0")
@@ -374,36 +374,36 @@ Public Class BoundingDialogBoxCmd
 
             Names.Add("InputGeometry") ' option variable name
             Marks.Add(2)   'How the variable is used in the dialog box
-            Values.Add(_DlgSettigs.InputGeometry)         ' option value (in string format)   
+            Values.Add(_DlgSettings.InputGeometry)         ' option value (in string format)   
 
             Names.Add("WhereToCreateFeature") ' option variable name
             Marks.Add(2)   'How the variable is used in the dialog box
-            Values.Add(_DlgSettigs.WhereToCreateFeature)         ' option value (in string format)   
+            Values.Add(_DlgSettings.WhereToCreateFeature)         ' option value (in string format)   
 
             ' ----- Orientation Axes -----
             Names.Add("BoundingOrientation") ' option variable name
             Marks.Add(2)   'How the variable is used in the dialog box
-            Values.Add(_DlgSettigs.BoundingOrientation)         ' option value (in string format)   
+            Values.Add(_DlgSettings.BoundingOrientation)         ' option value (in string format)   
 
             Names.Add("ViewMatrix") ' option variable name
             Marks.Add(0)   'How the variable is used in the dialog box
-            Values.Add(_DlgSettigs.ViewMatrix.GetString)         ' option value (in string format)   
+            Values.Add(_DlgSettings.ViewMatrix.GetString)         ' option value (in string format)   
 
 
             ' ----- Bounding Data Settings -----
             Names.Add("GeneratedGeometry") ' option variable name
             Marks.Add(2)  'How the variable is used in the dialog box
-            Values.Add(_DlgSettigs.GeneratedGeometry)         ' option value (in string format)   
+            Values.Add(_DlgSettings.GeneratedGeometry)         ' option value (in string format)   
             Names.Add("HideGeometry") ' option variable name
             Marks.Add(2)   'How the variable is used in the dialog box
-            If _DlgSettigs.HideGeometry Then
+            If _DlgSettings.HideGeometry Then
                 Values.Add("1")
             Else
                 Values.Add("0")
             End If
             Names.Add("UseExtensions") ' option variable name
             Marks.Add(2)   'How the variable is used in the dialog box
-            If _DlgSettigs.UseExtensions Then
+            If _DlgSettings.UseExtensions Then
                 Values.Add("1")
             Else
                 Values.Add("0")
@@ -412,34 +412,34 @@ Public Class BoundingDialogBoxCmd
             ' ----- Dimension Offsets -----
             Names.Add("Xplus") ' option variable name
             Marks.Add(0)   'How the variable is used in the dialog box
-            Values.Add(_DlgSettigs.Xplus.ToString)         ' option value (in string format)   
+            Values.Add(_DlgSettings.Xplus.ToString)         ' option value (in string format)   
             Names.Add("Xminus") ' option variable name
             Marks.Add(0)   'How the variable is used in the dialog box
-            Values.Add(_DlgSettigs.Xminus.ToString)         ' option value (in string format)   
+            Values.Add(_DlgSettings.Xminus.ToString)         ' option value (in string format)   
 
             Names.Add("Yplus") ' option variable name
             Marks.Add(0)   'How the variable is used in the dialog box
-            Values.Add(_DlgSettigs.Yplus.ToString)         ' option value (in string format)   
+            Values.Add(_DlgSettings.Yplus.ToString)         ' option value (in string format)   
             Names.Add("Yminus") ' option variable name
             Marks.Add(0)   'How the variable is used in the dialog box
-            Values.Add(_DlgSettigs.Yminus.ToString)         ' option value (in string format)   
+            Values.Add(_DlgSettings.Yminus.ToString)         ' option value (in string format)   
 
             Names.Add("Zplus") ' option variable name
             Marks.Add(0)   'How the variable is used in the dialog box
-            Values.Add(_DlgSettigs.Zplus.ToString)         ' option value (in string format)   
+            Values.Add(_DlgSettings.Zplus.ToString)         ' option value (in string format)   
             Names.Add("Zminus") ' option variable name
             Marks.Add(0)   'How the variable is used in the dialog box
-            Values.Add(_DlgSettigs.Zminus.ToString)         ' option value (in string format)   
+            Values.Add(_DlgSettings.Zminus.ToString)         ' option value (in string format)   
 
             Names.Add("Radius") ' option variable name
             Marks.Add(0)   'How the variable is used in the dialog box
-            Values.Add(_DlgSettigs.Radius.ToString)         ' option value (in string format)   
+            Values.Add(_DlgSettings.Radius.ToString)         ' option value (in string format)   
 
 
             ' ----- Rounding -----
             Names.Add("RoundDimensionsUp") ' option variable name
             Marks.Add(2)  'How the variable is used in the dialog box
-            If _DlgSettigs.RoundDimensionsUp Then
+            If _DlgSettings.RoundDimensionsUp Then
                 Values.Add("1")
             Else
                 Values.Add("0")
@@ -447,12 +447,12 @@ Public Class BoundingDialogBoxCmd
 
             Names.Add("RoundStepValue") ' option variable name
             Marks.Add(0)   'How the variable is used in the dialog box
-            Values.Add(_DlgSettigs.RoundStepValue.ToString)         ' option value (in string format)   
+            Values.Add(_DlgSettings.RoundStepValue.ToString)         ' option value (in string format)   
 
             ' ' ----- Bounding data settings ------
             Names.Add("AlwaysAtEnd") ' option variable name
             Marks.Add(2)   'How the variable is used in the dialog box
-            If _DlgSettigs.AlwaysAtEnd Then
+            If _DlgSettings.AlwaysAtEnd Then
                 Values.Add("1")
             Else
                 Values.Add("0")
@@ -474,28 +474,28 @@ Public Class BoundingDialogBoxCmd
             ' gives 2 + 4 = 6. AlwaysAtEnd with SolidBody gives 1, because the body bits are only
             ' added in the Else branch.
             optionsBitmask = 0
-            If _DlgSettigs.AlwaysAtEnd Then
+            If _DlgSettings.AlwaysAtEnd Then
                 optionsBitmask = optionsBitmask + 1
             Else
-                If (_DlgSettigs.GeneratedGeometry = MyConst.myGeneratedGeometry.SolidBody) Or (_DlgSettigs.GeneratedGeometry = MyConst.myGeneratedGeometry.SurfaceBody) Then
+                If (_DlgSettings.GeneratedGeometry = MyConst.myGeneratedGeometry.SolidBody) Or (_DlgSettings.GeneratedGeometry = MyConst.myGeneratedGeometry.SurfaceBody) Then
                     optionsBitmask = optionsBitmask + 2 _
                                                     + 4
                 End If
             End If
 
-            If (_DlgSettigs.GeneratedGeometry = MyConst.myGeneratedGeometry.None) Or (_DlgSettigs.GeneratedGeometry = MyConst.myGeneratedGeometry.Sketch) Then
+            If (_DlgSettings.GeneratedGeometry = MyConst.myGeneratedGeometry.None) Or (_DlgSettings.GeneratedGeometry = MyConst.myGeneratedGeometry.Sketch) Then
                 optionsBitmask = optionsBitmask + 8
             End If
 
 
             ' Set before the insert call so it holds the current shape while the feature is being
             ' inserted.
-            DataContainer.public_BoundaryShape = _DlgSettigs.BoundingShape
+            DataContainer.public_BoundaryShape = _DlgSettings.BoundingShape
             ' The second argument must match the add-in's class name. A Nothing result skips all
             ' the visibility work below.
             m_feature = m_Part.FeatureManager.InsertMacroFeature3("Bounding", "SolidWorks.IxraRix.Utilities.SwAddin", Nothing, varNames, varMarks, varValues, Nothing, Nothing, tmpBody, icons, optionsBitmask)
 
-            If _DlgSettigs.GeneratedGeometry = MyConst.myGeneratedGeometry.Sketch Then
+            If _DlgSettings.GeneratedGeometry = MyConst.myGeneratedGeometry.Sketch Then
                 If Not m_feature Is Nothing Then
                     If Not m_3dSketchBoxSel Is Nothing Then
                         ' The sub-features are added in the order box, points, cylinder. The code
@@ -513,7 +513,7 @@ Public Class BoundingDialogBoxCmd
                         m_feature.MakeSubFeature(m_3dSketchCylSel)
                     End If
                 End If
-                myBounding.Update3Dsketch(m_swApp, m_Part, m_3dSketchBoxSel, m_3dSketchPointsSel, m_3dSketchCylSel, _DlgSettigs)
+                myBounding.Update3Dsketch(m_swApp, m_Part, m_3dSketchBoxSel, m_3dSketchPointsSel, m_3dSketchCylSel, _DlgSettings)
             End If
 
         End If
@@ -524,7 +524,7 @@ Public Class BoundingDialogBoxCmd
             Dim swBodyEnum As Object
             Dim swBody As SolidWorks.Interop.sldworks.Body2
             Dim currFeature As SolidWorks.Interop.sldworks.Feature
-            If _DlgSettigs.GeneratedGeometry = MyConst.myGeneratedGeometry.Sketch Then
+            If _DlgSettings.GeneratedGeometry = MyConst.myGeneratedGeometry.Sketch Then
 
                 Dim subFeat As SolidWorks.Interop.sldworks.Feature
                 ' This needs three sub-features in the order box, points, cylinder. If one is
@@ -536,13 +536,13 @@ Public Class BoundingDialogBoxCmd
                 subFeat = subFeat.GetNextSubFeature
                 m_3dSketchCylSel = subFeat.GetSpecificFeature2
 
-                If _DlgSettigs.GeneratedGeometry = MyConst.myGeneratedGeometry.Sketch Then
-                    If _DlgSettigs.BoundingShape = MyConst.myBoundaryShapeType.Box Then
+                If _DlgSettings.GeneratedGeometry = MyConst.myGeneratedGeometry.Sketch Then
+                    If _DlgSettings.BoundingShape = MyConst.myBoundaryShapeType.Box Then
                         ' Make Box Visible and Cylinder Invisible
                         m_3dSketchBoxSel.SetUIState(1, False) '1 - visible        
                         m_3dSketchCylSel.SetUIState(1, True) '1 - visible        
                         m_3dSketchBoxSel.Select2(False, 0)
-                        If _DlgSettigs.HideGeometry Then
+                        If _DlgSettings.HideGeometry Then
                             m_Part.BlankSketch()
                         Else
                             m_Part.UnblankSketch()
@@ -556,7 +556,7 @@ Public Class BoundingDialogBoxCmd
                         m_3dSketchCylSel.SetUIState(1, False) '1 - visible        
                         m_3dSketchBoxSel.SetUIState(1, True) '1 - visible        
                         m_3dSketchCylSel.Select2(False, 0)
-                        If _DlgSettigs.HideGeometry Then
+                        If _DlgSettings.HideGeometry Then
                             m_Part.BlankSketch()
                         Else
                             m_Part.UnblankSketch()
@@ -584,7 +584,7 @@ Public Class BoundingDialogBoxCmd
                         If Not currFeature Is Nothing Then
                             If currFeature.Name = m_feature.Name Then
                                 SetBodyTransparent(m_Part, swBody)
-                                swBody.HideBody(_DlgSettigs.HideGeometry)
+                                swBody.HideBody(_DlgSettings.HideGeometry)
                                 Exit For
                             End If
                         End If
@@ -617,10 +617,10 @@ Public Class BoundingDialogBoxCmd
     Sub OnCoordSysSelect()
         Dim swSelMgr As SelectionMgr = m_Part.SelectionManager
 
-        m_coordsysSelMark = _DlgSettigs._SelectionMark_CoordSys
+        m_coordsysSelMark = _DlgSettings._SelectionMark_CoordSys
 
 
-        If _DlgSettigs.BoundingOrientation = MyConst.myBoundingOrientation.SldRefCoordSys Then
+        If _DlgSettings.BoundingOrientation = MyConst.myBoundingOrientation.SldRefCoordSys Then
             ' --------- Save Selections for User Ref Coordinate System ---------
             m_coordsysSel = Nothing
             ' The count check leaves m_coordsysSel as Nothing when nothing carries the mark.
@@ -628,9 +628,9 @@ Public Class BoundingDialogBoxCmd
             If swSelMgr.GetSelectedObjectCount2(CInt(m_coordsysSelMark)) > 0 Then
                 m_coordsysSel = swSelMgr.GetSelectedObject6(1, CInt(m_coordsysSelMark))
             End If
-        ElseIf _DlgSettigs.AssemblyCase Then
+        ElseIf _DlgSettings.AssemblyCase Then
             ' --------- All Parts ---------
-            If _DlgSettigs.AllParts Then
+            If _DlgSettings.AllParts Then
                 ' --------- De-select  ---------
                 ' Discard selection
                 m_Part.ClearSelection2(True)
@@ -676,7 +676,7 @@ Public Class BoundingDialogBoxCmd
 
 
         ' --------- All Parts ---------
-        If _DlgSettigs.AllParts Then
+        If _DlgSettings.AllParts Then
             ' --------- De-select Components ---------
             ' Discard selection
             m_componentSel.Clear()
@@ -686,10 +686,10 @@ Public Class BoundingDialogBoxCmd
             m_Part.ClearSelection2(True)
 
             ' --------- Select User Ref Coordinate System ---------
-            If _DlgSettigs.BoundingOrientation = MyConst.myBoundingOrientation.SldRefCoordSys Then
+            If _DlgSettings.BoundingOrientation = MyConst.myBoundingOrientation.SldRefCoordSys Then
                 If Not m_coordsysSel Is Nothing Then
                     ' Restore previous selection
-                    m_coordsysSel.Select2(True, _DlgSettigs._SelectionMark_CoordSys)
+                    m_coordsysSel.Select2(True, _DlgSettings._SelectionMark_CoordSys)
                 End If
             Else
                 ' nullify reference
@@ -705,15 +705,15 @@ Public Class BoundingDialogBoxCmd
 
             ' Only objects selected with the components mark are counted, so the coordinate system
             ' selection is not picked up here.
-            nSelections = swSelMgr.GetSelectedObjectCount2(CInt(_DlgSettigs._SelectionMark_Components))
+            nSelections = swSelMgr.GetSelectedObjectCount2(CInt(_DlgSettings._SelectionMark_Components))
             Dim swSelObject As Object
             Dim i As Integer
             ' SelectionMgr indices run from 1 to the count inclusive.
             For i = 1 To nSelections
-                swSelObject = swSelMgr.GetSelectedObject6(i, CInt(_DlgSettigs._SelectionMark_Components))
+                swSelObject = swSelMgr.GetSelectedObject6(i, CInt(_DlgSettings._SelectionMark_Components))
                 m_componentSel.Add(swSelObject)
                 ' Restore previous selection
-                m_componentSelMarks.Add(_DlgSettigs._SelectionMark_Components)
+                m_componentSelMarks.Add(_DlgSettings._SelectionMark_Components)
             Next
         End If
     End Sub

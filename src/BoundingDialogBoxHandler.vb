@@ -1,7 +1,7 @@
 Imports SolidWorks.Interop.swconst
 
 ''' <summary>
-''' Receives PropertyManager page events and writes them into GetCmd._DlgSettigs, keeping the page's
+''' Receives PropertyManager page events and writes them into GetCmd._DlgSettings, keeping the page's
 ''' enabled, visible and OK states in step.
 ''' </summary>
 Public Class BoundingDialogBoxHandler
@@ -57,7 +57,7 @@ Public Class BoundingDialogBoxHandler
             If .InDesignTime Then Exit Sub
             Select Case id
                 Case .m_IDCheckbox_AllParts
-                    .GetCmd._DlgSettigs.AllParts = status
+                    .GetCmd._DlgSettings.AllParts = status
                     ' When all parts are used the parts selection box is hidden. The OK button is
                     ' re-checked because what must be selected changes.
                     If status = True Then
@@ -67,9 +67,9 @@ Public Class BoundingDialogBoxHandler
                     End If
                     .UpdateOkButton()
                 Case .m_IDCheckbox_HideGeometry
-                    .GetCmd._DlgSettigs.HideGeometry = status
+                    .GetCmd._DlgSettings.HideGeometry = status
                 Case .m_IDCheckbox_AlwaysAtEnd
-                    .GetCmd._DlgSettigs.AlwaysAtEnd = status
+                    .GetCmd._DlgSettings.AlwaysAtEnd = status
             End Select
         End With
     End Sub
@@ -88,8 +88,8 @@ Public Class BoundingDialogBoxHandler
                 ' Unlike the other handlers, this one has no InDesignTime guard. Capture must come
                 ' before GetString so the page shows the new matrix.
                 Case .m_IDButton_CaptureMatrix
-                    .GetCmd._DlgSettigs.ViewMatrix.CaptureFromCurentView(private_Part)
-                    .ViewMatrix = .GetCmd._DlgSettigs.ViewMatrix.GetString
+                    .GetCmd._DlgSettings.ViewMatrix.CaptureFromCurrentView(private_Part)
+                    .ViewMatrix = .GetCmd._DlgSettings.ViewMatrix.GetString
             End Select
         End With
     End Sub
@@ -123,14 +123,14 @@ Public Class BoundingDialogBoxHandler
                 ' Checking or unchecking a group writes the setting and enables or disables the
                 ' controls that depend on it.
                 Case .m_IDGroup_RoundDimensionsUp
-                    .GetCmd._DlgSettigs.RoundDimensionsUp = status
+                    .GetCmd._DlgSettings.RoundDimensionsUp = status
                     If status = True Then
                         .Enabled_Numberbox_RoundStepValue = True
                     Else
                         .Enabled_Numberbox_RoundStepValue = False
                     End If
                 Case .m_IDGroup_Extensions
-                    .GetCmd._DlgSettigs.UseExtensions = status
+                    .GetCmd._DlgSettings.UseExtensions = status
                     If status = True Then
                         .Enabled_ExtensionValues = True
                     Else
@@ -161,21 +161,21 @@ Public Class BoundingDialogBoxHandler
                 Case .m_IDNumberbox_Xminus
                     ' Values are stored exactly as the page reports them, without the 0.001
                     ' scaling Init applies.
-                    .GetCmd._DlgSettigs.Xminus = val
+                    .GetCmd._DlgSettings.Xminus = val
                 Case .m_IDNumberbox_Xplus
-                    .GetCmd._DlgSettigs.Xplus = val
+                    .GetCmd._DlgSettings.Xplus = val
                 Case .m_IDNumberbox_Yminus
-                    .GetCmd._DlgSettigs.Yminus = val
+                    .GetCmd._DlgSettings.Yminus = val
                 Case .m_IDNumberbox_Yplus
-                    .GetCmd._DlgSettigs.Yplus = val
+                    .GetCmd._DlgSettings.Yplus = val
                 Case .m_IDNumberbox_Zminus
-                    .GetCmd._DlgSettigs.Zminus = val
+                    .GetCmd._DlgSettings.Zminus = val
                 Case .m_IDNumberbox_Zplus
-                    .GetCmd._DlgSettigs.Zplus = val
+                    .GetCmd._DlgSettings.Zplus = val
                 Case .m_IDNumberbox_Radius
-                    .GetCmd._DlgSettigs.Radius = val
+                    .GetCmd._DlgSettings.Radius = val
                 Case .m_IDNumberbox_RoundStepValue
-                    .GetCmd._DlgSettigs.RoundStepValue = val
+                    .GetCmd._DlgSettings.RoundStepValue = val
             End Select
         End With
     End Sub
@@ -185,13 +185,13 @@ Public Class BoundingDialogBoxHandler
             If .InDesignTime Then Exit Sub
             Select Case id
                 Case .m_IDOption_Box
-                    .GetCmd._DlgSettigs.BoundingShape = MyConst.myBoundaryShapeType.Box
+                    .GetCmd._DlgSettings.BoundingShape = MyConst.myBoundaryShapeType.Box
                     ' After a shape switch the extension fields are re-enabled from the stored
                     ' UseExtensions flag, not left as the page had them.
-                    .Enabled_ExtensionValues = .GetCmd._DlgSettigs.UseExtensions
+                    .Enabled_ExtensionValues = .GetCmd._DlgSettings.UseExtensions
                 Case .m_IDOption_Cylinder
-                    .GetCmd._DlgSettigs.BoundingShape = MyConst.myBoundaryShapeType.Cylinder
-                    .Enabled_ExtensionValues = .GetCmd._DlgSettigs.UseExtensions
+                    .GetCmd._DlgSettings.BoundingShape = MyConst.myBoundaryShapeType.Cylinder
+                    .Enabled_ExtensionValues = .GetCmd._DlgSettings.UseExtensions
             End Select
         End With
     End Sub

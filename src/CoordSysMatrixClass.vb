@@ -101,13 +101,13 @@ Public Class CoordSysMatrixClass
                 TransformArray(TransformArray_idx) = Math.Round(swCoordSysTransforms(0).ArrayData(TransformArray_idx) * 1000, 3)
             Else
                 ' Rounding to 4 places lets near-unit values such as 0.99999 become exactly 1.
-                ' The exact tests in ClaculateAnglesInOrderXYZ rely on this.
+                ' The exact tests in CalculateAnglesInOrderXYZ rely on this.
                 TransformArray(TransformArray_idx) = Math.Round(swCoordSysTransforms(0).ArrayData(TransformArray_idx), 4)
             End If
         Next
 
         ' The angles come back in radians.
-        ClaculateAnglesInOrderXYZ(TransformArray, Rx, Ry, Rz)
+        CalculateAnglesInOrderXYZ(TransformArray, Rx, Ry, Rz)
 
         Dim retVal As String = ""
         ' Str puts a leading space before non-negative numbers, and Trim removes it. For
@@ -141,7 +141,7 @@ Public Class CoordSysMatrixClass
     ''' The rows of nArr are the X (0-2), Y (3-5) and Z (6-8) directions. Rz is found first,
     ''' then Ry about the rotated Y, then Rx about world X. Results are in radians.
     ''' </summary>
-    Private Sub ClaculateAnglesInOrderXYZ(ByRef nArr As Double(), ByRef nRx As Double, ByRef nRy As Double, ByRef nRz As Double)
+    Private Sub CalculateAnglesInOrderXYZ(ByRef nArr As Double(), ByRef nRx As Double, ByRef nRy As Double, ByRef nRz As Double)
 
         Dim gtk As New GeometryToolkit
 

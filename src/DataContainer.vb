@@ -33,7 +33,7 @@ Public Module DataContainer
     Public _Languages As New List(Of String)
 
     Public _CurrentCulture As String
-    Public _DelelopmentVersionIndex As Integer = 0
+    Public _DevelopmentVersionIndex As Integer = 0
     Public _YearOfRelease As Integer = 2021
 
     Public Const _InitOffset As Double = 99
@@ -92,9 +92,9 @@ Public Module DataContainer
 #Region "_Cultures"
 
     Public _CulturesGerman As String = "de-DE"
-    Public _CultresEnglish As String = "en-CA"
-    Public _CultresCzech As String = "cs-CZ"
-    Public _CultresFrench As String = "fr-FR"
+    Public _CulturesEnglish As String = "en-CA"
+    Public _CulturesCzech As String = "cs-CZ"
+    Public _CulturesFrench As String = "fr-FR"
 
 #End Region
 

@@ -574,7 +574,7 @@ Public Class Form_Settings
             .GroupBox_Logging.Text = (myForm_SettingsGeneral_Strings.SET_gbLogging_Text).ts
             .CheckBox_DoLogging.Text = (myForm_SettingsGeneral_Strings.SET_chbDoLogging_Text).ts
             .CheckBox_AppendToLogFile.Text = (myForm_SettingsGeneral_Strings.SET_chbAppendToLogFile_Text).ts
-            .Lable_DecimalPointCharacter.Text = (myForm_SettingsGeneral_Strings.SET_lblDecimalPointCharacter).ts
+            .Label_DecimalPointCharacter.Text = (myForm_SettingsGeneral_Strings.SET_lblDecimalPointCharacter).ts
             .GroupBox_LanguageSettings.Text = (myForm_SettingsGeneral_Strings.SET_gbLanguageSettings).ts
             .CheckBox_SetLanguageBySWx.Text = (myForm_SettingsGeneral_Strings.SET_chbSetLanguageBySWx).ts
             .Label_SelectLanguage.Text = (myForm_SettingsGeneral_Strings.SET_lblSelectLanguage).ts

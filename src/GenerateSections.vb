@@ -11,7 +11,7 @@ Public Class GenerateSectionsDialogBox
     Dim userAddin As SwAddin
 
     'The Dialog-box event handler
-    Dim handler As GenerateSectionsDilaogBoxHandler
+    Dim handler As GenerateSectionsDialogBoxHandler
     Public ppage As PropertyManagerPage2
 
     'Some global variables:
@@ -76,7 +76,7 @@ Public Class GenerateSectionsDialogBox
 
         ' The handler is created before the page because the page is created with it and routes
         ' every event to it. It gets this dialog so it can call back.
-        handler = New GenerateSectionsDilaogBoxHandler
+        handler = New GenerateSectionsDialogBoxHandler
         handler.Init(iSwApp, userAddin, Me)
 
         ' The page offers only OK and Cancel.
@@ -400,7 +400,7 @@ End Class
 ''' Receives page events and keeps the controls consistent. On OK it snapshots the choices, and
 ''' after closing it hands them to the section builder.
 ''' </summary>
-Public Class GenerateSectionsDilaogBoxHandler
+Public Class GenerateSectionsDialogBoxHandler
     Implements SolidWorks.Interop.swpublished.IPropertyManagerPage2Handler6
     Dim GeomToolKit As New GeometryToolkit
     Dim ConfirmStatus As Boolean

@@ -38,7 +38,7 @@ Public Class GeometryToolkit
 	'	nEntPntZ	Entity point z coordinate
 	'	nVectorX	Rotation vector x component
 	'	nVectorY	Rotation vector y component
-	'	nVectoZ		Rotation vector z component
+	'	nVectorZ		Rotation vector z component
 	'	nRotatedX	Rotated point x coordinate value
 	'	nRotatedY	Rotated point y coordinate value
 	'	nRotatedZ	Rotated point z coordinate value
@@ -50,7 +50,7 @@ Public Class GeometryToolkit
 		ByVal nEntPntZ As Double, _
 		ByVal nVectorX As Double, _
 		ByVal nVectorY As Double, _
-		ByVal nVectoZ As Double, _
+		ByVal nVectorZ As Double, _
 		ByRef nRotatedX As Double, _
 		ByRef nRotatedY As Double, _
 		ByRef nRotatedZ As Double)
@@ -62,14 +62,14 @@ Public Class GeometryToolkit
 		' must be unit length, for example from GetUnitVector, or the point is scaled as well as
 		' turned.
 		nRotationMatrix(1, 1) = Cos(nRotAngle) + nVectorX * nVectorX * (1 - Cos(nRotAngle))
-		nRotationMatrix(2, 1) = nVectorX * nVectorY * (1 - Cos(nRotAngle)) - nVectoZ * Sin(nRotAngle)
-		nRotationMatrix(3, 1) = nVectorX * nVectoZ * (1 - Cos(nRotAngle)) + nVectorY * Sin(nRotAngle)
-		nRotationMatrix(1, 2) = nVectorX * nVectorY * (1 - Cos(nRotAngle)) + nVectoZ * Sin(nRotAngle)
+		nRotationMatrix(2, 1) = nVectorX * nVectorY * (1 - Cos(nRotAngle)) - nVectorZ * Sin(nRotAngle)
+		nRotationMatrix(3, 1) = nVectorX * nVectorZ * (1 - Cos(nRotAngle)) + nVectorY * Sin(nRotAngle)
+		nRotationMatrix(1, 2) = nVectorX * nVectorY * (1 - Cos(nRotAngle)) + nVectorZ * Sin(nRotAngle)
 		nRotationMatrix(2, 2) = Cos(nRotAngle) + nVectorY * nVectorY * (1 - Cos(nRotAngle))
-		nRotationMatrix(3, 2) = nVectorY * nVectoZ * (1 - Cos(nRotAngle)) - nVectorX * Sin(nRotAngle)
-		nRotationMatrix(1, 3) = nVectorX * nVectoZ * (1 - Cos(nRotAngle)) - nVectorY * Sin(nRotAngle)
-		nRotationMatrix(2, 3) = nVectorY * nVectoZ * (1 - Cos(nRotAngle)) + nVectorX * Sin(nRotAngle)
-		nRotationMatrix(3, 3) = Cos(nRotAngle) + nVectoZ * nVectoZ * (1 - Cos(nRotAngle))
+		nRotationMatrix(3, 2) = nVectorY * nVectorZ * (1 - Cos(nRotAngle)) - nVectorX * Sin(nRotAngle)
+		nRotationMatrix(1, 3) = nVectorX * nVectorZ * (1 - Cos(nRotAngle)) - nVectorY * Sin(nRotAngle)
+		nRotationMatrix(2, 3) = nVectorY * nVectorZ * (1 - Cos(nRotAngle)) + nVectorX * Sin(nRotAngle)
+		nRotationMatrix(3, 3) = Cos(nRotAngle) + nVectorZ * nVectorZ * (1 - Cos(nRotAngle))
 		' The point is multiplied by the matrix column by column. Turning (1, 0, 0) by Pi/2 about
 		' (0, 0, 1) gives (0, 1, 0).
 		nRotatedX = nEntPntX * nRotationMatrix(1, 1) + nEntPntY * nRotationMatrix(2, 1) + nEntPntZ * nRotationMatrix(3, 1)

@@ -21,9 +21,9 @@ Public Class HelpReadingDialogBox
       Select Case (DataContainer._CurrentCulture)
          Case (DataContainer._CulturesGerman)
             LoadReadmeFile(DataContainer._DllPath & "\Files\user_manual_de.rtf")
-         Case (DataContainer._CultresCzech)
+         Case (DataContainer._CulturesCzech)
             LoadReadmeFile(DataContainer._DllPath & "\Files\user_manual_cz.rtf")
-         Case (DataContainer._CultresFrench)
+         Case (DataContainer._CulturesFrench)
             LoadReadmeFile(DataContainer._DllPath & "\Files\user_manual_fr.rtf")
          Case Else
             LoadReadmeFile(DataContainer._DllPath & "\Files\user_manual.rtf")

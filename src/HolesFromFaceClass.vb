@@ -36,7 +36,7 @@ Public Class HolesFromFaceClass
         Dim SketchSpline As SketchSpline = Nothing
         Dim PointStart2 As SketchPoint = Nothing
         Dim PointEnd2 As SketchPoint = Nothing
-        Dim SketchPosistionPoint As SketchPoint = Nothing
+        Dim SketchPositionPoint As SketchPoint = Nothing
 
         Part = SwApp.ActiveDoc
         Dim SelMgr As SelectionMgr = Part.SelectionManager
@@ -77,7 +77,7 @@ Public Class HolesFromFaceClass
 
             swSketchSegment = vSelectedSketchSegments(SegmentIndex)
             ' Cleared for each segment, so one that is neither a line nor a spline makes no hole.
-            SketchPosistionPoint = Nothing
+            SketchPositionPoint = Nothing
 
             SketchSegmentType = swSketchSegment.GetType()
             If swSketchSegment.ConstructionGeometry = False Then 'skip existing construction segments
@@ -88,7 +88,7 @@ Public Class HolesFromFaceClass
 
                     PointStart = SketchLine.GetStartPoint2
                     PointEnd = SketchLine.GetEndPoint2
-                    SketchPosistionPoint = PointStart ' Assing a default value
+                    SketchPositionPoint = PointStart ' Assing a default value
 
                 End If
 
@@ -99,7 +99,7 @@ Public Class HolesFromFaceClass
                     vPointArray = SketchSpline.GetPoints2
                     PointStart2 = vPointArray(0)
                     PointEnd2 = vPointArray(UBound(vPointArray))
-                    SketchPosistionPoint = PointStart2 ' Assing a default value
+                    SketchPositionPoint = PointStart2 ' Assing a default value
 
                 End If
 
@@ -171,7 +171,7 @@ Public Class HolesFromFaceClass
 
                 End If
 
-                If Not SketchPosistionPoint Is Nothing Then
+                If Not SketchPositionPoint Is Nothing Then
 
                     ' Creates a plane normal to the curve through the far endpoint, then a
                     ' parallel plane through the intersection point.

@@ -37,8 +37,8 @@ Public Class SelectRangeCircularEdgesClass
     End Sub
     Public Sub EdgesSelection(ByVal swApp As SldWorks, ByRef Part As IModelDoc2, ByRef TargetFace As IFace2, ByRef FromValue As Double, ByRef ToValue As Double)
 
-        Dim EdgesNumver As Integer
-        EdgesNumver = TargetFace.GetEdgeCount
+        Dim EdgeCount As Integer
+        EdgeCount = TargetFace.GetEdgeCount
 
         Dim vEdgesArray As Object
         vEdgesArray = TargetFace.GetEdges
@@ -49,7 +49,7 @@ Public Class SelectRangeCircularEdgesClass
         If vEdgesArray Is Nothing Then
             Exit Sub
         End If
-        For J As Integer = 0 To EdgesNumver - 1
+        For J As Integer = 0 To EdgeCount - 1
 
             swEdge = vEdgesArray(J)
             swCurve = swEdge.GetCurve

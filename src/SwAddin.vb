@@ -136,11 +136,11 @@ Public Class SwAddin
             Case DataContainer._CurrentLanguage_German
                 DataContainer._CurrentCulture = DataContainer._CulturesGerman
             Case DataContainer._CurrentLanguage_Czech
-                DataContainer._CurrentCulture = DataContainer._CultresCzech
+                DataContainer._CurrentCulture = DataContainer._CulturesCzech
             Case DataContainer._CurrentLanguage_French
-                DataContainer._CurrentCulture = DataContainer._CultresFrench
+                DataContainer._CurrentCulture = DataContainer._CulturesFrench
             Case Else
-                DataContainer._CurrentCulture = DataContainer._CultresEnglish
+                DataContainer._CurrentCulture = DataContainer._CulturesEnglish
         End Select
     End Sub
 #End Region
@@ -210,7 +210,7 @@ Public Class SwAddin
         Dim swApp As SldWorks = app
         Dim Part As ModelDoc2 = modelDoc
         Dim Feat As Feature = feature
-        Dim Settings As MyBoundingDlgSettigs = ReadBoundingParameters(Feat.GetDefinition, Part.GetType)
+        Dim Settings As MyBoundingDlgSettings = ReadBoundingParameters(Feat.GetDefinition, Part.GetType)
 
         ' The sub-features were made in the order box, points, cylinder.
         Dim SubFeats(2) As Feature
@@ -258,8 +258,8 @@ Public Class SwAddin
     ''' The Bounding settings stored in the feature's parameters, over the defaults for the document
     ''' type. Booleans were stored as 1 on create and as -1 on edit, so any non-zero value is True.
     ''' </summary>
-    Private Shared Function ReadBoundingParameters(ByVal FeatData As MacroFeatureData, ByVal DocType As swDocumentTypes_e) As MyBoundingDlgSettigs
-        Dim Settings As New MyBoundingDlgSettigs
+    Private Shared Function ReadBoundingParameters(ByVal FeatData As MacroFeatureData, ByVal DocType As swDocumentTypes_e) As MyBoundingDlgSettings
+        Dim Settings As New MyBoundingDlgSettings
         Settings.Init(DocType)
         Dim IntValue As Integer
         Dim Text As String = ""

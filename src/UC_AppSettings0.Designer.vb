@@ -29,7 +29,7 @@ Partial Class UC_AppSettings0
         Me.CheckBox_SetLanguageBySWx = New System.Windows.Forms.CheckBox
         Me.CheckBox_RecreatCommandmanagerTabOnEachStart = New System.Windows.Forms.CheckBox
         Me.CheckBox_RecreatCommandmanagerTabOnNextStart = New System.Windows.Forms.CheckBox
-        Me.Lable_DecimalPointCharacter = New System.Windows.Forms.Label
+        Me.Label_DecimalPointCharacter = New System.Windows.Forms.Label
         Me.ComboBox_DecimalPointChar = New System.Windows.Forms.ComboBox
         Me.GroupBox_Logging = New System.Windows.Forms.GroupBox
         Me.CheckBox_AppendToLogFile = New System.Windows.Forms.CheckBox
@@ -121,15 +121,15 @@ Partial Class UC_AppSettings0
         Me.CheckBox_RecreatCommandmanagerTabOnNextStart.Text = "Recreat Commandmanager tab just on next SWx start"
         Me.CheckBox_RecreatCommandmanagerTabOnNextStart.UseVisualStyleBackColor = True
         '
-        'Lable_DecimalPointCharacter
+        'Label_DecimalPointCharacter
         '
-        Me.Lable_DecimalPointCharacter.AutoSize = True
-        Me.Lable_DecimalPointCharacter.Location = New System.Drawing.Point(3, 0)
-        Me.Lable_DecimalPointCharacter.Name = "Lable_DecimalPointCharacter"
-        Me.Lable_DecimalPointCharacter.Padding = New System.Windows.Forms.Padding(0, 5, 0, 0)
-        Me.Lable_DecimalPointCharacter.Size = New System.Drawing.Size(122, 18)
-        Me.Lable_DecimalPointCharacter.TabIndex = 3
-        Me.Lable_DecimalPointCharacter.Text = "Decimal point character:"
+        Me.Label_DecimalPointCharacter.AutoSize = True
+        Me.Label_DecimalPointCharacter.Location = New System.Drawing.Point(3, 0)
+        Me.Label_DecimalPointCharacter.Name = "Label_DecimalPointCharacter"
+        Me.Label_DecimalPointCharacter.Padding = New System.Windows.Forms.Padding(0, 5, 0, 0)
+        Me.Label_DecimalPointCharacter.Size = New System.Drawing.Size(122, 18)
+        Me.Label_DecimalPointCharacter.TabIndex = 3
+        Me.Label_DecimalPointCharacter.Text = "Decimal point character:"
         '
         'ComboBox_DecimalPointChar
         '
@@ -180,7 +180,7 @@ Partial Class UC_AppSettings0
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle)
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
         Me.TableLayoutPanel1.Controls.Add(Me.ComboBox_DecimalPointChar, 1, 0)
-        Me.TableLayoutPanel1.Controls.Add(Me.Lable_DecimalPointCharacter, 0, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.Label_DecimalPointCharacter, 0, 0)
         Me.TableLayoutPanel1.Location = New System.Drawing.Point(4, 170)
         Me.TableLayoutPanel1.Margin = New System.Windows.Forms.Padding(0, 3, 3, 3)
         Me.TableLayoutPanel1.Name = "TableLayoutPanel1"
@@ -218,7 +218,7 @@ Partial Class UC_AppSettings0
     Friend WithEvents CheckBox_SetLanguageBySWx As System.Windows.Forms.CheckBox
     Friend WithEvents CheckBox_RecreatCommandmanagerTabOnEachStart As System.Windows.Forms.CheckBox
     Friend WithEvents CheckBox_RecreatCommandmanagerTabOnNextStart As System.Windows.Forms.CheckBox
-    Friend WithEvents Lable_DecimalPointCharacter As System.Windows.Forms.Label
+    Friend WithEvents Label_DecimalPointCharacter As System.Windows.Forms.Label
     Friend WithEvents ComboBox_DecimalPointChar As System.Windows.Forms.ComboBox
     Friend WithEvents GroupBox_Logging As System.Windows.Forms.GroupBox
     Friend WithEvents CheckBox_AppendToLogFile As System.Windows.Forms.CheckBox

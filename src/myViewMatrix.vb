@@ -65,7 +65,7 @@ Public Class myViewMatrix
     ''' The document must have an active view. The inverse of the view orientation is read, and only
     ''' its first nine entries, the rotation part, are copied; translation and scale are dropped.
     ''' </summary>
-    Public Sub CaptureFromCurentView(ByRef swModelIn As SolidWorks.Interop.sldworks.ModelDoc2)
+    Public Sub CaptureFromCurrentView(ByRef swModelIn As SolidWorks.Interop.sldworks.ModelDoc2)
         'Get Matrix
         Dim Matrix = DirectCast(DirectCast(swModelIn.ActiveView, SolidWorks.Interop.sldworks.ModelView).Orientation3.Inverse, SolidWorks.Interop.sldworks.MathTransform)
 

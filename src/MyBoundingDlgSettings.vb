@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Working state of the bounding dialog. Lengths are held in metres once Init has run.
 ''' </summary>
-Public Class MyBoundingDlgSettigs
+Public Class MyBoundingDlgSettings
 #Region "    Public Variables"
     ''' <summary>
     ''' VB bounds are upper indices: 3, 3, 2 and 4 entries. Entry i maps combobox item i to its enum
