@@ -217,20 +217,18 @@ Public Class BoundingDialogBox
 
         'BOUNDING SHAPE
         'Add the Group Box
-        Dim controlType, Options As Integer
-        controlType = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
-        m_Group_BoundingShape = private_PMPage.AddGroupBox(m_IDGroup_BoundingShape, sStr.BoundingShape_GroupName.ts(), controlType)
+        Dim groupBoxOptions, Options As Integer
+        groupBoxOptions = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
+        m_Group_BoundingShape = private_PMPage.AddGroupBox(m_IDGroup_BoundingShape, sStr.BoundingShape_GroupName.ts(), groupBoxOptions)
 
         'Add the Option controls
-        Dim StartIdx As Integer = 0
+        Dim controlType As Integer = 0
         Dim controlId As Integer = m_IDOption_Box
-        ' StartIdx carries the control type passed to AddControl. Width is passed as AddControl's
-        ' alignment argument; pixel widths are set afterwards through the control's Width
-        ' property.
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Option)
+        ' Pixel widths are set afterwards through the control's Width property.
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Option)
         Options = 3
-        Dim Width As Integer = 1
-        m_Option_Box = m_Group_BoundingShape.AddControl(controlId, CType(StartIdx, Short), sStr.BoundingShape_OptionBox_Caption.ts(), CType(Width, Short), Options, sStr.BoundingShape_OptionBox_Tip.ts())
+        Dim leftAlign As Integer = 1
+        m_Option_Box = m_Group_BoundingShape.AddControl(controlId, CType(controlType, Short), sStr.BoundingShape_OptionBox_Caption.ts(), CType(leftAlign, Short), Options, sStr.BoundingShape_OptionBox_Tip.ts())
         ' FirstInGroup starts the radio group, so the box and cylinder options exclude each other.
         m_Option_Box.Style = swPropMgrPageOptionStyle_e.swPropMgrPageOptionStyle_FirstInGroup
         If m_Option_Box IsNot Nothing Then
@@ -240,10 +238,10 @@ Public Class BoundingDialogBox
         End If
 
         controlId = m_IDOption_Cylinder
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Option)
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Option)
         Options = 7
-        Width = 1
-        m_Option_Cylinder = m_Group_BoundingShape.AddControl(controlId, CType(StartIdx, Short), sStr.BoundingShape_OptionCylinder_Caption.ts(), CType(Width, Short), Options, sStr.BoundingShape_OptionCylinder_Tip.ts())
+        leftAlign = 1
+        m_Option_Cylinder = m_Group_BoundingShape.AddControl(controlId, CType(controlType, Short), sStr.BoundingShape_OptionCylinder_Caption.ts(), CType(leftAlign, Short), Options, sStr.BoundingShape_OptionCylinder_Tip.ts())
 
         ' Both options share Top 0 and sit at Left 2 and 70, on one row. An unknown stored shape
         ' falls back to Box.
@@ -262,23 +260,23 @@ Public Class BoundingDialogBox
 
         'PARTS TO INCLUDE
         If DlgSettingsIn.AssemblyCase Then
-            controlType = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
-            m_Group_PartsToInclude = private_PMPage.AddGroupBox(m_IDGroup_PartsToInclude, sStr.PartsToInclude_GroupName.ts(), controlType)
+            groupBoxOptions = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
+            m_Group_PartsToInclude = private_PMPage.AddGroupBox(m_IDGroup_PartsToInclude, sStr.PartsToInclude_GroupName.ts(), groupBoxOptions)
 
             'Checkbox
-            StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Checkbox)
-            Width = 2
+            controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Checkbox)
+            leftAlign = 2
             controlId = m_IDCheckbox_AllParts
             Options = 3
-            m_Checkbox_AllParts = m_Group_PartsToInclude.AddControl(controlId, CType(StartIdx, Short), sStr.PartsToInclude_CheckboxAllParts_Caption.ts(), CType(Width, Short), Options, sStr.PartsToInclude_CheckboxAllParts_Tip.ts())
+            m_Checkbox_AllParts = m_Group_PartsToInclude.AddControl(controlId, CType(controlType, Short), sStr.PartsToInclude_CheckboxAllParts_Caption.ts(), CType(leftAlign, Short), Options, sStr.PartsToInclude_CheckboxAllParts_Tip.ts())
             m_Checkbox_AllParts.Checked = DlgSettingsIn.AllParts
 
             'Selection Box
-            StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Selectionbox)
-            Width = 1
+            controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Selectionbox)
+            leftAlign = 1
             controlId = m_IDSelectionbox_Parts
             Options = 3
-            m_Selectionbox_Parts = m_Group_PartsToInclude.AddControl(controlId, CType(StartIdx, Short), sStr.PartsToInclude_SelectionboxParts_Caption.ts(), CType(Width, Short), Options, sStr.PartsToInclude_SelectionboxParts_Tip.ts())
+            m_Selectionbox_Parts = m_Group_PartsToInclude.AddControl(controlId, CType(controlType, Short), sStr.PartsToInclude_SelectionboxParts_Caption.ts(), CType(leftAlign, Short), Options, sStr.PartsToInclude_SelectionboxParts_Tip.ts())
 
             If m_Selectionbox_Parts IsNot Nothing Then
                 ' Only components can be picked, and AllowMultipleSelectOfSameEntity below keeps a
@@ -304,15 +302,15 @@ Public Class BoundingDialogBox
         End If
 
         'INPUT GEOMETRY
-        controlType = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
-        m_Group_InputGeometry = private_PMPage.AddGroupBox(m_IDGroup_InputGeometry, sStr.InputGeometry_GroupName.ts(), controlType)
+        groupBoxOptions = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
+        m_Group_InputGeometry = private_PMPage.AddGroupBox(m_IDGroup_InputGeometry, sStr.InputGeometry_GroupName.ts(), groupBoxOptions)
 
         'Combobox
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Combobox)
-        Width = 2
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Combobox)
+        leftAlign = 2
         controlId = m_IDCombobox_InputGeometry
         Options = CInt(swAddControlOptions_e.swControlOptions_Visible Or swAddControlOptions_e.swControlOptions_Enabled)
-        m_Combobox_InputGeometry = m_Group_InputGeometry.AddControl(controlId, CType(StartIdx, Short), sStr.InputGeometry_ComboboxInputGeometry_Caption.ts(), CType(Width, Short), Options, sStr.InputGeometry_ComboboxInputGeometry_Tip.ts())
+        m_Combobox_InputGeometry = m_Group_InputGeometry.AddControl(controlId, CType(controlType, Short), sStr.InputGeometry_ComboboxInputGeometry_Caption.ts(), CType(leftAlign, Short), Options, sStr.InputGeometry_ComboboxInputGeometry_Tip.ts())
 
         If m_Combobox_InputGeometry IsNot Nothing Then
             Dim aItems(2) As String
@@ -336,15 +334,15 @@ Public Class BoundingDialogBox
 
         'WHERE TO CREATE FEATURE
         If DlgSettingsIn.AssemblyCase Then
-            controlType = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
-            m_Group_WhereToCreateFeature = private_PMPage.AddGroupBox(m_IDGroup_WhereToCreateFeature, sStr.WhereToCreateFeature_GroupName.ts(), controlType)
+            groupBoxOptions = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
+            m_Group_WhereToCreateFeature = private_PMPage.AddGroupBox(m_IDGroup_WhereToCreateFeature, sStr.WhereToCreateFeature_GroupName.ts(), groupBoxOptions)
 
             'Combobox
-            StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Combobox)
-            Width = 2
+            controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Combobox)
+            leftAlign = 2
             controlId = m_IDCombobox_WhereToCreateFeature
             Options = 3
-            m_Combobox_WhereToCreateFeature = m_Group_WhereToCreateFeature.AddControl(controlId, CType(StartIdx, Short), sStr.WhereToCreateFeature_Combobox_Caption.ts(), CType(Width, Short), Options, sStr.WhereToCreateFeature_Combobox_Tip.ts())
+            m_Combobox_WhereToCreateFeature = m_Group_WhereToCreateFeature.AddControl(controlId, CType(controlType, Short), sStr.WhereToCreateFeature_Combobox_Caption.ts(), CType(leftAlign, Short), Options, sStr.WhereToCreateFeature_Combobox_Tip.ts())
             If m_Combobox_WhereToCreateFeature IsNot Nothing Then
                 Dim aItems(1) As String
                 aItems(0) = sStr.WhereToCreateFeature_Combobox_ItemTopAssemblyLevel.ts()
@@ -361,15 +359,15 @@ Public Class BoundingDialogBox
         End If
 
         'BOUNDING ORIENTATION
-        controlType = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
-        m_Group_BoundingOrientation = private_PMPage.AddGroupBox(m_IDGroup_BoundingOrientation, sStr.BoundingOrientation_GroupName.ts(), controlType)
+        groupBoxOptions = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
+        m_Group_BoundingOrientation = private_PMPage.AddGroupBox(m_IDGroup_BoundingOrientation, sStr.BoundingOrientation_GroupName.ts(), groupBoxOptions)
 
         'Combobox
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Combobox)
-        Width = 2
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Combobox)
+        leftAlign = 2
         controlId = m_IDCombobox_BoundingOrientation
         Options = 3
-        m_Combobox_BoundingOrientation = m_Group_BoundingOrientation.AddControl(controlId, CType(StartIdx, Short), sStr.BoundingOrientation_ComboboxBoundingOrientation_Caption.ts(), CType(Width, Short), Options, sStr.BoundingOrientation_ComboboxBoundingOrientation_Tip.ts())
+        m_Combobox_BoundingOrientation = m_Group_BoundingOrientation.AddControl(controlId, CType(controlType, Short), sStr.BoundingOrientation_ComboboxBoundingOrientation_Caption.ts(), CType(leftAlign, Short), Options, sStr.BoundingOrientation_ComboboxBoundingOrientation_Tip.ts())
         If m_Combobox_BoundingOrientation IsNot Nothing Then
             Dim aItems(3) As String
             aItems(0) = sStr.BoundingOrientation_ComboboxBoundingOrientation_ItemModelView.ts()
@@ -385,11 +383,11 @@ Public Class BoundingDialogBox
         End If
 
         'Selection box
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Selectionbox)
-        Width = 1
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Selectionbox)
+        leftAlign = 1
         controlId = m_IDSelectionbox_CoordinateSystem
         Options = 3
-        m_Selectionbox_CoordinateSystem = m_Group_BoundingOrientation.AddControl(controlId, CType(StartIdx, Short), sStr.BoundingOrientation_SelectionboxCoordSys_Caption.ts(), CType(Width, Short), Options, sStr.BoundingOrientation_SelectionboxCoordSys_Tip.ts())
+        m_Selectionbox_CoordinateSystem = m_Group_BoundingOrientation.AddControl(controlId, CType(controlType, Short), sStr.BoundingOrientation_SelectionboxCoordSys_Caption.ts(), CType(leftAlign, Short), Options, sStr.BoundingOrientation_SelectionboxCoordSys_Tip.ts())
         If m_Selectionbox_CoordinateSystem IsNot Nothing Then
             Dim aFilters(0) As Integer
             aFilters(0) = CInt(swSelectType_e.swSelCOORDSYS)
@@ -407,11 +405,11 @@ Public Class BoundingDialogBox
         End If
 
         'Textbox
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Textbox)
-        Width = 2
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Textbox)
+        leftAlign = 2
         controlId = m_IDTextbox_Matrix
         Options = 3
-        m_Textbox_Matrix = m_Group_BoundingOrientation.AddControl(controlId, CType(StartIdx, Short), sStr.BoundingOrientation_TextboxMatrix_Caption.ts(), CType(Width, Short), Options, sStr.BoundingOrientation_TextboxMatrix_Tip.ts())
+        m_Textbox_Matrix = m_Group_BoundingOrientation.AddControl(controlId, CType(controlType, Short), sStr.BoundingOrientation_TextboxMatrix_Caption.ts(), CType(leftAlign, Short), Options, sStr.BoundingOrientation_TextboxMatrix_Tip.ts())
         If m_Textbox_Matrix IsNot Nothing Then
             m_Textbox_Matrix.Height = 30
             ' The matrix text is read-only for the user. It changes only through the ViewMatrix
@@ -424,11 +422,11 @@ Public Class BoundingDialogBox
         End If
 
         'Button
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Button)
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Button)
         controlId = m_IDButton_CaptureMatrix
         Options = 3
-        Width = 2
-        m_Button_CaptureMatrix = m_Group_BoundingOrientation.AddControl(controlId, CType(StartIdx, Short), sStr.BoundingOrientation_ButtonCaptureMatrix_Caption.ts(), CType(Width, Short), Options, sStr.BoundingOrientation_ButtonCaptureMatrix_Tip.ts())
+        leftAlign = 2
+        m_Button_CaptureMatrix = m_Group_BoundingOrientation.AddControl(controlId, CType(controlType, Short), sStr.BoundingOrientation_ButtonCaptureMatrix_Caption.ts(), CType(leftAlign, Short), Options, sStr.BoundingOrientation_ButtonCaptureMatrix_Tip.ts())
         If m_Button_CaptureMatrix IsNot Nothing Then
             If DlgSettingsIn.BoundingOrientation <> MyConst.myBoundingOrientation.Matrix Then
                 m_Button_CaptureMatrix.Visible = False
@@ -436,15 +434,15 @@ Public Class BoundingDialogBox
         End If
 
         'GENERATED GEOMETRY
-        controlType = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
-        m_Group_GeneratedGeometry = private_PMPage.AddGroupBox(m_IDGroup_GeneratedGeometry, sStr.GeneratedGeometry_GroupName.ts(), controlType)
+        groupBoxOptions = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
+        m_Group_GeneratedGeometry = private_PMPage.AddGroupBox(m_IDGroup_GeneratedGeometry, sStr.GeneratedGeometry_GroupName.ts(), groupBoxOptions)
 
         'Combobox
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Combobox)
-        Width = 2
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Combobox)
+        leftAlign = 2
         controlId = m_IDCombobox_GeneratedGeometry
         Options = 3
-        m_Combobox_GeneratedGeometry = m_Group_GeneratedGeometry.AddControl(controlId, CType(StartIdx, Short), sStr.GeneratedGeometry_ComboboxGeneratedGeometry_Caption.ts(), CType(Width, Short), Options, sStr.GeneratedGeometry_ComboboxGeneratedGeometry_Tip.ts())
+        m_Combobox_GeneratedGeometry = m_Group_GeneratedGeometry.AddControl(controlId, CType(controlType, Short), sStr.GeneratedGeometry_ComboboxGeneratedGeometry_Caption.ts(), CType(leftAlign, Short), Options, sStr.GeneratedGeometry_ComboboxGeneratedGeometry_Tip.ts())
         If m_Combobox_GeneratedGeometry IsNot Nothing Then
             Dim aItems() As String
 
@@ -480,11 +478,11 @@ Public Class BoundingDialogBox
         End If
 
         'Checkbox
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Checkbox)
-        Width = 2
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Checkbox)
+        leftAlign = 2
         controlId = m_IDCheckbox_HideGeometry
         Options = 3
-        m_Checkbox_HideGeometry = m_Group_GeneratedGeometry.AddControl(controlId, CType(StartIdx, Short), sStr.GeneratedGeometry_CheckboxHideGeometry_Caption.ts(), CType(Width, Short), Options, sStr.GeneratedGeometry_CheckboxHideGeometry_Tip.ts())
+        m_Checkbox_HideGeometry = m_Group_GeneratedGeometry.AddControl(controlId, CType(controlType, Short), sStr.GeneratedGeometry_CheckboxHideGeometry_Caption.ts(), CType(leftAlign, Short), Options, sStr.GeneratedGeometry_CheckboxHideGeometry_Tip.ts())
         m_Checkbox_HideGeometry.Checked = DlgSettingsIn.HideGeometry
         ' HideGeometry is forced off and locked whenever None is selected.
         ' Combobox_GeneratedGeometry_ItemChanged applies the same rule on later changes.
@@ -494,32 +492,32 @@ Public Class BoundingDialogBox
         End If
 
         'OPTIONS
-        controlType = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
-        m_Group_Options = private_PMPage.AddGroupBox(m_IDGroup_Options, sStr.Options_GroupName.ts(), controlType)
+        groupBoxOptions = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
+        m_Group_Options = private_PMPage.AddGroupBox(m_IDGroup_Options, sStr.Options_GroupName.ts(), groupBoxOptions)
 
         'Checkbox
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Checkbox)
-        Width = 2
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Checkbox)
+        leftAlign = 2
         controlId = m_IDCheckbox_AlwaysAtEnd
         Options = 3
-        m_Checkbox_AlwaysAtEnd = m_Group_Options.AddControl(controlId, CType(StartIdx, Short), sStr.Options_CheckboxAlwaysAtEnd_Caption.ts(), CType(Width, Short), Options, sStr.Options_CheckboxAlwaysAtEnd_Tip.ts())
+        m_Checkbox_AlwaysAtEnd = m_Group_Options.AddControl(controlId, CType(controlType, Short), sStr.Options_CheckboxAlwaysAtEnd_Caption.ts(), CType(leftAlign, Short), Options, sStr.Options_CheckboxAlwaysAtEnd_Tip.ts())
         m_Checkbox_AlwaysAtEnd.Checked = DlgSettingsIn.AlwaysAtEnd
         If cmdStateIn = MyConst.swMyPageCmdState.swCmdEdit Then
             m_Checkbox_AlwaysAtEnd.Enabled = False
         End If
 
         'ROUND DIMENSION UP
-        controlType = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox Or swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
-        m_Group_RoundDimensionsUp = private_PMPage.AddGroupBox(m_IDGroup_RoundDimensionsUp, sStr.RoundDimensionsUp_GroupName.ts(), controlType)
+        groupBoxOptions = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox Or swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
+        m_Group_RoundDimensionsUp = private_PMPage.AddGroupBox(m_IDGroup_RoundDimensionsUp, sStr.RoundDimensionsUp_GroupName.ts(), groupBoxOptions)
         m_Group_RoundDimensionsUp.Checked = DlgSettingsIn.RoundDimensionsUp
         m_Group_RoundDimensionsUp.Expanded = True
 
         'Numberbox
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
-        Width = 1
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
+        leftAlign = 1
         controlId = m_IDNumberbox_RoundStepValue
         Options = 3
-        m_Numberbox_RoundStepValue = m_Group_RoundDimensionsUp.AddControl(controlId, CType(StartIdx, Short), sStr.RoundDimensionsUp_NumberboxRound_Caption.ts(), CType(Width, Short), Options, sStr.RoundDimensionsUp_NumberboxRound_Tip.ts())
+        m_Numberbox_RoundStepValue = m_Group_RoundDimensionsUp.AddControl(controlId, CType(controlType, Short), sStr.RoundDimensionsUp_NumberboxRound_Caption.ts(), CType(leftAlign, Short), Options, sStr.RoundDimensionsUp_NumberboxRound_Tip.ts())
         If m_Numberbox_RoundStepValue IsNot Nothing Then
             ' The rounding step accepts 0 to 1 inclusive, in steps of 0.0001.
             m_Numberbox_RoundStepValue.SetRange(swNumberboxUnitType_e.swNumberBox_UnitlessDouble, 0.0, 1.0, 0.0001, True)
@@ -534,21 +532,21 @@ Public Class BoundingDialogBox
         End If
 
         'EXTENSIONS
-        controlType = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox Or swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
-        m_Group_Extensions = private_PMPage.AddGroupBox(m_IDGroup_Extensions, sStr.Extensions_GroupName.ts(), controlType)
+        groupBoxOptions = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox Or swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
+        m_Group_Extensions = private_PMPage.AddGroupBox(m_IDGroup_Extensions, sStr.Extensions_GroupName.ts(), groupBoxOptions)
         m_Group_Extensions.Checked = DlgSettingsIn.UseExtensions
         m_Group_Extensions.Expanded = True
 
         '+X'
         Dim labelPosition As Integer = 0
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Label)
-        Width = 1
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Label)
+        leftAlign = 1
         controlId = m_IDLabel_Xplus
         Options = 3
         ' Labels and number boxes are placed in pairs by Top. The +/- boxes of one axis sit 15
         ' apart, and axis pairs are 40 apart (0/15, 40/55, 80/95). labelPosition shifts every
         ' label at once relative to its box.
-        m_Label_Xplus = m_Group_Extensions.AddControl(controlId, CType(StartIdx, Short), " " & "+X", CType(Width, Short), Options, "+X")
+        m_Label_Xplus = m_Group_Extensions.AddControl(controlId, CType(controlType, Short), " " & "+X", CType(leftAlign, Short), Options, "+X")
         If m_Label_Xplus IsNot Nothing Then
             m_Label_Xplus.Top = 0 + labelPosition
             m_Label_Xplus.Left = 0
@@ -557,11 +555,11 @@ Public Class BoundingDialogBox
         End If
 
         'Numberbox
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
-        Width = 2
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
+        leftAlign = 2
         controlId = m_IDNumberbox_Xplus
         Options = 3
-        m_Numberbox_Xplus = m_Group_Extensions.AddControl(controlId, CType(StartIdx, Short), sStr.Extensions_NumberboxXplus_Caption.ts(), CType(Width, Short), Options, sStr.Extensions_NumberboxXplus_Tip.ts())
+        m_Numberbox_Xplus = m_Group_Extensions.AddControl(controlId, CType(controlType, Short), sStr.Extensions_NumberboxXplus_Caption.ts(), CType(leftAlign, Short), Options, sStr.Extensions_NumberboxXplus_Tip.ts())
 
         If m_Numberbox_Xplus IsNot Nothing Then
             ' Extension values are unitless, accepted from -1 to 1 inclusive, with a step of
@@ -573,11 +571,11 @@ Public Class BoundingDialogBox
         End If
 
         '"-X"
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Label)
-        Width = 1
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Label)
+        leftAlign = 1
         controlId = m_IDLabel_Xminus
         Options = 3
-        m_Label_Xminus = m_Group_Extensions.AddControl(controlId, CType(StartIdx, Short), " " & "-X", CType(Width, Short), Options, "-X")
+        m_Label_Xminus = m_Group_Extensions.AddControl(controlId, CType(controlType, Short), " " & "-X", CType(leftAlign, Short), Options, "-X")
         If m_Label_Xminus IsNot Nothing Then
             m_Label_Xminus.Top = 15 + labelPosition
             m_Label_Xminus.Left = 2
@@ -586,11 +584,11 @@ Public Class BoundingDialogBox
         End If
 
         'Numberbox
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
-        Width = 2
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
+        leftAlign = 2
         controlId = m_IDNumberbox_Xminus
         Options = 7
-        m_Numberbox_Xminus = m_Group_Extensions.AddControl(controlId, CType(StartIdx, Short), sStr.Extensions_NumberboxXminus_Caption.ts(), CType(Width, Short), Options, sStr.Extensions_NumberboxXminus_Tip.ts())
+        m_Numberbox_Xminus = m_Group_Extensions.AddControl(controlId, CType(controlType, Short), sStr.Extensions_NumberboxXminus_Caption.ts(), CType(leftAlign, Short), Options, sStr.Extensions_NumberboxXminus_Tip.ts())
 
         If m_Numberbox_Xminus IsNot Nothing Then
             m_Numberbox_Xminus.SetRange(swNumberboxUnitType_e.swNumberBox_UnitlessDouble, -1.0, 1.0, 0.001, True)
@@ -600,11 +598,11 @@ Public Class BoundingDialogBox
         End If
 
         '+Y'
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Label)
-        Width = 1
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Label)
+        leftAlign = 1
         controlId = m_IDLabel_Yplus
         Options = 3
-        m_Label_Yplus = m_Group_Extensions.AddControl(controlId, CType(StartIdx, Short), " " & "+Y", CType(Width, Short), Options, "+Y")
+        m_Label_Yplus = m_Group_Extensions.AddControl(controlId, CType(controlType, Short), " " & "+Y", CType(leftAlign, Short), Options, "+Y")
         If m_Label_Yplus IsNot Nothing Then
             m_Label_Yplus.Top = 40 + labelPosition
             m_Label_Yplus.Left = 0
@@ -613,11 +611,11 @@ Public Class BoundingDialogBox
         End If
 
         'Numberbox
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
-        Width = 2
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
+        leftAlign = 2
         controlId = m_IDNumberbox_Yplus
         Options = 3
-        m_Numberbox_Yplus = m_Group_Extensions.AddControl(controlId, CType(StartIdx, Short), sStr.Extensions_NumberboxYplus_Caption.ts(), CType(Width, Short), Options, sStr.Extensions_NumberboxYplus_Tip.ts())
+        m_Numberbox_Yplus = m_Group_Extensions.AddControl(controlId, CType(controlType, Short), sStr.Extensions_NumberboxYplus_Caption.ts(), CType(leftAlign, Short), Options, sStr.Extensions_NumberboxYplus_Tip.ts())
 
         If m_Numberbox_Yplus IsNot Nothing Then
             m_Numberbox_Yplus.SetRange(swNumberboxUnitType_e.swNumberBox_UnitlessDouble, -1.0, 1.0, 0.001, True)
@@ -627,11 +625,11 @@ Public Class BoundingDialogBox
         End If
 
         '-Y'
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Label)
-        Width = 1
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Label)
+        leftAlign = 1
         controlId = m_IDLabel_Yminus
         Options = 3
-        m_Label_Yminus = m_Group_Extensions.AddControl(controlId, CType(StartIdx, Short), " " & "-Y", CType(Width, Short), Options, "-Y")
+        m_Label_Yminus = m_Group_Extensions.AddControl(controlId, CType(controlType, Short), " " & "-Y", CType(leftAlign, Short), Options, "-Y")
         If m_Label_Yminus IsNot Nothing Then
             m_Label_Yminus.Top = 55 + labelPosition
             m_Label_Yminus.Left = 2
@@ -640,11 +638,11 @@ Public Class BoundingDialogBox
         End If
 
         'Numberbox
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
-        Width = 2
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
+        leftAlign = 2
         controlId = m_IDNumberbox_Yminus
         Options = 7
-        m_Numberbox_Yminus = m_Group_Extensions.AddControl(controlId, CType(StartIdx, Short), sStr.Extensions_NumberboxYminus_Caption.ts(), CType(Width, Short), Options, sStr.Extensions_NumberboxYminus_Tip.ts())
+        m_Numberbox_Yminus = m_Group_Extensions.AddControl(controlId, CType(controlType, Short), sStr.Extensions_NumberboxYminus_Caption.ts(), CType(leftAlign, Short), Options, sStr.Extensions_NumberboxYminus_Tip.ts())
 
         If m_Numberbox_Yminus IsNot Nothing Then
             m_Numberbox_Yminus.SetRange(swNumberboxUnitType_e.swNumberBox_UnitlessDouble, -1.0, 1.0, 0.001, True)
@@ -654,11 +652,11 @@ Public Class BoundingDialogBox
         End If
 
         '+Z'
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Label)
-        Width = 1
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Label)
+        leftAlign = 1
         controlId = m_IDLabel_Zplus
         Options = 3
-        m_Label_Zplus = m_Group_Extensions.AddControl(controlId, CType(StartIdx, Short), " " & "+Z", CType(Width, Short), Options, "+Z")
+        m_Label_Zplus = m_Group_Extensions.AddControl(controlId, CType(controlType, Short), " " & "+Z", CType(leftAlign, Short), Options, "+Z")
         If m_Label_Zplus IsNot Nothing Then
             m_Label_Zplus.Top = 80 + labelPosition
             m_Label_Zplus.Left = 0
@@ -667,11 +665,11 @@ Public Class BoundingDialogBox
         End If
 
         'Numberbox
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
-        Width = 2
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
+        leftAlign = 2
         controlId = m_IDNumberbox_Zplus
         Options = 3
-        m_Numberbox_Zplus = m_Group_Extensions.AddControl(controlId, CType(StartIdx, Short), sStr.Extensions_NumberboxZplus_Caption.ts(), CType(Width, Short), Options, sStr.Extensions_NumberboxZplus_Tip.ts())
+        m_Numberbox_Zplus = m_Group_Extensions.AddControl(controlId, CType(controlType, Short), sStr.Extensions_NumberboxZplus_Caption.ts(), CType(leftAlign, Short), Options, sStr.Extensions_NumberboxZplus_Tip.ts())
 
         If m_Numberbox_Zplus IsNot Nothing Then
             m_Numberbox_Zplus.SetRange(swNumberboxUnitType_e.swNumberBox_UnitlessDouble, -1.0, 1.0, 0.001, True)
@@ -681,11 +679,11 @@ Public Class BoundingDialogBox
         End If
 
         '-Z'
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Label)
-        Width = 1
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Label)
+        leftAlign = 1
         controlId = m_IDLabel_Zminus
         Options = 3
-        m_Label_Zminus = m_Group_Extensions.AddControl(controlId, CType(StartIdx, Short), " " & "-Z", CType(Width, Short), Options, "-Z")
+        m_Label_Zminus = m_Group_Extensions.AddControl(controlId, CType(controlType, Short), " " & "-Z", CType(leftAlign, Short), Options, "-Z")
         If m_Label_Zminus IsNot Nothing Then
             m_Label_Zminus.Top = 95 + labelPosition
             m_Label_Zminus.Left = 2
@@ -694,11 +692,11 @@ Public Class BoundingDialogBox
         End If
 
         'Numberbox
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
-        Width = 2
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
+        leftAlign = 2
         controlId = m_IDNumberbox_Zminus
         Options = 7
-        m_Numberbox_Zminus = m_Group_Extensions.AddControl(controlId, CType(StartIdx, Short), sStr.Extensions_NumberboxZminus_Caption.ts(), CType(Width, Short), Options, sStr.Extensions_NumberboxZminus_Tip.ts())
+        m_Numberbox_Zminus = m_Group_Extensions.AddControl(controlId, CType(controlType, Short), sStr.Extensions_NumberboxZminus_Caption.ts(), CType(leftAlign, Short), Options, sStr.Extensions_NumberboxZminus_Tip.ts())
 
         If m_Numberbox_Zminus IsNot Nothing Then
             m_Numberbox_Zminus.SetRange(swNumberboxUnitType_e.swNumberBox_UnitlessDouble, -1.0, 1.0, 0.001, True)
@@ -708,13 +706,13 @@ Public Class BoundingDialogBox
         End If
 
         'Radius R
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Label)
-        Width = 1
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Label)
+        leftAlign = 1
         controlId = m_IDLabel_Radius
         Options = 3
         ' The radius label and box share Top 0 with +X. They never show at the same time, because
         ' Enabled_ExtensionValues shows either the X/Y pairs or the radius.
-        m_Label_Radius = m_Group_Extensions.AddControl(controlId, CType(StartIdx, Short), "   " & "R", CType(Width, Short), Options, sStr.Extensions_LabelRadius_tip.ts())
+        m_Label_Radius = m_Group_Extensions.AddControl(controlId, CType(controlType, Short), "   " & "R", CType(leftAlign, Short), Options, sStr.Extensions_LabelRadius_tip.ts())
         If m_Label_Radius IsNot Nothing Then
             m_Label_Radius.Top = 0 + labelPosition
             m_Label_Radius.Left = 0
@@ -723,12 +721,12 @@ Public Class BoundingDialogBox
         End If
 
         'Numberbox
-        StartIdx = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
-        Width = 2
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
+        leftAlign = 2
         controlId = m_IDNumberbox_Radius
         Options = 7
 
-        m_Numberbox_Radius = m_Group_Extensions.AddControl(controlId, CType(StartIdx, Short), sStr.Extensions_NumberboxRadius_Caption.ts(), CType(Width, Short), Options, sStr.Extensions_NumberboxRadius_Tip.ts())
+        m_Numberbox_Radius = m_Group_Extensions.AddControl(controlId, CType(controlType, Short), sStr.Extensions_NumberboxRadius_Caption.ts(), CType(leftAlign, Short), Options, sStr.Extensions_NumberboxRadius_Tip.ts())
 
         If m_Numberbox_Radius IsNot Nothing Then
             m_Numberbox_Radius.SetRange(swNumberboxUnitType_e.swNumberBox_UnitlessDouble, -1.0, 1.0, 0.001, True)

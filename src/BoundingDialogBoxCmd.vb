@@ -62,7 +62,7 @@ Public Class BoundingDialogBoxCmd
     ''' <param name="feature"></param> Feature to be edited.
     ''' <remarks></remarks>
     Sub ReadFeatureDlgSettings(ByVal feature As Feature, ByVal DocTypeIn As swDocumentTypes_e)
-        Dim units As String
+        Dim valueText As String
         Dim i As Integer
 
         _DlgSettings.Init(DocTypeIn)
@@ -90,30 +90,30 @@ Public Class BoundingDialogBoxCmd
         If (Not Selections Is Nothing) Then
             For i = 0 To UBound(Selections)
                 If Not Selections(i) Is Nothing Then
-                    Dim [type] As Object = selectionMarks(i)
+                    Dim mark As Object = selectionMarks(i)
                     ' The mark decides the slot. An entry whose mark matches none of the known
                     ' marks is skipped.
-                    If [type] = _DlgSettings._SelectionMark_CoordSys Then
+                    If mark = _DlgSettings._SelectionMark_CoordSys Then
                         ''' ----- Coordinate System ------
                         m_coordsysSel = Selections(i)
                         m_coordsysSelMark = selectionMarks(i)
                         ' Append is True, so each re-selection adds to the earlier ones. Keeping
                         ' the stored mark lets the select handlers find the object by mark again.
                         m_coordsysSel.Select2(True, selectionMarks(i))
-                    ElseIf [type] = _DlgSettings._SelectionMark_Components Then
+                    ElseIf mark = _DlgSettings._SelectionMark_Components Then
                         ''' ----- Components ------
                         m_componentSel.Add(Selections(i))
                         m_componentSelMarks.Add(selectionMarks(i))
                         m_componentSel.Last.Select2(True, selectionMarks(i))
-                    ElseIf [type] = _DlgSettings._SelectionMark_3DsketchBox Then
+                    ElseIf mark = _DlgSettings._SelectionMark_3DsketchBox Then
                         m_3dSketchBoxSel = Selections(i)
                         m_3dSketchBoxSelMark = selectionMarks(i)
                         m_3dSketchBoxSel.Select2(True, selectionMarks(i))
-                    ElseIf [type] = _DlgSettings._SelectionMark_3DsketchCyl Then
+                    ElseIf mark = _DlgSettings._SelectionMark_3DsketchCyl Then
                         m_3dSketchCylSel = Selections(i)
                         m_3dSketchCylSelMark = selectionMarks(i)
                         m_3dSketchCylSel.Select2(True, selectionMarks(i))
-                    ElseIf [type] = _DlgSettings._SelectionMark_3DsketchPoints Then
+                    ElseIf mark = _DlgSettings._SelectionMark_3DsketchPoints Then
                         m_3dSketchPointsSel = Selections(i)
                         m_3dSketchPointsSelMark = selectionMarks(i)
                         m_3dSketchPointsSel.Select2(True, selectionMarks(i))
@@ -139,24 +139,24 @@ Public Class BoundingDialogBoxCmd
         ' The numbers are stored as strings written with the current culture. Val only accepts "."
         ' as the decimal separator: "12,5" becomes "12.5" and reads as 12.5, while Val("12,5")
         ' alone would give 12.
-        m_featData.GetStringByName("Xplus", units)
-        _DlgSettings.Xplus = Val(Replace(units, ",", "."))
-        m_featData.GetStringByName("Xminus", units)
-        _DlgSettings.Xminus = Val(Replace(units, ",", "."))
-        m_featData.GetStringByName("Yplus", units)
-        _DlgSettings.Yplus = Val(Replace(units, ",", "."))
-        m_featData.GetStringByName("Yminus", units)
-        _DlgSettings.Yminus = Val(Replace(units, ",", "."))
-        m_featData.GetStringByName("Zplus", units)
-        _DlgSettings.Zplus = Val(Replace(units, ",", "."))
-        m_featData.GetStringByName("Zminus", units)
-        _DlgSettings.Zminus = Val(Replace(units, ",", "."))
-        m_featData.GetStringByName("Radius", units)
-        _DlgSettings.Radius = Val(Replace(units, ",", "."))
+        m_featData.GetStringByName("Xplus", valueText)
+        _DlgSettings.Xplus = Val(Replace(valueText, ",", "."))
+        m_featData.GetStringByName("Xminus", valueText)
+        _DlgSettings.Xminus = Val(Replace(valueText, ",", "."))
+        m_featData.GetStringByName("Yplus", valueText)
+        _DlgSettings.Yplus = Val(Replace(valueText, ",", "."))
+        m_featData.GetStringByName("Yminus", valueText)
+        _DlgSettings.Yminus = Val(Replace(valueText, ",", "."))
+        m_featData.GetStringByName("Zplus", valueText)
+        _DlgSettings.Zplus = Val(Replace(valueText, ",", "."))
+        m_featData.GetStringByName("Zminus", valueText)
+        _DlgSettings.Zminus = Val(Replace(valueText, ",", "."))
+        m_featData.GetStringByName("Radius", valueText)
+        _DlgSettings.Radius = Val(Replace(valueText, ",", "."))
 
         m_featData.GetIntegerByName("RoundDimensionsUp", _DlgSettings.RoundDimensionsUp)
-        m_featData.GetStringByName("RoundStepValue", units)
-        _DlgSettings.RoundStepValue = Val(Replace(units, ",", "."))
+        m_featData.GetStringByName("RoundStepValue", valueText)
+        _DlgSettings.RoundStepValue = Val(Replace(valueText, ",", "."))
         ' '' ----- Bounding data settings ------
         m_featData.GetIntegerByName("AlwaysAtEnd", _DlgSettings.AlwaysAtEnd)
 
@@ -271,7 +271,7 @@ Public Class BoundingDialogBoxCmd
         Else
             ''' ----------- Create new feature -------------
             Dim Names As New List(Of String)
-            Dim Marks As New List(Of Integer)
+            Dim ParamTypes As New List(Of Integer)
             Dim Values As New List(Of String)
             Dim optionsBitmask As Long
             Dim icons(2) As String
@@ -359,12 +359,12 @@ Public Class BoundingDialogBoxCmd
             Names.Add("BoundingShape") ' option variable name
             ' Mark 2 is used for values read back with GetIntegerByName. Mark 0 is used for those
             ' read with GetStringByName.
-            Marks.Add(2)   'How the variable is used in the dialog box
+            ParamTypes.Add(2)   'How the variable is used in the dialog box
             Values.Add(_DlgSettings.BoundingShape)         ' option value (in string format)   
 
             ' ----- Bounding Geometry Settings -----
             Names.Add("AllParts") ' option variable name
-            Marks.Add(2)
+            ParamTypes.Add(2)
             ' Stored as "1"/"0" so GetIntegerByName returns 1 or 0.
             If _DlgSettings.AllParts Then
                 Values.Add("1")
@@ -373,36 +373,36 @@ Public Class BoundingDialogBoxCmd
             End If
 
             Names.Add("InputGeometry") ' option variable name
-            Marks.Add(2)   'How the variable is used in the dialog box
+            ParamTypes.Add(2)   'How the variable is used in the dialog box
             Values.Add(_DlgSettings.InputGeometry)         ' option value (in string format)   
 
             Names.Add("WhereToCreateFeature") ' option variable name
-            Marks.Add(2)   'How the variable is used in the dialog box
+            ParamTypes.Add(2)   'How the variable is used in the dialog box
             Values.Add(_DlgSettings.WhereToCreateFeature)         ' option value (in string format)   
 
             ' ----- Orientation Axes -----
             Names.Add("BoundingOrientation") ' option variable name
-            Marks.Add(2)   'How the variable is used in the dialog box
+            ParamTypes.Add(2)   'How the variable is used in the dialog box
             Values.Add(_DlgSettings.BoundingOrientation)         ' option value (in string format)   
 
             Names.Add("ViewMatrix") ' option variable name
-            Marks.Add(0)   'How the variable is used in the dialog box
+            ParamTypes.Add(0)   'How the variable is used in the dialog box
             Values.Add(_DlgSettings.ViewMatrix.GetString)         ' option value (in string format)   
 
 
             ' ----- Bounding Data Settings -----
             Names.Add("GeneratedGeometry") ' option variable name
-            Marks.Add(2)  'How the variable is used in the dialog box
+            ParamTypes.Add(2)  'How the variable is used in the dialog box
             Values.Add(_DlgSettings.GeneratedGeometry)         ' option value (in string format)   
             Names.Add("HideGeometry") ' option variable name
-            Marks.Add(2)   'How the variable is used in the dialog box
+            ParamTypes.Add(2)   'How the variable is used in the dialog box
             If _DlgSettings.HideGeometry Then
                 Values.Add("1")
             Else
                 Values.Add("0")
             End If
             Names.Add("UseExtensions") ' option variable name
-            Marks.Add(2)   'How the variable is used in the dialog box
+            ParamTypes.Add(2)   'How the variable is used in the dialog box
             If _DlgSettings.UseExtensions Then
                 Values.Add("1")
             Else
@@ -411,34 +411,34 @@ Public Class BoundingDialogBoxCmd
 
             ' ----- Dimension Offsets -----
             Names.Add("Xplus") ' option variable name
-            Marks.Add(0)   'How the variable is used in the dialog box
+            ParamTypes.Add(0)   'How the variable is used in the dialog box
             Values.Add(_DlgSettings.Xplus.ToString)         ' option value (in string format)   
             Names.Add("Xminus") ' option variable name
-            Marks.Add(0)   'How the variable is used in the dialog box
+            ParamTypes.Add(0)   'How the variable is used in the dialog box
             Values.Add(_DlgSettings.Xminus.ToString)         ' option value (in string format)   
 
             Names.Add("Yplus") ' option variable name
-            Marks.Add(0)   'How the variable is used in the dialog box
+            ParamTypes.Add(0)   'How the variable is used in the dialog box
             Values.Add(_DlgSettings.Yplus.ToString)         ' option value (in string format)   
             Names.Add("Yminus") ' option variable name
-            Marks.Add(0)   'How the variable is used in the dialog box
+            ParamTypes.Add(0)   'How the variable is used in the dialog box
             Values.Add(_DlgSettings.Yminus.ToString)         ' option value (in string format)   
 
             Names.Add("Zplus") ' option variable name
-            Marks.Add(0)   'How the variable is used in the dialog box
+            ParamTypes.Add(0)   'How the variable is used in the dialog box
             Values.Add(_DlgSettings.Zplus.ToString)         ' option value (in string format)   
             Names.Add("Zminus") ' option variable name
-            Marks.Add(0)   'How the variable is used in the dialog box
+            ParamTypes.Add(0)   'How the variable is used in the dialog box
             Values.Add(_DlgSettings.Zminus.ToString)         ' option value (in string format)   
 
             Names.Add("Radius") ' option variable name
-            Marks.Add(0)   'How the variable is used in the dialog box
+            ParamTypes.Add(0)   'How the variable is used in the dialog box
             Values.Add(_DlgSettings.Radius.ToString)         ' option value (in string format)   
 
 
             ' ----- Rounding -----
             Names.Add("RoundDimensionsUp") ' option variable name
-            Marks.Add(2)  'How the variable is used in the dialog box
+            ParamTypes.Add(2)  'How the variable is used in the dialog box
             If _DlgSettings.RoundDimensionsUp Then
                 Values.Add("1")
             Else
@@ -446,12 +446,12 @@ Public Class BoundingDialogBoxCmd
             End If
 
             Names.Add("RoundStepValue") ' option variable name
-            Marks.Add(0)   'How the variable is used in the dialog box
+            ParamTypes.Add(0)   'How the variable is used in the dialog box
             Values.Add(_DlgSettings.RoundStepValue.ToString)         ' option value (in string format)   
 
             ' ' ----- Bounding data settings ------
             Names.Add("AlwaysAtEnd") ' option variable name
-            Marks.Add(2)   'How the variable is used in the dialog box
+            ParamTypes.Add(2)   'How the variable is used in the dialog box
             If _DlgSettings.AlwaysAtEnd Then
                 Values.Add("1")
             Else
@@ -460,10 +460,10 @@ Public Class BoundingDialogBoxCmd
 
             ' Finally, insert the macro feature into the FeatureManager tree
             Dim varNames As Object
-            Dim varMarks As Object
+            Dim varParamTypes As Object
             Dim varValues As Object
             varNames = Names.ToArray()
-            varMarks = Marks.ToArray()
+            varParamTypes = ParamTypes.ToArray()
             varValues = Values.ToArray()
 
 
@@ -493,7 +493,7 @@ Public Class BoundingDialogBoxCmd
             DataContainer.public_BoundaryShape = _DlgSettings.BoundingShape
             ' The second argument must match the add-in's class name. A Nothing result skips all
             ' the visibility work below.
-            m_feature = m_Part.FeatureManager.InsertMacroFeature3("Bounding", "SolidWorks.IxraRix.Utilities.SwAddin", Nothing, varNames, varMarks, varValues, Nothing, Nothing, tmpBody, icons, optionsBitmask)
+            m_feature = m_Part.FeatureManager.InsertMacroFeature3("Bounding", "SolidWorks.IxraRix.Utilities.SwAddin", Nothing, varNames, varParamTypes, varValues, Nothing, Nothing, tmpBody, icons, optionsBitmask)
 
             If _DlgSettings.GeneratedGeometry = MyConst.myGeneratedGeometry.Sketch Then
                 If Not m_feature Is Nothing Then

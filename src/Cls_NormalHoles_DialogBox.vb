@@ -92,39 +92,39 @@ Public Class NormalHolesDialogBox
     End Sub
 
     Sub AddControls()
-        Dim iInt As Integer
-        Dim e As Integer
+        Dim options As Integer
+        Dim controlType As Integer
         Dim leftAlign As Integer
 
         boolstatus = ppage.SetMessage3(sStr.MessageText.ts, CInt(swPropertyManagerPageMessageVisibility.swMessageBoxVisible), _
                                                             CInt(swPropertyManagerPageMessageExpanded.swMessageBoxExpand), sStr.MessageName.ts)
 
         'GroupOne
-        iInt = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Visible) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded)
-        FaceSelectionGroup = ppage.AddGroupBox(FaceSelectionGroupID, sStr.FaceSelectionGroupName.ts, iInt)
+        options = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Visible) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded)
+        FaceSelectionGroup = ppage.AddGroupBox(FaceSelectionGroupID, sStr.FaceSelectionGroupName.ts, options)
         'GroupTwo
-        PointsSelectionGroup = ppage.AddGroupBox(PointsSelectionGroupID, sStr.PointsSelectionGroupName.ts, iInt)
+        PointsSelectionGroup = ppage.AddGroupBox(PointsSelectionGroupID, sStr.PointsSelectionGroupName.ts, options)
 
         'groupTree
-        DiameterGroup = ppage.AddGroupBox(ParametersGroupID, sStr.DiameterGroupName.ts, iInt)
+        DiameterGroup = ppage.AddGroupBox(ParametersGroupID, sStr.DiameterGroupName.ts, options)
         'GroupFour
-        iInt = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
+        options = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
         ' Depth and Start Offset are checkbox groups. Their checked state is read at close: an
         ' unchecked Depth means a through hole, and an unchecked Start Offset means an offset of
         ' 0.
-        DepthGroup = ppage.AddGroupBox(DepthGroupID, sStr.DepthGroupName.ts, iInt)
+        DepthGroup = ppage.AddGroupBox(DepthGroupID, sStr.DepthGroupName.ts, options)
 
-        iInt = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
-        StartOffsetGroup = ppage.AddGroupBox(StartOffsetGroupID, sStr.StartOffsetGroupName.ts, iInt)
+        options = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
+        StartOffsetGroup = ppage.AddGroupBox(StartOffsetGroupID, sStr.StartOffsetGroupName.ts, options)
 
         'Add Controls
 
         'Face Selection
-        e = CInt(swPropertyManagerPageControlType_e.swControlType_Selectionbox)
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Selectionbox)
         leftAlign = CInt(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge)
-        iInt = CInt(swAddControlOptions_e.swControlOptions_Visible) Or CInt(swAddControlOptions_e.swControlOptions_Enabled)
-        FaceSelectionBox = FaceSelectionGroup.AddControl(FaceSelectionBoxID, CShort(e), _
-        sStr.FaceSelectionBoxName.ts, CShort(leftAlign), iInt, _
+        options = CInt(swAddControlOptions_e.swControlOptions_Visible) Or CInt(swAddControlOptions_e.swControlOptions_Enabled)
+        FaceSelectionBox = FaceSelectionGroup.AddControl(FaceSelectionBoxID, CShort(controlType), _
+        sStr.FaceSelectionBoxName.ts, CShort(leftAlign), options, _
         sStr.FaceSelectionBoxPrompt.ts)
 
         ' The one filter allows faces only. With SingleEntityOnly set, the box holds at most one
@@ -144,11 +144,11 @@ Public Class NormalHolesDialogBox
         End If
 
         'Points Selection
-        e = CInt(swPropertyManagerPageControlType_e.swControlType_Selectionbox)
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Selectionbox)
         leftAlign = CInt(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge)
-        iInt = CInt(swAddControlOptions_e.swControlOptions_Visible) Or CInt(swAddControlOptions_e.swControlOptions_Enabled)
-        PointsSelectionBox = PointsSelectionGroup.AddControl(PointsSelectionBoxID, CShort(e), _
-        sStr.PointsSelectionBoxName.ts, CShort(leftAlign), iInt, _
+        options = CInt(swAddControlOptions_e.swControlOptions_Visible) Or CInt(swAddControlOptions_e.swControlOptions_Enabled)
+        PointsSelectionBox = PointsSelectionGroup.AddControl(PointsSelectionBoxID, CShort(controlType), _
+        sStr.PointsSelectionBoxName.ts, CShort(leftAlign), options, _
         sStr.PointsSelectionBoxPrompt.ts)
 
         ' Either individual sketch points or whole sketches may be picked. OnClose expands a
@@ -168,11 +168,11 @@ Public Class NormalHolesDialogBox
         End If
 
         'Diameter
-        e = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
         leftAlign = CInt(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge)
-        iInt = CInt(swAddControlOptions_e.swControlOptions_Visible) Or CInt(swAddControlOptions_e.swControlOptions_Enabled)
-        DiameterBox = DiameterGroup.AddControl(DiameterBoxID, CShort(e), _
-        sStr.DiameterBoxName.ts, CShort(leftAlign), iInt, _
+        options = CInt(swAddControlOptions_e.swControlOptions_Visible) Or CInt(swAddControlOptions_e.swControlOptions_Enabled)
+        DiameterBox = DiameterGroup.AddControl(DiameterBoxID, CShort(controlType), _
+        sStr.DiameterBoxName.ts, CShort(leftAlign), options, _
         sStr.DiameterBoxPrompt.ts)
         If Not DiameterBox Is Nothing Then
             ' Length-unit number boxes work in meters. The range is 0 to 100 inclusive, with steps
@@ -186,11 +186,11 @@ Public Class NormalHolesDialogBox
         End If
 
         'Depth
-        e = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
         leftAlign = CInt(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge)
-        iInt = CInt(swAddControlOptions_e.swControlOptions_Visible) Or CInt(swAddControlOptions_e.swControlOptions_Enabled)
-        DepthBox = DepthGroup.AddControl(DepthBoxID, CShort(e), _
-        sStr.DepthBoxName.ts, CShort(leftAlign), iInt, _
+        options = CInt(swAddControlOptions_e.swControlOptions_Visible) Or CInt(swAddControlOptions_e.swControlOptions_Enabled)
+        DepthBox = DepthGroup.AddControl(DepthBoxID, CShort(controlType), _
+        sStr.DepthBoxName.ts, CShort(leftAlign), options, _
         sStr.DepthBoxPrompt.ts)
         If Not DepthBox Is Nothing Then
             DepthBox.SetRange2(CInt(swNumberboxUnitType_e.swNumberBox_Length), CDbl(0), CDbl(100), True, _
@@ -201,11 +201,11 @@ Public Class NormalHolesDialogBox
         End If
 
         'Offset
-        e = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
+        controlType = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
         leftAlign = CInt(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge)
-        iInt = CInt(swAddControlOptions_e.swControlOptions_Visible) Or CInt(swAddControlOptions_e.swControlOptions_Enabled)
-        StartOffsetBox = StartOffsetGroup.AddControl(StartOffsetBoxID, CShort(e), _
-        sStr.StartOffsetBoxName.ts, CShort(leftAlign), iInt, _
+        options = CInt(swAddControlOptions_e.swControlOptions_Visible) Or CInt(swAddControlOptions_e.swControlOptions_Enabled)
+        StartOffsetBox = StartOffsetGroup.AddControl(StartOffsetBoxID, CShort(controlType), _
+        sStr.StartOffsetBoxName.ts, CShort(leftAlign), options, _
         sStr.StartOffsetBoxPrompt.ts)
         If Not StartOffsetBox Is Nothing Then
             StartOffsetBox.SetRange2(CInt(swNumberboxUnitType_e.swNumberBox_Length), CDbl(0), CDbl(100), True, _

@@ -79,8 +79,8 @@ Public Class CoordSysMatrixDialogBox
         Dim swSelMgr As SelectionMgr
         Dim swObject As Object
         Dim TargetEntity As Entity
-        Dim swFeatureCoordSys As Feature = Nothing
-        Dim swRefFeatureCoordSys As Feature = Nothing
+        Dim swMasterCoordSys As Feature = Nothing
+        Dim swSlaveCoordSys As Feature = Nothing
         Dim swExtension As ModelDocExtension
 
         swModel = iSwApp.ActiveDoc
@@ -101,13 +101,13 @@ Public Class CoordSysMatrixDialogBox
             If Not TargetEntity Is Nothing Then
                 If TargetEntity.GetType = swSelectType_e.swSelCOORDSYS Then
 
-                    If (swRefFeatureCoordSys Is Nothing) Then
-                        swRefFeatureCoordSys = swObject
+                    If (swSlaveCoordSys Is Nothing) Then
+                        swSlaveCoordSys = swObject
                     Else
-                        If Not (swFeatureCoordSys Is Nothing) Then
+                        If Not (swMasterCoordSys Is Nothing) Then
                             GoTo ExitSelectingData
                         Else
-                            swFeatureCoordSys = swObject
+                            swMasterCoordSys = swObject
                         End If
                     End If
                 End If
@@ -118,13 +118,13 @@ ExitSelectingData:
         ' remain.
         swModel.ClearSelection2(True)
 
-        If (swFeatureCoordSys IsNot Nothing) Then
+        If (swMasterCoordSys IsNot Nothing) Then
             'Add First selection
-            swFeatureCoordSys.Select2(True, IDs.m_SelectionBox_MasterCoordSys_Mark)
+            swMasterCoordSys.Select2(True, IDs.m_SelectionBox_MasterCoordSys_Mark)
         End If
-        If (swRefFeatureCoordSys IsNot Nothing) Then
+        If (swSlaveCoordSys IsNot Nothing) Then
             'Add Second selection
-            swRefFeatureCoordSys.Select2(True, IDs.m_SelectionBox_SlaveCoordSys_Mark)
+            swSlaveCoordSys.Select2(True, IDs.m_SelectionBox_SlaveCoordSys_Mark)
         End If
     End Sub
 

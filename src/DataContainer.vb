@@ -7,7 +7,7 @@ Public Module DataContainer
     ''' Directory with Language related files
     ''' </summary>
     Public _LangDir As String
-    Public _AppSettings_FileName As String
+    Public _AppSettingsFilePath As String
 
     Public _AppSettings As New myAppSettings
     ''' <summary>

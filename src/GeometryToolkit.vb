@@ -133,14 +133,14 @@ Public Class GeometryToolkit
 			' After rounding, the vectors are no longer exactly unit length, so the dot product is
 			' divided by the product of their lengths.
 			nL_V1V2Angle = Sqrt(L_V1(0) * L_V1(0) + L_V1(1) * L_V1(1) + L_V1(2) * L_V1(2)) * Sqrt(L_V2(0) * L_V2(0) + L_V2(1) * L_V2(1) + L_V2(2) * L_V2(2))
-			Dim Divider As Double
-			Divider = (L_V2(0) * L_V1(0) + L_V2(1) * L_V1(1) + L_V2(2) * L_V1(2)) / nL_V1V2Angle
+			Dim CosAngle As Double
+			CosAngle = (L_V2(0) * L_V1(0) + L_V2(1) * L_V1(1) + L_V2(2) * L_V1(2)) / nL_V1V2Angle
 			' Rounding can push the cosine slightly past 1 or -1, and Acos returns NaN there.
 			' Values within 0.0000005 of 1 or -1 are set to exactly 1 or -1.
-			If Abs(Round(Divider, 6)) = 1 Then Divider = 1 * Math.Sign(Divider)
+			If Abs(Round(CosAngle, 6)) = 1 Then CosAngle = 1 * Math.Sign(CosAngle)
 			' The result is in radians from 0 to Pi. For example, (1, 0, 0) and (0, 1, 0) give a
 			' cosine of 0 and an angle of Pi/2.
-			nL_V1V2Angle = Acos(Divider)
+			nL_V1V2Angle = Acos(CosAngle)
 		End If
 
 
@@ -233,18 +233,18 @@ Public Class GeometryToolkit
 		LineEPointCoord = MathPointInPartCoordinates(SwApp, EndPoint).ArrayData
 		IntersPointCoord = MathPointInPartCoordinates(SwApp, IntersectionPoint).ArrayData
 
-		Dim lx_Hight As Boolean
-		Dim ly_Hight As Boolean
-		Dim lz_Hight As Boolean
+		Dim lx_InRange As Boolean
+		Dim ly_InRange As Boolean
+		Dim lz_InRange As Boolean
 
 		' Each axis is checked against the range between start and end, inclusive and in either
 		' order. This is a box test with no tolerance. It does not check that the point is on the
 		' line, so pair it with IsPointBelongsToLine.
-		lx_Hight = (LineSPointCoord(0) >= IntersPointCoord(0) And IntersPointCoord(0) >= LineEPointCoord(0)) Or (LineEPointCoord(0) >= IntersPointCoord(0) And IntersPointCoord(0) >= LineSPointCoord(0))
-		ly_Hight = (LineSPointCoord(1) >= IntersPointCoord(1) And IntersPointCoord(1) >= LineEPointCoord(1)) Or (LineEPointCoord(1) >= IntersPointCoord(1) And IntersPointCoord(1) >= LineSPointCoord(1))
-		lz_Hight = (LineSPointCoord(2) >= IntersPointCoord(2) And IntersPointCoord(2) >= LineEPointCoord(2)) Or (LineEPointCoord(2) >= IntersPointCoord(2) And IntersPointCoord(2) >= LineSPointCoord(2))
+		lx_InRange = (LineSPointCoord(0) >= IntersPointCoord(0) And IntersPointCoord(0) >= LineEPointCoord(0)) Or (LineEPointCoord(0) >= IntersPointCoord(0) And IntersPointCoord(0) >= LineSPointCoord(0))
+		ly_InRange = (LineSPointCoord(1) >= IntersPointCoord(1) And IntersPointCoord(1) >= LineEPointCoord(1)) Or (LineEPointCoord(1) >= IntersPointCoord(1) And IntersPointCoord(1) >= LineSPointCoord(1))
+		lz_InRange = (LineSPointCoord(2) >= IntersPointCoord(2) And IntersPointCoord(2) >= LineEPointCoord(2)) Or (LineEPointCoord(2) >= IntersPointCoord(2) And IntersPointCoord(2) >= LineSPointCoord(2))
 
-		If lx_Hight And ly_Hight And lz_Hight Then
+		If lx_InRange And ly_InRange And lz_InRange Then
 			IsBetweenPoints = True
 		Else
 			IsBetweenPoints = False

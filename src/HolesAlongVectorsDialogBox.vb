@@ -25,7 +25,7 @@ Public Class HolesAlongVectorsDialogBox
   Private EndExtensionBox As SldWorks.PropertyManagerPageNumberbox
 
   ''' <summary>
-  ''' Group and control IDs must all differ on one page. GetEndExtensionGroupID returns the
+  ''' Group and control IDs must all differ on one page. GetExtensionGroupID returns the
   ''' extension group's ID.
   ''' </summary>
   Private ParametersGroupID As Integer = 0
@@ -82,10 +82,10 @@ Public Class HolesAlongVectorsDialogBox
     ExtensionGroup = ppage.AddGroupBox(ExtensionGroupID, sStr.ExtensionGroupName.ts(), options) 'SW2016 Extension
 
     'Diameter box
-    Dim Diameterleft = CType(swPropertyManagerPageControlType_e.swControlType_Numberbox, Integer)
-    Dim Diameterspacing = CType(1, Integer)
+    Dim DiameterControlType = CType(swPropertyManagerPageControlType_e.swControlType_Numberbox, Integer)
+    Dim DiameterLeftAlign = CType(1, Integer)
     Dim DiameteroptionsBox = swAddControlOptions_e.swControlOptions_Enabled Or swAddControlOptions_e.swControlOptions_Visible
-    DiameterBox = ParametersGroup.AddControl(DiameterBoxID, Diameterleft, sStr.DiameterBoxName.ts(), Diameterspacing, DiameteroptionsBox, sStr.DiameterBoxPrompt.ts())  'SW2016
+    DiameterBox = ParametersGroup.AddControl(DiameterBoxID, DiameterControlType, sStr.DiameterBoxName.ts(), DiameterLeftAlign, DiameteroptionsBox, sStr.DiameterBoxPrompt.ts())  'SW2016
     If Not DiameterBox Is Nothing Then
       ' Values are lengths in meters from 0 to 100, with steps of 0.001, 0.01 fast and 0.0001
       ' slow. The default 0.001 is 1 mm.
@@ -96,10 +96,10 @@ Public Class HolesAlongVectorsDialogBox
     End If
 
     'Sketch selection box 
-    Dim Selectionleft = CType(swPropertyManagerPageControlType_e.swControlType_Selectionbox, Integer)
-    Dim Selectionspacing = CType(1, Integer)
+    Dim SelectionControlType = CType(swPropertyManagerPageControlType_e.swControlType_Selectionbox, Integer)
+    Dim SelectionLeftAlign = CType(1, Integer)
     Dim SelectionoptionsBox = swAddControlOptions_e.swControlOptions_Enabled Or swAddControlOptions_e.swControlOptions_Visible
-    SelectionSketchesBox = SelectionGroup.AddControl(SelectionSketchesBoxID, Selectionleft, sStr.SelectionSketchesBoxName.ts(), Selectionspacing, SelectionoptionsBox, sStr.SelectionSketchesBoxPrompt.ts()) 'SW2016 Selection sketch      
+    SelectionSketchesBox = SelectionGroup.AddControl(SelectionSketchesBoxID, SelectionControlType, sStr.SelectionSketchesBoxName.ts(), SelectionLeftAlign, SelectionoptionsBox, sStr.SelectionSketchesBoxPrompt.ts()) 'SW2016 Selection sketch      
     If Not SelectionSketchesBox Is Nothing Then
       ' Both single sketch segments and whole sketches are accepted.
       Dim FiltersBox(1) As Integer 'Filter: curves, lines and arcs
@@ -116,10 +116,10 @@ Public Class HolesAlongVectorsDialogBox
     End If
 
     'Start extension
-    Dim StartExtensionleft = CType(swPropertyManagerPageControlType_e.swControlType_Numberbox, Integer)
-    Dim StartExtensionspacing = CType(1, Integer)
+    Dim StartExtensionControlType = CType(swPropertyManagerPageControlType_e.swControlType_Numberbox, Integer)
+    Dim StartExtensionLeftAlign = CType(1, Integer)
     Dim StartExtensionoptionsBox = swAddControlOptions_e.swControlOptions_Enabled Or swAddControlOptions_e.swControlOptions_Visible
-    StartExtensionBox = ExtensionGroup.AddControl(StartExtensionBoxID, StartExtensionleft, sStr.StartExtensionBoxName.ts(), StartExtensionspacing, StartExtensionoptionsBox, sStr.StartExtensionBoxPrompt.ts()) 'SW2016
+    StartExtensionBox = ExtensionGroup.AddControl(StartExtensionBoxID, StartExtensionControlType, sStr.StartExtensionBoxName.ts(), StartExtensionLeftAlign, StartExtensionoptionsBox, sStr.StartExtensionBoxPrompt.ts()) 'SW2016
     If Not StartExtensionBox Is Nothing Then
       StartExtensionBox.SetRange2(swNumberBoxUnitType_e.swNumberBox_Length, 0, 100, True, 0.001, 0.01, 0.0001)
       StartExtensionBox.Value = 0.001
@@ -128,10 +128,10 @@ Public Class HolesAlongVectorsDialogBox
     End If
 
     'End extension
-    Dim EndExtensionleft = CType(swPropertyManagerPageControlType_e.swControlType_Numberbox, Integer)
-    Dim EndExtensionspacing = CType(1, Integer)
+    Dim EndExtensionControlType = CType(swPropertyManagerPageControlType_e.swControlType_Numberbox, Integer)
+    Dim EndExtensionLeftAlign = CType(1, Integer)
     Dim EndExtensionoptionsBox = swAddControlOptions_e.swControlOptions_Enabled Or swAddControlOptions_e.swControlOptions_Visible
-    EndExtensionBox = ExtensionGroup.AddControl(EndExtensionBoxID, EndExtensionleft, sStr.EndExtensionBoxName.ts(), EndExtensionspacing, EndExtensionoptionsBox, sStr.EndExtensionBoxPrompt.ts()) 'SW2016
+    EndExtensionBox = ExtensionGroup.AddControl(EndExtensionBoxID, EndExtensionControlType, sStr.EndExtensionBoxName.ts(), EndExtensionLeftAlign, EndExtensionoptionsBox, sStr.EndExtensionBoxPrompt.ts()) 'SW2016
     If Not EndExtensionBox Is Nothing Then
       EndExtensionBox.SetRange2(swNumberBoxUnitType_e.swNumberBox_Length, 0, 100, True, 0.001, 0.01, 0.0001)
       EndExtensionBox.Value = 0.001
@@ -149,8 +149,8 @@ Public Class HolesAlongVectorsDialogBox
   Function GetEndExtensionValue() As Double
     GetEndExtensionValue = EndExtensionBox.Value
   End Function
-  Function GetEndExtensionGroupID() As Integer
-    GetEndExtensionGroupID = ExtensionGroupID
+  Function GetExtensionGroupID() As Integer
+    GetExtensionGroupID = ExtensionGroupID
   End Function
   Function GetExtensionGroupStatus() As Boolean
     GetExtensionGroupStatus = ExtensionGroup.Checked

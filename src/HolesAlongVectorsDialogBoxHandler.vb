@@ -157,7 +157,7 @@ Public Class HolesAlongVectorsDialogBoxHandler
     Public Sub OnGroupCheck(ByVal id As Integer, ByVal status As Boolean) Implements IPropertyManagerPage2Handler6.OnGroupCheck
         ' Only the end-extension group's checkbox toggles the extension controls. Checks on other
         ' groups are ignored.
-        If id = ParentDlg.GetEndExtensionGroupID() Then
+        If id = ParentDlg.GetExtensionGroupID() Then
             ParentDlg.ExtensionGroupUpdate(status)
 
         End If

@@ -25,7 +25,7 @@ Public Class HolesFromFaceClass
         Dim SelectData As SelectData
         Dim FeatMgr As FeatureManager
         Dim Diameter As Double
-        Dim SketchFeature As Feature
+        Dim CutFeature As Feature
         Dim SketchSegmentType As Long
         Dim fError, fWarning As Long
         Dim SketchLine As SketchLine = Nothing
@@ -193,7 +193,7 @@ Public Class HolesFromFaceClass
                     ' The circle is sketched on the far-end plane. The cut runs from
                     ' StartExtension off that plane to EndExtension off ReferencePlane2, the plane
                     ' through the intersection point.
-                    SketchFeature = FeatMgr.FeatureCut3(True, False, True, _
+                    CutFeature = FeatMgr.FeatureCut3(True, False, True, _
                                                         swEndConditions_e.swEndCondOffsetFromSurface, _
                                                         swEndConditions_e.swEndCondBlind, _
                                                         EndExtension, 0, False, False, False, False, 0, 0, True, _
@@ -202,10 +202,10 @@ Public Class HolesFromFaceClass
                     ' Fallback order: same direction with the flag cleared, then reversed
                     ' direction with the flag set, then reversed and cleared. Each attempt runs
                     ' only when the previous one returned Nothing.
-                    If SketchFeature Is Nothing Then
+                    If CutFeature Is Nothing Then
 
                         'Try not removing material inside
-                        SketchFeature = FeatMgr.FeatureCut3(True, False, True, _
+                        CutFeature = FeatMgr.FeatureCut3(True, False, True, _
                                                             swEndConditions_e.swEndCondOffsetFromSurface, _
                                                             swEndConditions_e.swEndCondBlind, _
                                                             EndExtension, 0, False, False, False, False, 0, 0, False, _
@@ -214,18 +214,18 @@ Public Class HolesFromFaceClass
 
                     End If
 
-                    If SketchFeature Is Nothing Then
+                    If CutFeature Is Nothing Then
                         'Try reverse direction
-                        SketchFeature = FeatMgr.FeatureCut3(True, False, False, _
+                        CutFeature = FeatMgr.FeatureCut3(True, False, False, _
                                                             swEndConditions_e.swEndCondOffsetFromSurface, _
                                                             swEndConditions_e.swEndCondBlind, _
                                                             EndExtension, 0, False, False, False, False, 0, 0, True, _
                                                             False, False, False, False, False, True, False, True, True, _
                                                             swStartConditions_e.swStartOffset, StartExtension, True)
 
-                        If SketchFeature Is Nothing Then
+                        If CutFeature Is Nothing Then
                             'Try not removing material inside
-                            SketchFeature = FeatMgr.FeatureCut3(True, False, False, _
+                            CutFeature = FeatMgr.FeatureCut3(True, False, False, _
                                                                 swEndConditions_e.swEndCondOffsetFromSurface, _
                                                                 swEndConditions_e.swEndCondBlind, _
                                                                 EndExtension, 0, False, False, False, False, 0, 0, False, _
@@ -236,7 +236,7 @@ Public Class HolesFromFaceClass
                     End If
                     ' All four attempts failed, so this closes the sketch still in edit before the
                     ' next segment.
-                    If SketchFeature Is Nothing Then
+                    If CutFeature Is Nothing Then
                         SketchMgr.InsertSketch(True)
                     End If
                     Part.ClearSelection2(True)

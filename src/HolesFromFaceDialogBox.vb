@@ -94,14 +94,14 @@ Public Class HolesFromFaceDialogBox
         handler = New HolesFromFaceDialogBoxHandler
         handler.Init(iSwApp, userAddin, Me)
 
-        Dim prpos As Integer
+        Dim pageOptions As Integer
         ' The option values are separate flags, so adding them combines them.
-        prpos = swPropertyManagerPageOptions_e.swPropertyManagerOptions_OkayButton + _
+        pageOptions = swPropertyManagerPageOptions_e.swPropertyManagerOptions_OkayButton + _
                                             swPropertyManagerPageOptions_e.swPropertyManagerOptions_CancelButton
 
 
         ppage = iSwApp.CreatePropertyManagerPage(sStr.DialogName.ts, _
-                                                         prpos, _
+                                                         pageOptions, _
                                                          handler, iErrors)
 
     End Sub
@@ -111,7 +111,7 @@ Public Class HolesFromFaceDialogBox
 
 
         Dim controlType As Integer
-        Dim centerType As Integer
+        Dim controlOptions As Integer
 
 
         boolstatus = ppage.SetMessage3(sStr.MessageText.ts, _
@@ -158,23 +158,23 @@ Public Class HolesFromFaceDialogBox
         'Here for defination of ID we pass the Class properties Value of button ID
         '******************************************************************************
 
-        Dim RadttionalID As Integer
+        Dim leftAlign As Integer
         '//                       Begin property page control definition code.
         '//                       Begin property page control definition code.
         '//                       Begin property page control definition code.
 
 
         controlType = swPropertyManagerPageControlType_e.swControlType_Numberbox
-        RadttionalID = 1
+        leftAlign = 1
 
-        centerType = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
+        controlOptions = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
 
 
         ' The setup below runs only if the control was created, yet GetDiameterBoxValue reads it
         ' without such a check.
         DiameterBox = ParametersGroup.AddControl(DiameterBoxID, _
                     CType(controlType, Short), sStr.DiameterBoxName.ts, _
-                   CType(RadttionalID, Short), centerType, sStr.DiameterBoxPrompt.ts)
+                   CType(leftAlign, Short), controlOptions, sStr.DiameterBoxPrompt.ts)
 
 
         If Not DiameterBox Is Nothing Then
@@ -190,22 +190,22 @@ Public Class HolesFromFaceDialogBox
         End If
 
         controlType = swPropertyManagerPageControlType_e.swControlType_Selectionbox
-        RadttionalID = 1
-        centerType = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
+        leftAlign = 1
+        controlOptions = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
 
         SelectionSketchesBox = SelectionGroup.AddControl(SelectionSketchesBoxID, _
                     CType(controlType, Short), sStr.SelectionSketchesBoxName.ts, _
-                   CType(RadttionalID, Short), centerType, sStr.SelectionSketchesBoxPrompt.ts)
+                   CType(leftAlign, Short), controlOptions, sStr.SelectionSketchesBoxPrompt.ts)
         If Not SelectionSketchesBox Is Nothing Then
             ' Both single sketch segments and whole sketches are accepted.
-            Dim faceFilters(1) As Integer
+            Dim sketchFilters(1) As Integer
 
-            faceFilters(0) = swSelectType_e.swSelEXTSKETCHSEGS
-            faceFilters(1) = swSelectType_e.swSelSKETCHES
+            sketchFilters(0) = swSelectType_e.swSelEXTSKETCHSEGS
+            sketchFilters(1) = swSelectType_e.swSelSKETCHES
 
             SelectionSketchesBox.Height = 50
 
-            SelectionSketchesBox.SetSelectionFilters(faceFilters)
+            SelectionSketchesBox.SetSelectionFilters(sketchFilters)
 
             ' Any number of entities may be picked here, while the face box takes only one.
             SelectionSketchesBox.SingleEntityOnly = False
@@ -222,12 +222,12 @@ Public Class HolesFromFaceDialogBox
         End If
 
         controlType = swPropertyManagerPageControlType_e.swControlType_Selectionbox
-        RadttionalID = 1
-        centerType = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
+        leftAlign = 1
+        controlOptions = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
 
         FaceSelectionBox = FaceGroup.AddControl(FaceSelectionBoxID, _
                     CType(controlType, Short), sStr.FaceSelectionBoxName.ts, _
-                   CType(RadttionalID, Short), centerType, sStr.FaceSelectionBoxPrompt.ts)
+                   CType(leftAlign, Short), controlOptions, sStr.FaceSelectionBoxPrompt.ts)
 
         If Not FaceSelectionBox Is Nothing Then
             Dim faceFilters(0) As Integer
@@ -249,14 +249,14 @@ Public Class HolesFromFaceDialogBox
 
 
         controlType = swPropertyManagerPageControlType_e.swControlType_Numberbox
-        RadttionalID = 1
+        leftAlign = 1
 
-        centerType = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
+        controlOptions = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
 
 
         DepthBox = DepthGroup.AddControl(DepthBoxID, _
                     CType(controlType, Short), sStr.DepthBoxName.ts, _
-                   CType(RadttionalID, Short), centerType, sStr.DepthBoxPrompt.ts)
+                   CType(leftAlign, Short), controlOptions, sStr.DepthBoxPrompt.ts)
 
 
         If Not DepthBox Is Nothing Then
@@ -272,14 +272,14 @@ Public Class HolesFromFaceDialogBox
 
 
         controlType = swPropertyManagerPageControlType_e.swControlType_Numberbox
-        RadttionalID = 1
+        leftAlign = 1
 
-        centerType = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
+        controlOptions = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
 
 
         StartOffsetBox = StartOffsetGroup.AddControl(StartOffsetBoxID, _
                     CType(controlType, Short), sStr.StartExtensionBoxName.ts, _
-                   CType(RadttionalID, Short), centerType, sStr.StartExtensionBoxPrompt.ts)
+                   CType(leftAlign, Short), controlOptions, sStr.StartExtensionBoxPrompt.ts)
 
 
         If Not StartOffsetBox Is Nothing Then

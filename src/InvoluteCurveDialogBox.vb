@@ -66,7 +66,7 @@ Public Class InvoluteCurveDialogBox
 
    Public Sub AddControls()
       Dim height As Integer
-      Dim alignment As Integer
+      Dim controlOptions As Integer
       Dim ChLineSize As Integer
 
       '-------------------------------------------------------------------
@@ -84,13 +84,13 @@ Public Class InvoluteCurveDialogBox
       '-------------------------------------------------------------------
       'DiameterNumberBox Creation
       '-------------------------------------------------------------------
-      Dim lItemHeight As Integer
+      Dim leftAlign As Integer
       height = 8
-      lItemHeight = 1
-      alignment = 3
+      leftAlign = 1
+      controlOptions = 3
       ' The second argument is the control type. 8 makes a number box, which matches the cast. The
       ' fourth argument, 1, sets left alignment, and the fifth, 3, combines visible and enabled.
-      DiameterNumberBox = CType(ParametersGroup.AddControl(DiameterNumberBoxID, CShort(height), sStr.DiameterNumberBoxName.ts(), CShort(lItemHeight), alignment, sStr.DiameterNumberBoxPrompt.ts()), PropertyManagerPageNumberbox)
+      DiameterNumberBox = CType(ParametersGroup.AddControl(DiameterNumberBoxID, CShort(height), sStr.DiameterNumberBoxName.ts(), CShort(leftAlign), controlOptions, sStr.DiameterNumberBoxPrompt.ts()), PropertyManagerPageNumberbox)
       ' define values
       If DiameterNumberBox IsNot Nothing Then
          ' Unit 3 is length, so Value is in meters. The default 0.01 is 10 mm, which
@@ -104,9 +104,9 @@ Public Class InvoluteCurveDialogBox
       'StartAngleNumberBox Creation
       '-------------------------------------------------------------------
       height = 8
-      lItemHeight = 1
-      alignment = 3
-      StartAngleNumberBox = CType(ParametersGroup.AddControl(StartAngleNumberBoxID, CShort(height), sStr.StartAngleNumberBoxName.ts(), CShort(lItemHeight), alignment, sStr.StartAngleNumberBoxPrompt.ts()), PropertyManagerPageNumberbox)
+      leftAlign = 1
+      controlOptions = 3
+      StartAngleNumberBox = CType(ParametersGroup.AddControl(StartAngleNumberBoxID, CShort(height), sStr.StartAngleNumberBoxName.ts(), CShort(leftAlign), controlOptions, sStr.StartAngleNumberBoxPrompt.ts()), PropertyManagerPageNumberbox)
 
       ' define values
       If StartAngleNumberBox IsNot Nothing Then
@@ -122,9 +122,9 @@ Public Class InvoluteCurveDialogBox
       'RevolutionsNumberBox Creation
       '-------------------------------------------------------------------
       height = 8
-      lItemHeight = 1
-      alignment = 3
-      RevolutionsNumberBox = CType(ParametersGroup.AddControl(RevolutionsNumberBoxID, CShort(height), sStr.RevolutionsNumberBoxName.ts(), CShort(lItemHeight), alignment, sStr.RevolutionsNumberBoxPrompt.ts()), PropertyManagerPageNumberbox)
+      leftAlign = 1
+      controlOptions = 3
+      RevolutionsNumberBox = CType(ParametersGroup.AddControl(RevolutionsNumberBoxID, CShort(height), sStr.RevolutionsNumberBoxName.ts(), CShort(leftAlign), controlOptions, sStr.RevolutionsNumberBoxPrompt.ts()), PropertyManagerPageNumberbox)
       ' define values
       If RevolutionsNumberBox IsNot Nothing Then
          ' Unit 2 is a unitless double, so fractional turns pass through. The default of 1 turn
@@ -139,20 +139,20 @@ Public Class InvoluteCurveDialogBox
       'CWOption Creation
       '-------------------------------------------------------------------
       height = 4
-      lItemHeight = 1
-      alignment = 3
+      leftAlign = 1
+      controlOptions = 3
       ' Type 4 makes an option button. The two options share the group.
-      CWOption = CType(ParametersGroup.AddControl(CWOptionID, CShort(height), sStr.CWOptionName.ts(), CShort(lItemHeight), alignment, sStr.CWOptionPrompt.ts()), PropertyManagerPageOption)
+      CWOption = CType(ParametersGroup.AddControl(CWOptionID, CShort(height), sStr.CWOptionName.ts(), CShort(leftAlign), controlOptions, sStr.CWOptionPrompt.ts()), PropertyManagerPageOption)
       ' CW starts checked, so GetCWStatus returns True until the user picks CCW.
       CWOption.Checked = True
       '-------------------------------------------------------------------
       'CCWOption Creation
       '-------------------------------------------------------------------
       height = 4
-      lItemHeight = 1
-      alignment = 3
+      leftAlign = 1
+      controlOptions = 3
       ' This control is never read. The direction comes only from CWOption.Checked.
-      CCWOption = CType(ParametersGroup.AddControl(CCWOptionID, CShort(height), sStr.CCWOptionName.ts(), CShort(lItemHeight), alignment, sStr.CCWOptionPrompt.ts()), PropertyManagerPageOption)
+      CCWOption = CType(ParametersGroup.AddControl(CCWOptionID, CShort(height), sStr.CCWOptionName.ts(), CShort(leftAlign), controlOptions, sStr.CCWOptionPrompt.ts()), PropertyManagerPageOption)
 
 
    End Sub

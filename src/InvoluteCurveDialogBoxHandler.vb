@@ -18,7 +18,7 @@ Public Class InvoluteCurveDialogBoxHandler
    Private iSwApp As SldWorks
    Private swModeler As IModeler
    Private userAddin As SwAddin
-   Private CreateInvolute As InvoluteCurveClass
+   Private InvoluteCurve As InvoluteCurveClass
    Private ParentDlg As InvoluteCurveDialogBox
 
    Private DiameterValue, StartAngleValue, RevolutionsNumber As Double
@@ -33,7 +33,7 @@ Public Class InvoluteCurveDialogBoxHandler
    Function Init(ByVal sw As SldWorks, ByVal addin As SwAddin, ByRef Parent As InvoluteCurveDialogBox) As Boolean
       iSwApp = sw
       userAddin = addin
-      CreateInvolute = New InvoluteCurveClass
+      InvoluteCurve = New InvoluteCurveClass
       ParentDlg = Parent
       Return True
    End Function
@@ -44,7 +44,7 @@ Public Class InvoluteCurveDialogBoxHandler
    ''' </summary>
    Sub AfterClose() Implements IPropertyManagerPage2Handler6.AfterClose
       If ConfirmStatus = True Then
-         CreateInvolute.CreateInvolute(iSwApp, userAddin, DiameterValue, StartAngleValue, RevolutionsNumber, CWStatus)
+         InvoluteCurve.CreateInvolute(iSwApp, userAddin, DiameterValue, StartAngleValue, RevolutionsNumber, CWStatus)
       End If
    End Sub
 

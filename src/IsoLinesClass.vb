@@ -207,9 +207,9 @@ Public Class IsoLinesClass
 
         ' A straight line between the two chosen start points, in its own 3D sketch, is passed to
         ' the loft together with the two sections.
-        Dim FirstSectionStartPointSketch As IFeature = CreateLine(iSwApp, Part, FirstSectionStartPoint, SecondSectionStartPoint)
+        Dim LineSketch As IFeature = CreateLine(iSwApp, Part, FirstSectionStartPoint, SecondSectionStartPoint)
 
-        CreateLoftSurface(iSwApp, Part, FirstSketch, SecondSketch, FirstSectionStartPointSketch)
+        CreateLoftSurface(iSwApp, Part, FirstSketch, SecondSketch, LineSketch)
 
     End Sub
 
@@ -570,8 +570,8 @@ Public Class IsoLinesClass
         Dim segments As Object
         Dim currSeg As ISketchSegment
         Dim loopIndex As Integer = 0
-        Dim Points As ISketchPoint
-        Dim Points1 As ISketchPoint
+        Dim StartPoint As ISketchPoint
+        Dim EndPoint As ISketchPoint
 
 
         ISelMgr = Part.SelectionManager
@@ -596,13 +596,13 @@ Public Class IsoLinesClass
 
                         If currCurve.IsLine Then
                             Dim sLine As ISketchLine = currSeg
-                            Points = sLine.GetStartPoint2
-                            Points1 = sLine.GetEndPoint2
+                            StartPoint = sLine.GetStartPoint2
+                            EndPoint = sLine.GetEndPoint2
 
                             ' Midpoints are collected in the order GetSketchSegments returns the
                             ' lines, and the spline follows that order.
                             ReDim Preserve MidPoints(loopIndex)
-                            MidPoints(loopIndex) = GeomToolKit.MidPointsCoordinates(iSwApp, Part, Points, Points1)
+                            MidPoints(loopIndex) = GeomToolKit.MidPointsCoordinates(iSwApp, Part, StartPoint, EndPoint)
                             loopIndex = loopIndex + 1
                         End If
                     End If

@@ -81,23 +81,23 @@ Public Class MidSplineDialogBox
                                        sStr.MessageName.ts())
 
         'Add the group box and controls to the new page
-        Dim c As Integer
+        Dim options As Integer
 
         'Find first curves selection group
-        c = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
-        FirstCurvesSelectionGroup = ppage.AddGroupBox(FirstCurvesSelectionGroupID, sStr.FirstCurvesSelectionGroupName.ts(), c)
+        options = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
+        FirstCurvesSelectionGroup = ppage.AddGroupBox(FirstCurvesSelectionGroupID, sStr.FirstCurvesSelectionGroupName.ts(), options)
 
         'Find second curves selection group
-        c = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
-        SecondCurvesSelectionGroup = ppage.AddGroupBox(SecondCurvesSelectionGroupID, sStr.SecondCurvesSelectionGroupName.ts(), c)
+        options = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
+        SecondCurvesSelectionGroup = ppage.AddGroupBox(SecondCurvesSelectionGroupID, sStr.SecondCurvesSelectionGroupName.ts(), options)
 
         'Points number group
-        c = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
-        PointsNumberGroup = ppage.AddGroupBox(PointsNumberGroupID, sStr.PointsNumberGroupName.ts(), c)
+        options = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
+        PointsNumberGroup = ppage.AddGroupBox(PointsNumberGroupID, sStr.PointsNumberGroupName.ts(), options)
 
         'Add options box for hide reference geometry
-        c = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
-        OptionsGroup = ppage.AddGroupBox(OptionsGroupID, sStr.OptionsGroupName.ts(), c)
+        options = CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded) Or CInt(swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
+        OptionsGroup = ppage.AddGroupBox(OptionsGroupID, sStr.OptionsGroupName.ts(), options)
         Dim nType As Integer
         Dim nAlign As Integer
 
@@ -105,8 +105,8 @@ Public Class MidSplineDialogBox
         'The selection box for first curve selection
         nType = CInt(swPropertyManagerPageControlType_e.swControlType_Selectionbox)
         nAlign = CInt(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge)
-        c = CInt(swAddControlOptions_e.swControlOptions_Visible) Or CInt(swAddControlOptions_e.swControlOptions_Enabled)
-        FirstCurvesSelectionBox = FirstCurvesSelectionGroup.AddControl(FirstCurvesSelectionBoxID, nType, sStr.FirstCurvesSelectionBoxName.ts(), nAlign, c, sStr.FirstCurvesSelectionBoxPrompt.ts())
+        options = CInt(swAddControlOptions_e.swControlOptions_Visible) Or CInt(swAddControlOptions_e.swControlOptions_Enabled)
+        FirstCurvesSelectionBox = FirstCurvesSelectionGroup.AddControl(FirstCurvesSelectionBoxID, nType, sStr.FirstCurvesSelectionBoxName.ts(), nAlign, options, sStr.FirstCurvesSelectionBoxPrompt.ts())
 
         If Not FirstCurvesSelectionBox Is Nothing Then
             ' These four types must match the cases in SelectionParser. Edges and reference edges
@@ -134,8 +134,8 @@ Public Class MidSplineDialogBox
         'The selection box for second curve selection
         nType = CInt(swPropertyManagerPageControlType_e.swControlType_Selectionbox)
         nAlign = CInt(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge)
-        c = CInt(swAddControlOptions_e.swControlOptions_Visible) Or CInt(swAddControlOptions_e.swControlOptions_Enabled)
-        SecondCurvesSelectionBox = SecondCurvesSelectionGroup.AddControl(SecondCurvesSelectionBoxID, nType, sStr.SecondCurvesSelectionBoxName.ts(), nAlign, c, sStr.SecondCurvesSelectionBoxPrompt.ts())
+        options = CInt(swAddControlOptions_e.swControlOptions_Visible) Or CInt(swAddControlOptions_e.swControlOptions_Enabled)
+        SecondCurvesSelectionBox = SecondCurvesSelectionGroup.AddControl(SecondCurvesSelectionBoxID, nType, sStr.SecondCurvesSelectionBoxName.ts(), nAlign, options, sStr.SecondCurvesSelectionBoxPrompt.ts())
 
         If Not SecondCurvesSelectionBox Is Nothing Then
             Dim Filters(3) As Integer
@@ -158,12 +158,12 @@ Public Class MidSplineDialogBox
         'Number of points per side
         nType = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
         nAlign = CInt(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge)
-        c = CInt(swAddControlOptions_e.swControlOptions_Visible) Or CInt(swAddControlOptions_e.swControlOptions_Enabled)
-        PointsNumberBox = PointsNumberGroup.AddControl(PointsNumberBoxID, nType, sStr.PointsNumberBoxName.ts(), nAlign, c, sStr.PointsNumberBoxPrompt.ts())
+        options = CInt(swAddControlOptions_e.swControlOptions_Visible) Or CInt(swAddControlOptions_e.swControlOptions_Enabled)
+        PointsNumberBox = PointsNumberGroup.AddControl(PointsNumberBoxID, nType, sStr.PointsNumberBoxName.ts(), nAlign, options, sStr.PointsNumberBoxPrompt.ts())
 
         If Not PointsNumberBox Is Nothing Then
             ' Allowed range is 0 to 200 in steps of 1, and the value starts at 5. The stored value
-            ' is a Double, which GetLinesNumberBoxValue turns into an Integer.
+            ' is a Double, which GetPointsNumberBoxValue turns into an Integer.
             PointsNumberBox.SetRange2(1, 0.0#, 200.0#, False, 1.0#, 10.0#, 1.0#)
             PointsNumberBox.Value = 5.0#
             CObj(PointsNumberBox).SetStandardPictureLabel(swControlBitmapLabelType_e.swBitmapLabel_LinearPattern)
@@ -173,8 +173,8 @@ Public Class MidSplineDialogBox
         'The hide references geometry checkbox
         nType = swPropertyManagerPageControlType_e.swControlType_Checkbox
         nAlign = CInt(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge)
-        c = CInt(swAddControlOptions_e.swControlOptions_Visible) Or CInt(swAddControlOptions_e.swControlOptions_Enabled)
-        HideReferenceGeometryCheckBox = OptionsGroup.AddControl(HideReferenceGeometryCheckBoxID, nType, sStr.HideReferenceGeometryCheckBoxName.ts(), nAlign, c, sStr.HideReferenceGeometryCheckBoxPrompt.ts())
+        options = CInt(swAddControlOptions_e.swControlOptions_Visible) Or CInt(swAddControlOptions_e.swControlOptions_Enabled)
+        HideReferenceGeometryCheckBox = OptionsGroup.AddControl(HideReferenceGeometryCheckBoxID, nType, sStr.HideReferenceGeometryCheckBoxName.ts(), nAlign, options, sStr.HideReferenceGeometryCheckBoxPrompt.ts())
         If Not HideReferenceGeometryCheckBox Is Nothing Then
             ' Helper geometry is hidden unless the user clears this box.
             HideReferenceGeometryCheckBox.Checked = True
@@ -185,7 +185,7 @@ Public Class MidSplineDialogBox
     ''' CInt rounds to the nearest integer, with halves going to the even one, so 2.5 gives 2 and
     ''' 3.5 gives 4.
     ''' </summary>
-    Public Function GetLinesNumberBoxValue() As Integer
+    Public Function GetPointsNumberBoxValue() As Integer
 
         Return CInt(PointsNumberBox.Value)
 

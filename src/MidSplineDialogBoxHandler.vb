@@ -71,7 +71,7 @@ Public Class MidSplineDialogBoxHandler
             ' The selection is read into fields first, and SelectionParser ends by clearing it.
             ' The point count and hide option come straight from the controls afterwards.
             Call SelectionParser()
-            NumberOfIsoLines = ParentDlg.GetLinesNumberBoxValue()
+            NumberOfIsoLines = ParentDlg.GetPointsNumberBoxValue()
             HideRefGeomStatus = ParentDlg.GetHideReferenceGeometryCheckBoxStatus()
 
         End If
@@ -224,10 +224,10 @@ Public Class MidSplineDialogBoxHandler
         Part = iSwApp.ActiveDoc
         SelMgr = Part.SelectionManager
         Selected_Objects_count = SelMgr.GetSelectedObjectCount2(-1)
-        Dim CurveIndex As Integer = 0
-        Dim FaceIndex As Integer = 0
-        Dim PointIndex As Integer = 0
-        Dim PointIndex2 As Integer = 0
+        Dim FirstEntIndex As Integer = 0
+        Dim SecondEntIndex As Integer = 0
+        Dim FirstSegIndex As Integer = 0
+        Dim SecondSegIndex As Integer = 0
         Dim StartElement1_flag As Boolean = False
         Dim StartElement2_flag As Boolean = False
         Dim StartElement1_position As Object
@@ -242,9 +242,9 @@ Public Class MidSplineDialogBoxHandler
                                 ' Arrays grow by one slot per item with ReDim Preserve. An array
                                 ' whose kind never appears stays Nothing, so MidPointsLoader can
                                 ' get Nothing for either list of a set.
-                                ReDim Preserve vFirstSectionSelectedItemsEnt(CurveIndex)
-                                vFirstSectionSelectedItemsEnt(CurveIndex) = SelMgr.GetSelectedObject6(K, -1)
-                                CurveIndex = CurveIndex + 1
+                                ReDim Preserve vFirstSectionSelectedItemsEnt(FirstEntIndex)
+                                vFirstSectionSelectedItemsEnt(FirstEntIndex) = SelMgr.GetSelectedObject6(K, -1)
+                                FirstEntIndex = FirstEntIndex + 1
                                 ' Determine start element of the profile
                                 If StartElement1_flag = False Then
                                     FirstSectionStartElementEnt = SelMgr.GetSelectedObject6(K, -1)
@@ -252,9 +252,9 @@ Public Class MidSplineDialogBoxHandler
                                     StartElement1_flag = True
                                 End If
                             Case swSelectType_e.swSelSKETCHSEGS, swSelectType_e.swSelEXTSKETCHSEGS
-                                ReDim Preserve vFirstSectionSelectedItemsSeg(PointIndex)
-                                vFirstSectionSelectedItemsSeg(PointIndex) = SelMgr.GetSelectedObject6(K, -1)
-                                PointIndex = PointIndex + 1
+                                ReDim Preserve vFirstSectionSelectedItemsSeg(FirstSegIndex)
+                                vFirstSectionSelectedItemsSeg(FirstSegIndex) = SelMgr.GetSelectedObject6(K, -1)
+                                FirstSegIndex = FirstSegIndex + 1
                                 ' Determine start element of the profile
                                 If StartElement1_flag = False Then
                                     FirstSectionStartElementSeg = SelMgr.GetSelectedObject6(K, -1)
@@ -270,9 +270,9 @@ Public Class MidSplineDialogBoxHandler
                     Case 2
                         Select Case SelMgr.GetSelectedObjectType3(K, -1)
                             Case swSelectType_e.swSelEDGES, swSelectType_e.swSelREFEDGES
-                                ReDim Preserve vSecondSectionSelectedItemsEnt(FaceIndex)
-                                vSecondSectionSelectedItemsEnt(FaceIndex) = SelMgr.GetSelectedObject6(K, -1)
-                                FaceIndex = FaceIndex + 1
+                                ReDim Preserve vSecondSectionSelectedItemsEnt(SecondEntIndex)
+                                vSecondSectionSelectedItemsEnt(SecondEntIndex) = SelMgr.GetSelectedObject6(K, -1)
+                                SecondEntIndex = SecondEntIndex + 1
                                 ' Determine start element of the profile
                                 If StartElement2_flag = False Then
                                     SecondSectionStartElementEnt = SelMgr.GetSelectedObject6(K, -1)
@@ -280,9 +280,9 @@ Public Class MidSplineDialogBoxHandler
                                     StartElement2_flag = True
                                 End If
                             Case swSelectType_e.swSelSKETCHSEGS, swSelectType_e.swSelEXTSKETCHSEGS
-                                ReDim Preserve vSecondSectionSelectedItemsSeg(PointIndex2)
-                                vSecondSectionSelectedItemsSeg(PointIndex2) = SelMgr.GetSelectedObject6(K, -1)
-                                PointIndex2 = PointIndex2 + 1
+                                ReDim Preserve vSecondSectionSelectedItemsSeg(SecondSegIndex)
+                                vSecondSectionSelectedItemsSeg(SecondSegIndex) = SelMgr.GetSelectedObject6(K, -1)
+                                SecondSegIndex = SecondSegIndex + 1
                                 ' Determine start element of the profile
                                 If StartElement2_flag = False Then
                                     SecondSectionStartElementSeg = SelMgr.GetSelectedObject6(K, -1)

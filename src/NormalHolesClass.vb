@@ -53,13 +53,13 @@ Public Class NormalHolesClass
         'Get the diameter passed...
         CirclDiam = PassedDiameter
 
-        Dim Dragging As Boolean
-        Dim SketchInferrence As Boolean
+        Dim UserDisplayWhenAdded As Boolean
+        Dim UserAddToDB As Boolean
 
         ' Both sketch-manager settings are saved here and restored after the loop, so the caller's
         ' settings survive.
-        SketchInferrence = swSketchManager.AddToDB
-        Dragging = swSketchManager.DisplayWhenAdded
+        UserAddToDB = swSketchManager.AddToDB
+        UserDisplayWhenAdded = swSketchManager.DisplayWhenAdded
 
         ' AddToDB adds the circle straight to the database without sketch inference snapping.
         ' Turning display off avoids a redraw per entity.
@@ -110,8 +110,8 @@ Public Class NormalHolesClass
                         ' centred on it.
                         MathPoint = MathPoint.MultiplyTransform(MathTransform)
 
-                        Dim ThruStatus As Integer
-                        Dim CutStartOffset As Integer
+                        Dim EndCondition As Integer
+                        Dim StartCondition As Integer
 
                         Dim SketchSegment As ISketchArc
 
@@ -121,28 +121,28 @@ Public Class NormalHolesClass
 
                         If ThroughMode Then
                             ' 1 and 0 match the ThroughAll and Blind values of swEndConditions_e.
-                            ThruStatus = 1
+                            EndCondition = 1
                         Else
-                            ThruStatus = 0
+                            EndCondition = 0
                         End If
 
                         If StartOffset = 0 Then
-                            CutStartOffset = 0
+                            StartCondition = 0
                         Else
                             ' 3 is the offset start condition of swStartConditions_e. StartOffset
                             ' supplies the distance.
-                            CutStartOffset = 3
+                            StartCondition = 3
                         End If
 
                         swModel.ClearSelection2(True)
 
                         Status = RefPlane.Select4(True, swSelectData)
 
-                        Feature = FeatManager.FeatureCut3(True, False, False, ThruStatus, 0, Depth, 0, False, False, _
+                        Feature = FeatManager.FeatureCut3(True, False, False, EndCondition, 0, Depth, 0, False, False, _
                                                           False, False, 0, 0, False, _
                                                           False, False, False, False, False, True, False, _
                                                           True, True, _
-                                                          CutStartOffset, _
+                                                          StartCondition, _
                                                           StartOffset, False)
 
                         If Feature Is Nothing Then
@@ -168,8 +168,8 @@ Public Class NormalHolesClass
             Next
         End If
 
-        swModel.SketchManager.AddToDB = SketchInferrence
-        swModel.SketchManager.DisplayWhenAdded = Dragging
+        swModel.SketchManager.AddToDB = UserAddToDB
+        swModel.SketchManager.DisplayWhenAdded = UserDisplayWhenAdded
 
     End Sub
 

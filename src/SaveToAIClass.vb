@@ -16,7 +16,7 @@ Public Class SaveToAIClass
     ''' is built from its file. A new drawing then holds one view of it, is exported, and is closed.
     ''' </summary>
     Public Sub SaveToAI(ByVal SwApp As SldWorks)
-        Dim OpenFileDialog1 As New SaveFileDialog
+        Dim SaveFileDialog1 As New SaveFileDialog
         Dim DesiredAIFileName As String
         Dim Title(4) As String
         Dim errorVar As Integer
@@ -36,12 +36,12 @@ Public Class SaveToAIClass
         DesiredAIFileName = Part.GetPathName
 
         If DesiredAIFileName = "" Then
-            OpenFileDialog1.Filter = lSaveToAI.saveFileDialogFilterSWText.ts
-            OpenFileDialog1.Title = lSaveToAI.DialogName.ts
-            If OpenFileDialog1.ShowDialog <> System.Windows.Forms.DialogResult.OK Then
+            SaveFileDialog1.Filter = lSaveToAI.saveFileDialogFilterSWText.ts
+            SaveFileDialog1.Title = lSaveToAI.DialogName.ts
+            If SaveFileDialog1.ShowDialog <> System.Windows.Forms.DialogResult.OK Then
                 Exit Sub
             End If
-            DesiredAIFileName = OpenFileDialog1.FileName()
+            DesiredAIFileName = SaveFileDialog1.FileName()
         End If
         ' The proposed name is the file name without its extension, cut to its last path segment:
         ' "C:\Work\rev.2\bracket.SLDPRT" becomes "bracket" and is offered as "bracket.ai".
@@ -70,12 +70,12 @@ Public Class SaveToAIClass
         Draw = SwApp.ActiveDoc
         DocName = Draw.GetTitle
 
-        OpenFileDialog1.Filter = lSaveToAI.saveFileDialogFilterAIText.ts
-        OpenFileDialog1.Title = lSaveToAI.DialogName.ts
-        OpenFileDialog1.FileName = FileNameSplit(UBound(FileNameSplit)) + ".ai"
+        SaveFileDialog1.Filter = lSaveToAI.saveFileDialogFilterAIText.ts
+        SaveFileDialog1.Title = lSaveToAI.DialogName.ts
+        SaveFileDialog1.FileName = FileNameSplit(UBound(FileNameSplit)) + ".ai"
 
-        If OpenFileDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-            FilePath = OpenFileDialog1.FileName()
+        If SaveFileDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+            FilePath = SaveFileDialog1.FileName()
         Else
             ' On cancel the drawing is closed without any export.
             SwApp.CloseDoc(DocName)

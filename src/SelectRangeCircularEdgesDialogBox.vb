@@ -120,9 +120,9 @@ Public Class SelectRangeCircularEdgesDialogBox
         TargetFacesSelectionBox = TargetFacesGroup.AddControl(TargetFacesSelectionBoxID, controlType, sStr.TargetFacesSelectionBoxName.ts(), leftAlign, options, sStr.TargetFacesSelectionBoxPrompt.ts())
         If TargetFacesSelectionBox IsNot Nothing Then
             ' Both real and reference faces are accepted, and several may be picked at once.
-            Dim FilterSketchFaces() As Integer = {swSelectType_e.swSelREFFACES, swSelectType_e.swSelFACES}
+            Dim FaceFilters() As Integer = {swSelectType_e.swSelREFFACES, swSelectType_e.swSelFACES}
             TargetFacesSelectionBox.Height = 70
-            TargetFacesSelectionBox.SetSelectionFilters(FilterSketchFaces)
+            TargetFacesSelectionBox.SetSelectionFilters(FaceFilters)
             TargetFacesSelectionBox.SingleEntityOnly = False
             ' OnClose reads the targets by this mark, through GetTargetFacesMark.
             TargetFacesSelectionBox.Mark = TargetFacesMark
@@ -139,9 +139,9 @@ Public Class SelectRangeCircularEdgesDialogBox
         If FromEdgeSelectionBox IsNot Nothing Then
             ' Any edge passes this filter. Whether it is circular is checked only when its
             ' diameter is read, and a non-circular edge yields 0.
-            Dim FilterSketchSegements() As Integer = {swSelectType_e.swSelEDGES, swSelectType_e.swSelREFEDGES}
+            Dim EdgeFilters() As Integer = {swSelectType_e.swSelEDGES, swSelectType_e.swSelREFEDGES}
             FromEdgeSelectionBox.Height = 14
-            FromEdgeSelectionBox.SetSelectionFilters(FilterSketchSegements)
+            FromEdgeSelectionBox.SetSelectionFilters(EdgeFilters)
             ' Each box holds one sample edge, and picking it sets the diameter box below.
             FromEdgeSelectionBox.SingleEntityOnly = True
             FromEdgeSelectionBox.Mark = FromMark
@@ -171,9 +171,9 @@ Public Class SelectRangeCircularEdgesDialogBox
         options = swAddControlOptions_e.swControlOptions_Visible Or swAddControlOptions_e.swControlOptions_Enabled
         ToEdgeSelectionBox = ToGroup.AddControl(ToEdgeSelectionBoxID, controlType, sStr.ToEdgeSelectionBoxName.ts(), leftAlign, options, sStr.ToEdgeSelectionBoxPrompt.ts())
         If ToEdgeSelectionBox IsNot Nothing Then
-            Dim FilterSketchSegements() As Integer = {swSelectType_e.swSelEDGES, swSelectType_e.swSelREFEDGES}
+            Dim EdgeFilters() As Integer = {swSelectType_e.swSelEDGES, swSelectType_e.swSelREFEDGES}
             ToEdgeSelectionBox.Height = 14
-            ToEdgeSelectionBox.SetSelectionFilters(FilterSketchSegements)
+            ToEdgeSelectionBox.SetSelectionFilters(EdgeFilters)
             ToEdgeSelectionBox.SingleEntityOnly = True
             ToEdgeSelectionBox.Mark = ToMark
             ToEdgeSelectionBox.SetStandardPictureLabel(swControlBitmapLabelType_e.swBitmapLabel_SelectEdge)

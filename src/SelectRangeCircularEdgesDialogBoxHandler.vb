@@ -232,13 +232,11 @@ Public Class SelectRangeCircularEdgesDialogBoxHandler
 
 
         If id = ParentDlg.GetFromEdgeSelectionBoxID AndAlso ParentDlg.GetFromEdgeSelectionBoxObjCount() > 0 Then
-            ' The name says radius, but the value returned is a diameter, which is what the box
-            ' holds.
-            ParentDlg.SetFromDiameter(CircularEdgeRadius(ParentDlg.GetFromMark()))
+            ParentDlg.SetFromDiameter(CircularEdgeDiameter(ParentDlg.GetFromMark()))
         End If
 
         If id = ParentDlg.GetToEdgeSelectionBoxID AndAlso ParentDlg.GetToEdgeSelectionBoxObjCount() > 0 Then
-            ParentDlg.SetToDiameter(CircularEdgeRadius(ParentDlg.GetToMark))
+            ParentDlg.SetToDiameter(CircularEdgeDiameter(ParentDlg.GetToMark))
         End If
 
         ' Runs on every change to the target list, removals included, so OK turns off when the
@@ -358,7 +356,7 @@ Public Class SelectRangeCircularEdgesDialogBoxHandler
     ''' mark, the last circular one wins. With none, the result stays 0. Example: a radius of 0.005
     ''' m gives 0.01 m.
     ''' </summary>
-    Public Function CircularEdgeRadius(ByRef Mark As Integer) As Double
+    Public Function CircularEdgeDiameter(ByRef Mark As Integer) As Double
         ' Detect Magnitude of the radius of a selected Arc feature.
 
         Dim ObjCount As Integer
@@ -385,14 +383,14 @@ Public Class SelectRangeCircularEdgesDialogBoxHandler
                     If (Not Arc Is Nothing) AndAlso (Arc.IsCircle) Then
                         ' Index 6 of CircleParams is the radius, while 0 to 5 hold the center and
                         ' axis.
-                        CircularEdgeRadius = Arc.CircleParams(6)
+                        CircularEdgeDiameter = Arc.CircleParams(6)
                     End If
                 End If
 
             Next
         End If
         ' Return Radius Diameter
-        CircularEdgeRadius = 2.0# * CircularEdgeRadius
+        CircularEdgeDiameter = 2.0# * CircularEdgeDiameter
     End Function
 
 End Class

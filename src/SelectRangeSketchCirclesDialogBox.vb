@@ -89,7 +89,7 @@ Public Class SelectRangeSketchCirclesDialogBox
         Dim Selection As PropertyManagerPageSelectionbox
 
         Dim swControlType As Integer
-        Dim swControlIconType As Integer
+        Dim leftAlign As Integer
         Dim swControlEndType As Integer
         Dim ControlOptions As Integer
 
@@ -109,10 +109,10 @@ Public Class SelectRangeSketchCirclesDialogBox
 
         'Add the Selection field to the group TargetSketchGroup
         swControlType = CInt(swPropertyManagerPageControlType_e.swControlType_Selectionbox)
-        swControlIconType = CInt(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge)
+        leftAlign = CInt(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge)
         swControlEndType = 1
         ControlOptions = CInt(swAddControlOptions_e.swControlOptions_Visible) + CInt(swAddControlOptions_e.swControlOptions_Enabled)
-        TargetSketchSelectionBox = CType(TargetSketchGroup.AddControl(TargetSketchSelectionBoxID, swControlType, sStr.TargetSketchSelectionBoxName.ts, swControlIconType, ControlOptions, sStr.TargetSketchSelectionBoxPrompt.ts), PropertyManagerPageSelectionbox)
+        TargetSketchSelectionBox = CType(TargetSketchGroup.AddControl(TargetSketchSelectionBoxID, swControlType, sStr.TargetSketchSelectionBoxName.ts, leftAlign, ControlOptions, sStr.TargetSketchSelectionBoxPrompt.ts), PropertyManagerPageSelectionbox)
         If Not TargetSketchSelectionBox Is Nothing Then
             Dim SelectionFilters(0) As Integer
             ' Only whole sketches can be picked as targets.
@@ -131,10 +131,10 @@ Public Class SelectRangeSketchCirclesDialogBox
 
         'Add the Selection field to the group FromGroup
         swControlType = CInt(swPropertyManagerPageControlType_e.swControlType_Selectionbox)
-        swControlIconType = CInt(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge)
+        leftAlign = CInt(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge)
         swControlEndType = 1
         ControlOptions = CInt(swAddControlOptions_e.swControlOptions_Visible) + CInt(swAddControlOptions_e.swControlOptions_Enabled)
-        FromSegmentSelectionBox = CType(FromGroup.AddControl(FromSegmentSelectionBoxID, swControlType, sStr.FromSegmentSelectionBoxName.ts, swControlIconType, ControlOptions, sStr.FromSegmentSelectionBoxPrompt.ts), PropertyManagerPageSelectionbox)
+        FromSegmentSelectionBox = CType(FromGroup.AddControl(FromSegmentSelectionBoxID, swControlType, sStr.FromSegmentSelectionBoxName.ts, leftAlign, ControlOptions, sStr.FromSegmentSelectionBoxPrompt.ts), PropertyManagerPageSelectionbox)
         If Not FromSegmentSelectionBox Is Nothing Then
             Dim SelectionFilters(1) As Integer
             ' Segments from the edited sketch and external sketch segments are both accepted as a
@@ -157,10 +157,10 @@ Public Class SelectRangeSketchCirclesDialogBox
         'FromDiameter
 
         swControlType = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
-        swControlIconType = CInt(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge)
+        leftAlign = CInt(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge)
         swControlEndType = 1
         ControlOptions = CInt(swAddControlOptions_e.swControlOptions_Visible) + CInt(swAddControlOptions_e.swControlOptions_Enabled)
-        FromDiameterBox = CType(FromGroup.AddControl(FromDiameterBoxID, swControlType, sStr.FromDiameterBoxName.ts, swControlIconType, ControlOptions, sStr.FromDiameterBoxPrompt.ts), PropertyManagerPageNumberbox)
+        FromDiameterBox = CType(FromGroup.AddControl(FromDiameterBoxID, swControlType, sStr.FromDiameterBoxName.ts, leftAlign, ControlOptions, sStr.FromDiameterBoxPrompt.ts), PropertyManagerPageNumberbox)
         If Not FromDiameterBox Is Nothing Then
 
             ' Range 0 to 100 with step 0.001, fast step 0.01 and slow step 0.0001. True makes 0
@@ -177,10 +177,10 @@ Public Class SelectRangeSketchCirclesDialogBox
 
         'Add the Selection field to the group ToGroup
         swControlType = CInt(swPropertyManagerPageControlType_e.swControlType_Selectionbox)
-        swControlIconType = CInt(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge)
+        leftAlign = CInt(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge)
         swControlEndType = 1
         ControlOptions = CInt(swAddControlOptions_e.swControlOptions_Visible) + CInt(swAddControlOptions_e.swControlOptions_Enabled)
-        ToSegmentSelectionBox = CType(ToGroup.AddControl(ToSegmentSelectionBoxID, swControlType, sStr.ToSegmentSelectionBoxName.ts, swControlIconType, ControlOptions, sStr.ToSegmentSelectionBoxPrompt.ts), PropertyManagerPageSelectionbox)
+        ToSegmentSelectionBox = CType(ToGroup.AddControl(ToSegmentSelectionBoxID, swControlType, sStr.ToSegmentSelectionBoxName.ts, leftAlign, ControlOptions, sStr.ToSegmentSelectionBoxPrompt.ts), PropertyManagerPageSelectionbox)
         If Not ToSegmentSelectionBox Is Nothing Then
             Dim SelectionFilters(1) As Integer
             SelectionFilters(0) = CInt(swSelectType_e.swSelEXTSKETCHSEGS)
@@ -200,10 +200,10 @@ Public Class SelectRangeSketchCirclesDialogBox
         'ToDiameter
 
         swControlType = CInt(swPropertyManagerPageControlType_e.swControlType_Numberbox)
-        swControlIconType = CInt(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge)
+        leftAlign = CInt(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge)
         swControlEndType = 1
         ControlOptions = CInt(swAddControlOptions_e.swControlOptions_Visible) + CInt(swAddControlOptions_e.swControlOptions_Enabled)
-        ToDiameterBox = CType(ToGroup.AddControl(ToDiameterBoxID, swControlType, sStr.ToDiameterBoxName.ts, swControlIconType, ControlOptions, sStr.ToDiameterBoxPrompt.ts), PropertyManagerPageNumberbox)
+        ToDiameterBox = CType(ToGroup.AddControl(ToDiameterBoxID, swControlType, sStr.ToDiameterBoxName.ts, leftAlign, ControlOptions, sStr.ToDiameterBoxPrompt.ts), PropertyManagerPageNumberbox)
         If Not ToDiameterBox Is Nothing Then
 
             ' Same range and default as the lower bound, so either box can hold the smaller value.

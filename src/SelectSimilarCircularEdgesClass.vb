@@ -24,11 +24,11 @@ Public Class SelectSimilarCircularEdgesClass
         Dim swEdge As IEdge
         Dim swTempEdge As IEdge
         Dim swCurve As ICurve
-        Dim circleParams As double
+        Dim CircleRadius As double
         Dim RadiusDia As double
-        Dim TempRadVar As Object
+        Dim vAdjacentFaces As Object
 
-        Dim mThreeFace(1) As IFace2
+        Dim AdjacentFaces(1) As IFace2
         Dim swSurface As ISurface
 
         Dim Str As mySelectSimilarCircles_String = DataContainer._LangStr.SelectSimilarCircles_utility
@@ -72,19 +72,19 @@ Public Class SelectSimilarCircularEdgesClass
             swCurve = swEdge.GetCurve
             ' Element 6 of CircleParams is compared with element 6 of each candidate edge in
             ' EdgesSelection, so both sides must read the same index.
-            circleParams = swCurve.CircleParams(6)
-            TempRadVar = swEdge.GetTwoAdjacentFaces2
+            CircleRadius = swCurve.CircleParams(6)
+            vAdjacentFaces = swEdge.GetTwoAdjacentFaces2
 
             Dim Indx As Integer
             For Indx = 0 To 1
-                mThreeFace(Indx) = TempRadVar(Indx)
-                If mThreeFace(Indx) IsNot Nothing Then
-                    swSurface = mThreeFace(Indx).GetSurface()
+                AdjacentFaces(Indx) = vAdjacentFaces(Indx)
+                If AdjacentFaces(Indx) IsNot Nothing Then
+                    swSurface = AdjacentFaces(Indx).GetSurface()
                     If swSurface IsNot Nothing Then
                         ' Cylindrical adjacent faces are skipped. Only the other adjacent faces
                         ' are searched for matching edges.
                         If swSurface.IsCylinder = False Then
-                            EdgesSelection(swApp, Part, mThreeFace(Indx), circleParams)
+                            EdgesSelection(swApp, Part, AdjacentFaces(Indx), CircleRadius)
                         End If
                     End If
                 End If

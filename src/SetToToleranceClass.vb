@@ -235,15 +235,15 @@ Public Class SetToToleranceClass
     ''' </summary>
     Function SuitableFeature(ByVal swFeature As IFeature) As Boolean
         Dim FeatureTypeName As String
-        Dim ShouldBeTrue As Boolean = False
+        Dim IsSuitable As Boolean = False
 
         FeatureTypeName = swFeature.GetTypeName2
         If Not FeatureTypeName = "ProfileFeature" Then
-            ShouldBeTrue = True
+            IsSuitable = True
         ElseIf swFeature.GetOwnerFeature Is Nothing Then
-            ShouldBeTrue = True
+            IsSuitable = True
         End If
 
-        SuitableFeature = ShouldBeTrue
+        SuitableFeature = IsSuitable
     End Function
 End Class

@@ -161,28 +161,28 @@ Public Class SuppressHolesClass
     End Sub
     Public Sub SuppressFeatures(ByRef ActiveDocument As SolidWorks.Interop.sldworks.IPartDoc)
 
-        Dim FirstFeature As SolidWorks.Interop.sldworks.IFeature
+        Dim swFeature As SolidWorks.Interop.sldworks.IFeature
         ' The redraw uses the view of the document the command started from, which in an assembly
         ' is the assembly window.
         Dim CurrentModelView As SolidWorks.Interop.sldworks.IModelView = CurrentDocument.ActiveView
 
         If Not ActiveDocument Is Nothing Then
-            FirstFeature = ActiveDocument.FirstFeature
-            Do While Not FirstFeature Is Nothing
+            swFeature = ActiveDocument.FirstFeature
+            Do While Not swFeature Is Nothing
                 ' Hole features of these two types are suppressed without looking at their
                 ' geometry.
-                If FirstFeature.GetTypeName2 = "HoleWzd" Or FirstFeature.GetTypeName2 = "SketchHole" Then
-                    boolstatus = FirstFeature.ISetSuppression2(SolidWorks.Interop.swconst.swFeatureSuppressionAction_e.swSuppressFeature, SolidWorks.Interop.swconst.swInConfigurationOpts_e.swThisConfiguration, 0, vbNullString)
+                If swFeature.GetTypeName2 = "HoleWzd" Or swFeature.GetTypeName2 = "SketchHole" Then
+                    boolstatus = swFeature.ISetSuppression2(SolidWorks.Interop.swconst.swFeatureSuppressionAction_e.swSuppressFeature, SolidWorks.Interop.swconst.swInConfigurationOpts_e.swThisConfiguration, 0, vbNullString)
                 End If
                 ' Cuts of these type names are suppressed only when their sketch passes
                 ' IsFeatureSuitable.
-                If FirstFeature.GetTypeName2 = "ICE" Or FirstFeature.GetTypeName2 = "Cut" Then
+                If swFeature.GetTypeName2 = "ICE" Or swFeature.GetTypeName2 = "Cut" Then
 
-                    If IsFeatureSuitable(FirstFeature) Then
-                        boolstatus = FirstFeature.ISetSuppression2(SolidWorks.Interop.swconst.swFeatureSuppressionAction_e.swSuppressFeature, SolidWorks.Interop.swconst.swInConfigurationOpts_e.swThisConfiguration, 0, vbNullString)
+                    If IsFeatureSuitable(swFeature) Then
+                        boolstatus = swFeature.ISetSuppression2(SolidWorks.Interop.swconst.swFeatureSuppressionAction_e.swSuppressFeature, SolidWorks.Interop.swconst.swInConfigurationOpts_e.swThisConfiguration, 0, vbNullString)
                     End If
                 End If
-                FirstFeature = FirstFeature.GetNextFeature
+                swFeature = swFeature.GetNextFeature
             Loop
         End If
         CurrentModelView.GraphicsRedraw(vbNullString)

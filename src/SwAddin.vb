@@ -63,7 +63,7 @@ Public Class SwAddin
         addinID = Cookie
         iSwApp.SetAddinCallbackInfo(0, Me, addinID)
 
-        DataContainer._AppSettings_FileName = IO.Path.Combine(DataContainer._DllPath, DataContainer._AppSettingsFileName)
+        DataContainer._AppSettingsFilePath = IO.Path.Combine(DataContainer._DllPath, DataContainer._AppSettingsFileName)
         LoadAppSettings()
         Tools.StartLog()
         Tools.LogOut("ConnectToSW")
@@ -92,8 +92,8 @@ Public Class SwAddin
     ''' Reads Settings.xml into _AppSettings; a missing file keeps the defaults.
     ''' </summary>
     Public Shared Sub LoadAppSettings()
-        If Not Tools.CheckIfFileExists(DataContainer._AppSettings_FileName, True) Then Exit Sub
-        Using Reader As New IO.StreamReader(DataContainer._AppSettings_FileName)
+        If Not Tools.CheckIfFileExists(DataContainer._AppSettingsFilePath, True) Then Exit Sub
+        Using Reader As New IO.StreamReader(DataContainer._AppSettingsFilePath)
             DataContainer._AppSettings = CType(New XmlSerializer(GetType(myAppSettings)).Deserialize(Reader), myAppSettings)
         End Using
     End Sub
@@ -102,10 +102,10 @@ Public Class SwAddin
     ''' Writes _AppSettings to Settings.xml.
     ''' </summary>
     Public Shared Sub SaveAppSettings()
-        Using Writer As New IO.StreamWriter(DataContainer._AppSettings_FileName)
+        Using Writer As New IO.StreamWriter(DataContainer._AppSettingsFilePath)
             Call New XmlSerializer(GetType(myAppSettings)).Serialize(Writer, DataContainer._AppSettings)
         End Using
-        Tools.LogOut("Settings saved: " & DataContainer._AppSettings_FileName)
+        Tools.LogOut("Settings saved: " & DataContainer._AppSettingsFilePath)
     End Sub
 
     ''' <summary>
