@@ -66,7 +66,6 @@ Public Class BoundingBoxCoordSysDialogBox
 
     Public Sub AddControls()
 
-        Dim swSelectionBox As PropertyManagerPageSelectionbox
 
         boolstatus = ppage.SetMessage3(sStr.MessageText.ts(), 4, 1, sStr.MessageName.ts())
 
@@ -83,9 +82,8 @@ Public Class BoundingBoxCoordSysDialogBox
         ' The two flags are separate bits, so their sum sets both.
         options = swAddControlOptions_e.swControlOptions_Visible
         options = options + swAddControlOptions_e.swControlOptions_Enabled
-        swSelectionBox = CoordSysGroup.AddControl(CoordSysSelectionBoxID, controlType, sStr.CoordSysSelectionBoxName.ts(), swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge, options, sStr.CoordSysSelectionBoxPrompt.ts())
+        CoordSysSelectionBox = CoordSysGroup.AddControl(CoordSysSelectionBoxID, controlType, sStr.CoordSysSelectionBoxName.ts(), swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge, options, sStr.CoordSysSelectionBoxPrompt.ts())
 
-        CoordSysSelectionBox = swSelectionBox
 
 
         ' Select by boxes

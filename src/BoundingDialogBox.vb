@@ -211,8 +211,7 @@ Public Class BoundingDialogBox
 
         'Add a help message for the entire PropertyManagerPage
         'The help message appears as a ToolTip below the title in the PropertyManagerPage
-        Dim numberOfLines As Integer = 4 'You could make the message flow from left-to-right instead of top-down to save lines.
-        private_PMPage.SetMessage3(sStr.MessageText.ts(), numberOfLines, 1, sStr.MessageName.ts())
+        private_PMPage.SetMessage3(sStr.MessageText.ts(), 4, 1, sStr.MessageName.ts())
 
 
         'BOUNDING SHAPE
@@ -752,9 +751,7 @@ Public Class BoundingDialogBox
     'PROPERTY VISIBLE
     Property Visible_Selectionbox_Parts() As Boolean
         Get
-            Dim mVisible As Boolean
-            mVisible = m_Selectionbox_Parts.Visible
-            Return mVisible
+            Return m_Selectionbox_Parts.Visible
         End Get
         Set(ByVal Value As Boolean)
             m_Selectionbox_Parts.Visible = Value

@@ -224,10 +224,7 @@ Public Class BoundingDialogBoxCmd
 
             ' Redefinition of all feature selections
             If ListRedefFeat.Count > 0 Then
-                Dim varArrayData1, varArrayData2
-                varArrayData1 = ListRedefFeat.ToArray
-                varArrayData2 = Listmark.ToArray
-                m_featData.SetSelections(varArrayData1, varArrayData2)
+                m_featData.SetSelections(ListRedefFeat.ToArray, Listmark.ToArray)
             Else
                 ' With nothing selected, one-element arrays holding Nothing are passed instead of
                 ' empty arrays.

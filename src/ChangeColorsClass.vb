@@ -206,9 +206,7 @@ Public Class ChangeColorsClass
             propertyArr(7) = vMatPropValues(7)         ' Emission (value from 0 - 1.0, where 1.0 indicates maximum emission)
             propertyArr(8) = vMatPropValues(8)        ' reserved for future use
 
-            Dim ArrayData As Object = propertyArr 'I CAST THE ARRAY OF DOUBLES TO AN OBJECT
-
-            swModelDoc.MaterialPropertyValues = ArrayData
+            swModelDoc.MaterialPropertyValues = propertyArr
 
 
         End If
@@ -227,13 +225,11 @@ Public Class ChangeColorsClass
     ''' </summary>
     Function ExtractFields(dValue As Double, index As Integer) As Integer
 
-        Dim Conversion As Integer
         Dim b As Byte()
         b = BitConverter.GetBytes(dValue)
 
-        Conversion = BitConverter.ToInt32(b, index)
+        Return BitConverter.ToInt32(b, index)
 
-        Return (Conversion)
     End Function
 
 

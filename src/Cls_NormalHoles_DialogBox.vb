@@ -179,8 +179,8 @@ Public Class NormalHolesDialogBox
             ' of 0.001 (normal), 0.01 (fast) and 0.0001 (slow), and the default is 0.001, which is
             ' 1 mm. Because 0 is inside the inclusive range, a zero value can reach NormalHoles.
             DiameterBox.SetRange2(CInt(swNumberboxUnitType_e.swNumberBox_Length), CDbl(0), CDbl(100), True, _
-            0.001, 0.01, CDbl(0.0001))
-            DiameterBox.Value = CDbl(0.001)
+            0.001, 0.01, 0.0001)
+            DiameterBox.Value = 0.001
             DiameterBox.SetStandardPictureLabel(swControlBitmapLabelType_e.swBitmapLabel_Diameter)
             DiameterBox.Style = 32
         End If
@@ -194,8 +194,8 @@ Public Class NormalHolesDialogBox
         sStr.DepthBoxPrompt.ts)
         If Not DepthBox Is Nothing Then
             DepthBox.SetRange2(CInt(swNumberboxUnitType_e.swNumberBox_Length), CDbl(0), CDbl(100), True, _
-            0.001, 0.01, CDbl(0.0001))
-            DepthBox.Value = CDbl(0.001)
+            0.001, 0.01, 0.0001)
+            DepthBox.Value = 0.001
             DepthBox.SetStandardPictureLabel(swControlBitmapLabelType_e.swBitmapLabel_Depth)
             DepthBox.Style = 32
         End If
@@ -209,8 +209,8 @@ Public Class NormalHolesDialogBox
         sStr.StartOffsetBoxPrompt.ts)
         If Not StartOffsetBox Is Nothing Then
             StartOffsetBox.SetRange2(CInt(swNumberboxUnitType_e.swNumberBox_Length), CDbl(0), CDbl(100), True, _
-            0.001, 0.01, CDbl(0.0001))
-            StartOffsetBox.Value = CDbl(0.001)
+            0.001, 0.01, 0.0001)
+            StartOffsetBox.Value = 0.001
             StartOffsetBox.SetStandardPictureLabel(swControlBitmapLabelType_e.swBitmapLabel_Thickness1)
             StartOffsetBox.Style = 32
         End If

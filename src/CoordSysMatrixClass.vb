@@ -22,7 +22,6 @@ Public Class CoordSysMatrixClass
         End If
 
         Dim swModelCoordSysInst As Component2
-        Dim swBaseCoordSysJFReferesToTransform As MathTransform
         Dim swCoordSysTransform As MathTransform
 
         swCoordSysTransform = CType(swFeatureCoordSys.GetDefinition, CoordinateSystemFeatureData).Transform
@@ -33,10 +32,9 @@ Public Class CoordSysMatrixClass
             ' transform is used as it is.
             swModelCoordSysInst = CType(swFeatureCoordSys, Entity).GetComponent
             If Not (swModelCoordSysInst Is Nothing) Then
-                swBaseCoordSysJFReferesToTransform = swModelCoordSysInst.Transform2
                 ' The feature's transform is multiplied by the component placement in this
                 ' order, so the result is in assembly space rather than part space.
-                swCoordSysTransform = swCoordSysTransform.Multiply(swBaseCoordSysJFReferesToTransform)
+                swCoordSysTransform = swCoordSysTransform.Multiply(swModelCoordSysInst.Transform2)
             End If
         End If
         GetTransform = swCoordSysTransform

@@ -51,9 +51,9 @@ Public Class GeneralUtil
         Temp = Temp * CeilingIn
 
         'clean rounding error
-        If Math.Round(CDbl(Temp) - CDbl(CeilingIn), 5) = Math.Round(ValueToRoundIn, 5) Then
+        If Math.Round(Temp - CeilingIn, 5) = Math.Round(ValueToRoundIn, 5) Then
             Temp = ValueToRoundIn
-        ElseIf Math.Round(CDbl(Temp) + CDbl(CeilingIn), 5) = Math.Round(ValueToRoundIn, 5) Then
+        ElseIf Math.Round(Temp + CeilingIn, 5) = Math.Round(ValueToRoundIn, 5) Then
             ' Rounding down an exact multiple lands one step low (10 to step 5 gives 1.5, then 1
             ' and 5), so the value itself is kept.
             Temp = ValueToRoundIn

@@ -91,32 +91,25 @@ Public Class GenerateSectionsDialogBox
         Dim pagename As String
         Dim status As Boolean
         Dim ctrl As PropertyManagerPageControl
-        Dim tmp As Integer
 
 
         'Message:
         boolstatus = ppage.SetMessage3(sStr.MessageText.ts(), 4, 1, sStr.MessageName.ts())
 
         'Groups:
-        tmp = CType(swAddGroupBoxOptions_e.swGroupBoxOptions_Visible + swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded, Integer)
-        BasePlaneGroup = ppage.AddGroupBox(BasePlaneGroupID, sStr.BasePlaneGroupName.ts(), tmp)
-        tmp = CType(swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox + swAddGroupBoxOptions_e.swGroupBoxOptions_Visible, Integer)
-        PointsGroup = ppage.AddGroupBox(PointsGroupID, sStr.PointsGroupName.ts(), tmp)
+        BasePlaneGroup = ppage.AddGroupBox(BasePlaneGroupID, sStr.BasePlaneGroupName.ts(), swAddGroupBoxOptions_e.swGroupBoxOptions_Visible + swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded)
+        PointsGroup = ppage.AddGroupBox(PointsGroupID, sStr.PointsGroupName.ts(), swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox + swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
         ' Points mode is the default. The step-down group is created unchecked.
         If Not PointsGroup Is Nothing Then
             PointsGroup.Checked = True
             PointsGroup.Expanded = True
         End If
-        tmp = CType(swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox + swAddGroupBoxOptions_e.swGroupBoxOptions_Visible, Integer)
-        StepDownGroup = ppage.AddGroupBox(StepDownGroupID, sStr.StepDownGroupName.ts(), tmp)
+        StepDownGroup = ppage.AddGroupBox(StepDownGroupID, sStr.StepDownGroupName.ts(), swAddGroupBoxOptions_e.swGroupBoxOptions_Checkbox + swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
 
         'Selection boxes:
-        tmp = CType(swPropertyManagerPageControlType_e.swControlType_Selectionbox, Integer)
-        Dim SelectionBoxType As Integer = tmp
-        tmp = CType(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge, Integer)
-        Dim leftalign As Integer = tmp
-        tmp = CType(swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled, Integer)
-        Dim controloptions As Integer = tmp
+        Dim SelectionBoxType As Integer = swPropertyManagerPageControlType_e.swControlType_Selectionbox
+        Dim leftalign As Integer = swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge
+        Dim controloptions As Integer = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
         '
         PlaneSelectionBox = BasePlaneGroup.AddControl(PlaneSelectionBoxID, SelectionBoxType, sStr.PlaneSelectionBoxName.ts(), leftalign, controloptions, sStr.PlaneSelectionBoxPrompt.ts())
         If Not PlaneSelectionBox Is Nothing Then
@@ -157,12 +150,9 @@ Public Class GenerateSectionsDialogBox
         End If
 
         'Options:
-        tmp = CType(swPropertyManagerPageControlType_e.swControlType_Option, Integer)
-        Dim OptionType As Integer = tmp
-        tmp = CType(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge, Integer)
-        Dim Optionleftalign As Integer = tmp
-        tmp = CType(swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled, Integer)
-        Dim Optioncontroloptions As Integer = tmp
+        Dim OptionType As Integer = swPropertyManagerPageControlType_e.swControlType_Option
+        Dim Optionleftalign As Integer = swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge
+        Dim Optioncontroloptions As Integer = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
         '
         StepDownOption = StepDownGroup.AddControl(StepDownOptionID, OptionType, sStr.StepDownOptionName.ts(), Optionleftalign, Optioncontroloptions, sStr.StepDownOptionPrompt.ts())
         '
@@ -178,12 +168,9 @@ Public Class GenerateSectionsDialogBox
         End If
 
         'Numeric Boxes:
-        tmp = CType(swPropertyManagerPageControlType_e.swControlType_Numberbox, Integer)
-        Dim NumberBoxType As Integer = tmp
-        tmp = CType(swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge, Integer)
-        Dim NumberBoxLeftalign As Integer = tmp
-        tmp = CType(swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled, Integer)
-        Dim NumberBoxControloptions As Integer = tmp
+        Dim NumberBoxType As Integer = swPropertyManagerPageControlType_e.swControlType_Numberbox
+        Dim NumberBoxLeftalign As Integer = swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge
+        Dim NumberBoxControloptions As Integer = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
         '
         StartOffsetBox = StepDownGroup.AddControl(StartOffsetBoxID, NumberBoxType, sStr.StartOffsetBoxName.ts(), NumberBoxLeftalign, NumberBoxControloptions, sStr.StartOffsetBoxPrompt.ts())
         If Not StartOffsetBox Is Nothing Then

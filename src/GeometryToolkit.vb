@@ -335,7 +335,6 @@ Public Class GeometryToolkit
                        ByRef SketchSeg As ISketchSegment) As Object
 
         Dim vOutputCoord(2) As Double
-        Dim vOutCoord As Object
 
         Dim MathUtil As MathUtility
         Dim OutMathPoint As MathPoint
@@ -354,9 +353,8 @@ Public Class GeometryToolkit
         MathTransf = SketchSeg.GetSketch.ModelToSketchTransform
         MathTransf = MathTransf.Inverse
         OutMathPoint = OutMathPoint.MultiplyTransform(MathTransf)
-        vOutCoord = OutMathPoint.ArrayData
 
-        ConvertToPartCoordinates = vOutCoord
+        ConvertToPartCoordinates = OutMathPoint.ArrayData
 
 
     End Function

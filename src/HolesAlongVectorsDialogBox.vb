@@ -83,7 +83,7 @@ Public Class HolesAlongVectorsDialogBox
 
     'Diameter box
     Dim DiameterControlType = CType(swPropertyManagerPageControlType_e.swControlType_Numberbox, Integer)
-    Dim DiameterLeftAlign = CType(1, Integer)
+    Dim DiameterLeftAlign = 1
     Dim DiameteroptionsBox = swAddControlOptions_e.swControlOptions_Enabled Or swAddControlOptions_e.swControlOptions_Visible
     DiameterBox = ParametersGroup.AddControl(DiameterBoxID, DiameterControlType, sStr.DiameterBoxName.ts(), DiameterLeftAlign, DiameteroptionsBox, sStr.DiameterBoxPrompt.ts())  'SW2016
     If Not DiameterBox Is Nothing Then
@@ -97,7 +97,7 @@ Public Class HolesAlongVectorsDialogBox
 
     'Sketch selection box 
     Dim SelectionControlType = CType(swPropertyManagerPageControlType_e.swControlType_Selectionbox, Integer)
-    Dim SelectionLeftAlign = CType(1, Integer)
+    Dim SelectionLeftAlign = 1
     Dim SelectionoptionsBox = swAddControlOptions_e.swControlOptions_Enabled Or swAddControlOptions_e.swControlOptions_Visible
     SelectionSketchesBox = SelectionGroup.AddControl(SelectionSketchesBoxID, SelectionControlType, sStr.SelectionSketchesBoxName.ts(), SelectionLeftAlign, SelectionoptionsBox, sStr.SelectionSketchesBoxPrompt.ts()) 'SW2016 Selection sketch      
     If Not SelectionSketchesBox Is Nothing Then
@@ -117,7 +117,7 @@ Public Class HolesAlongVectorsDialogBox
 
     'Start extension
     Dim StartExtensionControlType = CType(swPropertyManagerPageControlType_e.swControlType_Numberbox, Integer)
-    Dim StartExtensionLeftAlign = CType(1, Integer)
+    Dim StartExtensionLeftAlign = 1
     Dim StartExtensionoptionsBox = swAddControlOptions_e.swControlOptions_Enabled Or swAddControlOptions_e.swControlOptions_Visible
     StartExtensionBox = ExtensionGroup.AddControl(StartExtensionBoxID, StartExtensionControlType, sStr.StartExtensionBoxName.ts(), StartExtensionLeftAlign, StartExtensionoptionsBox, sStr.StartExtensionBoxPrompt.ts()) 'SW2016
     If Not StartExtensionBox Is Nothing Then
@@ -129,7 +129,7 @@ Public Class HolesAlongVectorsDialogBox
 
     'End extension
     Dim EndExtensionControlType = CType(swPropertyManagerPageControlType_e.swControlType_Numberbox, Integer)
-    Dim EndExtensionLeftAlign = CType(1, Integer)
+    Dim EndExtensionLeftAlign = 1
     Dim EndExtensionoptionsBox = swAddControlOptions_e.swControlOptions_Enabled Or swAddControlOptions_e.swControlOptions_Visible
     EndExtensionBox = ExtensionGroup.AddControl(EndExtensionBoxID, EndExtensionControlType, sStr.EndExtensionBoxName.ts(), EndExtensionLeftAlign, EndExtensionoptionsBox, sStr.EndExtensionBoxPrompt.ts()) 'SW2016
     If Not EndExtensionBox Is Nothing Then

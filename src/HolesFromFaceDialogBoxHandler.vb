@@ -130,9 +130,7 @@ Public Class HolesFromFaceDialogBoxHandler
     End Sub
     Public Function OnActiveXControlCreated(ByVal id As Integer, ByVal status As Boolean) As Integer Implements SolidWorks.Interop.swpublished.PropertyManagerPage2Handler6.OnActiveXControlCreated
 
-        Dim retval As Integer = -1
-
-        Return retval
+        Return -1
 
     End Function
     Public Sub OnButtonPress(ByVal id As Integer) Implements SolidWorks.Interop.swpublished.PropertyManagerPage2Handler6.OnButtonPress
@@ -155,9 +153,7 @@ Public Class HolesFromFaceDialogBoxHandler
 
     End Sub
     Public Function OnHelp() As Boolean Implements SolidWorks.Interop.swpublished.PropertyManagerPage2Handler6.OnHelp
-        Dim retval As Boolean = True
-
-        Return retval
+        Return True
 
     End Function
     Public Sub OnListboxSelectionChanged(ByVal id As Integer, ByVal item As Integer) Implements SolidWorks.Interop.swpublished.PropertyManagerPage2Handler6.OnListboxSelectionChanged
@@ -165,9 +161,7 @@ Public Class HolesFromFaceDialogBoxHandler
     End Sub
     Public Function OnNextPage() As Boolean Implements SolidWorks.Interop.swpublished.PropertyManagerPage2Handler6.OnNextPage
 
-        Dim retval As Boolean = True
-
-        Return retval
+        Return True
 
     End Function
     Public Sub OnNumberboxChanged(ByVal id As Integer, ByVal val As Double) Implements SolidWorks.Interop.swpublished.PropertyManagerPage2Handler6.OnNumberboxChanged
@@ -178,9 +172,7 @@ Public Class HolesFromFaceDialogBoxHandler
     End Sub
     Public Function OnPreviousPage() As Boolean Implements SolidWorks.Interop.swpublished.PropertyManagerPage2Handler6.OnPreviousPage
 
-        Dim retval As Boolean = True
-
-        Return retval
+        Return True
 
     End Function
     Public Sub OnSelectionboxCalloutCreated(ByVal id As Integer) Implements SolidWorks.Interop.swpublished.PropertyManagerPage2Handler6.OnSelectionboxCalloutCreated
@@ -236,9 +228,7 @@ Public Class HolesFromFaceDialogBoxHandler
                                       ByVal SelType As Integer, _
                                       ByRef ItemText As String) As Boolean Implements SolidWorks.Interop.swpublished.PropertyManagerPage2Handler6.OnSubmitSelection
 
-        Dim retval As Boolean = True
-
-        Return retval
+        Return True
 
     End Function
     Public Function OnTabClicked(ByVal Id As Integer) As Boolean Implements SolidWorks.Interop.swpublished.PropertyManagerPage2Handler6.OnTabClicked

@@ -71,9 +71,7 @@ Public Class InvoluteCurveDialogBoxHandler
 
    Function OnActiveXControlCreated(id As Integer, status As Boolean) As Integer Implements IPropertyManagerPage2Handler6.OnActiveXControlCreated
       ' Returns -1 for every control id.
-      Dim retval As Int32 = -1
-
-      Return retval
+      Return -1
    End Function
 
    Sub OnButtonPress(id As Integer) Implements IPropertyManagerPage2Handler6.OnButtonPress
@@ -97,11 +95,7 @@ Public Class InvoluteCurveDialogBoxHandler
    ''' Reports the help request as handled for this page.
    ''' </summary>
    Function OnHelp() As Boolean Implements IPropertyManagerPage2Handler6.OnHelp
-      Dim OnHelpRetVal As Boolean
-
-      OnHelpRetVal = True
-
-      Return OnHelpRetVal
+      Return True
    End Function
 
    Sub OnListboxSelectionChanged(id As Integer, item As Integer) Implements IPropertyManagerPage2Handler6.OnListboxSelectionChanged
@@ -112,11 +106,7 @@ Public Class InvoluteCurveDialogBoxHandler
    ''' Lets the page move forward without any check.
    ''' </summary>
    Function OnNextPage() As Boolean Implements IPropertyManagerPage2Handler6.OnNextPage
-      Dim retval As Boolean
-
-      retval = True
-
-      Return retval
+      Return True
    End Function
 
    Sub OnNumberboxChanged(id As Integer, val As Double) Implements IPropertyManagerPage2Handler6.OnNumberboxChanged
@@ -131,10 +121,7 @@ Public Class InvoluteCurveDialogBoxHandler
    ''' Lets the page move back without any check.
    ''' </summary>
    Function OnPreviousPage() As Boolean Implements IPropertyManagerPage2Handler6.OnPreviousPage
-      Dim retval As Boolean
-      retval = True
-
-      Return retval
+      Return True
    End Function
 
    Sub OnSelectionboxCalloutCreated(id As Integer) Implements IPropertyManagerPage2Handler6.OnSelectionboxCalloutCreated
@@ -195,10 +182,7 @@ Public Class InvoluteCurveDialogBoxHandler
    ''' Accepts every selection unchanged.
    ''' </summary>
    Function OnSubmitSelection(Id As Integer, Selection As Object, SelType As Integer, ByRef ItemText As String) As Boolean Implements IPropertyManagerPage2Handler6.OnSubmitSelection
-      Dim FunctionRetVal As Boolean
-      FunctionRetVal = True
-
-      Return FunctionRetVal
+      Return True
    End Function
 
    Function OnTabClicked(Id As Integer) As Boolean Implements IPropertyManagerPage2Handler6.OnTabClicked

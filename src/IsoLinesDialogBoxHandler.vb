@@ -116,9 +116,7 @@ Public Class IsoLinesDialogBoxHandler
     End Sub
     Function OnActiveXControlCreated(ByVal id As Integer, _
         ByVal status As Boolean) As Integer Implements IPropertyManagerPage2Handler6.OnActiveXControlCreated
-        Dim Retval As Integer
-        Retval = -1
-        Return Retval
+        Return -1
 
     End Function
     Public Sub OnButtonPress(ByVal id As Integer) Implements IPropertyManagerPage2Handler6.OnButtonPress
@@ -138,10 +136,7 @@ Public Class IsoLinesDialogBoxHandler
         ByVal status As Boolean) Implements IPropertyManagerPage2Handler6.OnGroupExpand
     End Sub
     Function OnHelp() As Boolean Implements IPropertyManagerPage2Handler6.OnHelp
-        Dim Result As Boolean
-
-        Result = True
-        Return Result
+        Return True
 
     End Function
     Public Sub OnListboxSelectionChanged(ByVal id As Integer, _
@@ -149,10 +144,7 @@ Public Class IsoLinesDialogBoxHandler
 
     End Sub
     Function OnNextPage() As Boolean Implements IPropertyManagerPage2Handler6.OnNextPage
-        Dim Result As Boolean
-
-        Result = True
-        Return Result
+        Return True
 
     End Function
     Public Sub OnNumberboxChanged(ByVal id As Integer, _
@@ -164,10 +156,7 @@ Public Class IsoLinesDialogBoxHandler
     End Sub
 
     Function OnPreviousPage() As Boolean Implements IPropertyManagerPage2Handler6.OnPreviousPage
-        Dim Result As Boolean
-
-        Result = True
-        Return Result
+        Return True
 
     End Function
 
@@ -228,10 +217,7 @@ Public Class IsoLinesDialogBoxHandler
         ByVal Selection As Object, _
         ByVal SelType As Integer, _
         ByRef ItemText As String) As Boolean Implements IPropertyManagerPage2Handler6.OnSubmitSelection
-        Dim Result As Boolean
-
-        Result = True
-        Return Result
+        Return True
 
     End Function
 

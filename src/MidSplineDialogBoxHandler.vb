@@ -82,9 +82,7 @@ Public Class MidSplineDialogBoxHandler
     End Sub
 
     Public Function OnActiveXControlCreated(ByVal id As Integer, ByVal status As Boolean) As Integer Implements IPropertyManagerPage2Handler6.OnActiveXControlCreated
-        Dim retval As Integer
-        retval = -1
-        OnActiveXControlCreated = retval
+        OnActiveXControlCreated = -1
     End Function
 
     Public Sub OnButtonPress(ByVal id As Integer) Implements IPropertyManagerPage2Handler6.OnButtonPress

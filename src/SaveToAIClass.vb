@@ -48,11 +48,9 @@ Public Class SaveToAIClass
         FileNameSplit = Split(IO.Path.GetFileNameWithoutExtension(DesiredAIFileName), "\")
 
         PartExt = Part.Extension
-        Dim myBoolVar As Long
         ' An unsaved model takes its path from the dialog above; a saved one is saved in place.
-        myBoolVar = PartExt.SaveAs(DesiredAIFileName, swSaveAsVersion_e.swSaveAsCurrentVersion, 0, Nothing, errorVar, warningsVar)
         ' The drawing view is built from the saved file, so nothing is exported when the save fails.
-        If myBoolVar = False Then Exit Sub
+        If PartExt.SaveAs(DesiredAIFileName, swSaveAsVersion_e.swSaveAsCurrentVersion, 0, Nothing, errorVar, warningsVar) = False Then Exit Sub
 
         'the next row gets the user -defined default template drawing name from the SW options
         PartDefaultTemplate = SwApp.GetUserPreferenceStringValue(swUserPreferenceStringValue_e.swDefaultTemplateDrawing)
