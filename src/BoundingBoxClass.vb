@@ -57,7 +57,7 @@ Public Class BoundingBoxClass
                 Dim Component As Component2 = vComponent
                 Dim myTransform As MathTransform = Component.Transform2
 
-                AllBodies = Component.GetBodies2(-1) 'swAllBodies
+                AllBodies = Component.GetBodies2(swBodyType_e.swAllBodies)
 
                 CreateBoxForBodies(iswApp, AllBodies, Nothing, myTransform)
 
@@ -102,7 +102,7 @@ Public Class BoundingBoxClass
                     Dim Component As Component2 = vComponent
                     ComponentTransform = Component.Transform2
 
-                    AllBodies = Component.GetBodies2(-1) 'swAllBodies
+                    AllBodies = Component.GetBodies2(swBodyType_e.swAllBodies)
 
                     CreateBoxForBodies(iswApp, AllBodies, CoordSysTransform, ComponentTransform)
 

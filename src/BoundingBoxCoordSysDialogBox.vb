@@ -113,9 +113,9 @@ Public Class BoundingBoxCoordSysDialogBox
         ' Otherwise the button should be disabled.
 
         If CoordSysSelectionBox.ItemCount > 0 Then
-            ppage.EnableButton(1, True)
+            ppage.EnableButton(swPropertyManagerPageButtons_e.swPropertyManagerPageButton_Ok, True)
         Else
-            ppage.EnableButton(1, False)
+            ppage.EnableButton(swPropertyManagerPageButtons_e.swPropertyManagerPageButton_Ok, False)
         End If
 
     End Sub

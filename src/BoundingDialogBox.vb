@@ -973,9 +973,9 @@ Public Class BoundingDialogBox
             If m_Selectionbox_Parts.ItemCount = 0 Then isOk = False
         End If
         If isOk Then
-            private_PMPage.EnableButton(1, True)
+            private_PMPage.EnableButton(swPropertyManagerPageButtons_e.swPropertyManagerPageButton_Ok, True)
         Else
-            private_PMPage.EnableButton(1, False)
+            private_PMPage.EnableButton(swPropertyManagerPageButtons_e.swPropertyManagerPageButton_Ok, False)
         End If
     End Sub
 

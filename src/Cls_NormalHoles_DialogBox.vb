@@ -310,9 +310,9 @@ Public Class NormalHolesDialogBox
     Sub UpdateOkButton()
         If Me.FaceSelectionBox.ItemCount > 0 And Me.PointsSelectionBox.ItemCount > 0 Then
 
-            Me.ppage.EnableButton(1, True)
+            Me.ppage.EnableButton(swPropertyManagerPageButtons_e.swPropertyManagerPageButton_Ok, True)
         Else
-            Me.ppage.EnableButton(1, False)
+            Me.ppage.EnableButton(swPropertyManagerPageButtons_e.swPropertyManagerPageButton_Ok, False)
 
         End If
 

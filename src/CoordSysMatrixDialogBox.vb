@@ -230,9 +230,9 @@ ExitSelectingData:
     ''' </summary>
     Public Sub UpdateOkButton()
         If ((m_SelectionBox_MasterCoordSys.ItemCount > 0) And (m_SelectionBox_SlaveCoordSys.ItemCount > 0)) Then
-            private_PPage.EnableButton(1, True)
+            private_PPage.EnableButton(swPropertyManagerPageButtons_e.swPropertyManagerPageButton_Ok, True)
         Else
-            private_PPage.EnableButton(1, False)
+            private_PPage.EnableButton(swPropertyManagerPageButtons_e.swPropertyManagerPageButton_Ok, False)
         End If
     End Sub
 

@@ -102,7 +102,7 @@ Public Class CoordSysMatrixDialogBoxHandler
         System.Diagnostics.Debug.Indent()
 
         'When you click OK or Cancel
-        If reason = 1 Then 'OK button was clicked
+        If reason = swPropertyManagerPageCloseReasons_e.swPropertyManagerPageClose_Okay Then
             ConfirmStatus = True 'Set the confirm box so as to notify the AfterClose function
         End If
 

@@ -63,7 +63,7 @@ Public Class HolesAlongVectorsClass ' Member Function Only
         Select Case SwType
           ' Only these two types select a segment and its start point; the plane call below needs
           ' both selected.
-          Case 0
+          Case swconst.swSketchSegments_e.swSketchLINE
             'Handle segment selected as a line
             SwLine = vSelectedSketchSegments(SegmentCounter)
             SwSketchPoint1 = SwLine.GetStartPoint2
@@ -73,7 +73,7 @@ Public Class HolesAlongVectorsClass ' Member Function Only
             SwLine.Select4(True, SwSelectData)
             SwSketchPoint1.Select4(True, SwSelectData)
 
-          Case 3
+          Case swconst.swSketchSegments_e.swSketchSPLINE
             'Handle segment selected as a spline
 
             SwSpline = vSelectedSketchSegments(SegmentCounter)

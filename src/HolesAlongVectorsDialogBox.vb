@@ -186,10 +186,9 @@ Public Class HolesAlongVectorsDialogBox
   Sub UpdateOkButton()
     ' if no selection do not enable the Ok button -> in order to not have error.
     If SelectionSketchesBox.ItemCount > 0 Then
-      ' Button 1 here is the OK button.
-      ppage.EnableButton(1, True)
+      ppage.EnableButton(swPropertyManagerPageButtons_e.swPropertyManagerPageButton_Ok, True)
     Else
-      ppage.EnableButton(1, False)
+      ppage.EnableButton(swPropertyManagerPageButtons_e.swPropertyManagerPageButton_Ok, False)
     End If
   End Sub
 

@@ -165,7 +165,7 @@ Public Class HolesFromFaceDialogBox
 
 
         controlType = swPropertyManagerPageControlType_e.swControlType_Numberbox
-        leftAlign = 1
+        leftAlign = swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge
 
         controlOptions = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
 
@@ -190,7 +190,7 @@ Public Class HolesFromFaceDialogBox
         End If
 
         controlType = swPropertyManagerPageControlType_e.swControlType_Selectionbox
-        leftAlign = 1
+        leftAlign = swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge
         controlOptions = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
 
         SelectionSketchesBox = SelectionGroup.AddControl(SelectionSketchesBoxID, _
@@ -222,7 +222,7 @@ Public Class HolesFromFaceDialogBox
         End If
 
         controlType = swPropertyManagerPageControlType_e.swControlType_Selectionbox
-        leftAlign = 1
+        leftAlign = swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge
         controlOptions = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
 
         FaceSelectionBox = FaceGroup.AddControl(FaceSelectionBoxID, _
@@ -249,7 +249,7 @@ Public Class HolesFromFaceDialogBox
 
 
         controlType = swPropertyManagerPageControlType_e.swControlType_Numberbox
-        leftAlign = 1
+        leftAlign = swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge
 
         controlOptions = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
 
@@ -272,7 +272,7 @@ Public Class HolesFromFaceDialogBox
 
 
         controlType = swPropertyManagerPageControlType_e.swControlType_Numberbox
-        leftAlign = 1
+        leftAlign = swPropertyManagerPageControlLeftAlign_e.swControlAlign_LeftEdge
 
         controlOptions = swAddControlOptions_e.swControlOptions_Visible + swAddControlOptions_e.swControlOptions_Enabled
 

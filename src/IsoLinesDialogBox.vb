@@ -452,12 +452,12 @@ Public Class IsoLinesDialogBox
     End Sub
 
     Sub UpdateOkButton()
-        ' Both boxes must hold at least one item before the page's button 1 is enabled. Plain And
+        ' Both boxes must hold at least one item before the page's OK button is enabled. Plain And
         ' evaluates both counts, so both selection boxes must exist.
         If FirstCurvesSelectionBox.ItemCount > 0 And SecondCurvesSelectionBox.ItemCount > 0 Then
-            ppage.EnableButton(1, True)
+            ppage.EnableButton(swPropertyManagerPageButtons_e.swPropertyManagerPageButton_Ok, True)
         Else
-            ppage.EnableButton(1, False)
+            ppage.EnableButton(swPropertyManagerPageButtons_e.swPropertyManagerPageButton_Ok, False)
         End If
 
     End Sub

@@ -202,9 +202,9 @@ Public Class MidSplineDialogBox
     ''' </summary>
     Public Sub UpdateOkButton()
         If FirstCurvesSelectionBox.ItemCount > 0 And SecondCurvesSelectionBox.ItemCount > 0 Then
-            ppage.EnableButton(1, True)
+            ppage.EnableButton(swPropertyManagerPageButtons_e.swPropertyManagerPageButton_Ok, True)
         Else
-            ppage.EnableButton(1, False)
+            ppage.EnableButton(swPropertyManagerPageButtons_e.swPropertyManagerPageButton_Ok, False)
         End If
 
     End Sub

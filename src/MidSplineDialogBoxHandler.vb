@@ -65,7 +65,7 @@ Public Class MidSplineDialogBoxHandler
     Public Sub OnClose(ByVal reason As Integer) Implements IPropertyManagerPage2Handler6.OnClose
 
         ' Any other close reason leaves ConfirmStatus False, so AfterClose builds nothing.
-        If reason = 1 Then  'OK
+        If reason = swPropertyManagerPageCloseReasons_e.swPropertyManagerPageClose_Okay Then
             ConfirmStatus = True
 
             ' The selection is read into fields first, and SelectionParser ends by clearing it.

@@ -1,4 +1,5 @@
 Imports SolidWorks.Interop.sldworks
+Imports SolidWorks.Interop.swconst
 
 #Region "NormalHolesClass..."
 ''' <summary>
@@ -120,18 +121,16 @@ Public Class NormalHolesClass
                         SketchSegment.SetRadius(CirclDiam / 2)
 
                         If ThroughMode Then
-                            ' 1 and 0 match the ThroughAll and Blind values of swEndConditions_e.
-                            EndCondition = 1
+                            EndCondition = swEndConditions_e.swEndCondThroughAll
                         Else
-                            EndCondition = 0
+                            EndCondition = swEndConditions_e.swEndCondBlind
                         End If
 
                         If StartOffset = 0 Then
-                            StartCondition = 0
+                            StartCondition = swStartConditions_e.swStartSketchPlane
                         Else
-                            ' 3 is the offset start condition of swStartConditions_e. StartOffset
-                            ' supplies the distance.
-                            StartCondition = 3
+                            ' StartOffset supplies the distance.
+                            StartCondition = swStartConditions_e.swStartOffset
                         End If
 
                         swModel.ClearSelection2(True)

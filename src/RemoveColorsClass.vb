@@ -185,12 +185,11 @@ Public Class RemoveColorsClass
         Dim SelectedObjectCounter As Integer
 
         If Not ActiveDocument Is Nothing Then
-            If MsgBox(lRemoveColors.MsgBox_DoYouWantToContinue.ts, vbOKCancel + vbAbortRetryIgnore + vbInformation, My.Application.Info.ProductName) <> vbYes Then
+            If MsgBox(lRemoveColors.MsgBox_DoYouWantToContinue.ts, vbYesNoCancel + vbInformation, My.Application.Info.ProductName) <> vbYes Then
                 Exit Sub
             End If
-            ' -1 asks for all body types and True keeps only visible bodies, so hidden bodies keep
-            ' their face colours.
-            Bodies = ActiveDocument.GetBodies2(-1, True)
+            ' True keeps only visible bodies, so hidden bodies keep their face colours.
+            Bodies = ActiveDocument.GetBodies2(swBodyType_e.swAllBodies, True)
             If Not Bodies Is Nothing Then
                 For Each swBody In Bodies
                     swFace = swBody.GetFirstFace

@@ -271,9 +271,9 @@ Public Class SelectRangeSketchCirclesDialogBox
     ''' </summary>
     Public Sub UpdateOkButton()
         If TargetSketchSelectionBox.ItemCount > 0 Then
-            ppage.EnableButton(1, True)
+            ppage.EnableButton(swPropertyManagerPageButtons_e.swPropertyManagerPageButton_Ok, True)
         Else
-            ppage.EnableButton(1, False)
+            ppage.EnableButton(swPropertyManagerPageButtons_e.swPropertyManagerPageButton_Ok, False)
         End If
 
     End Sub

@@ -55,7 +55,7 @@ Public Class SelectSimilarCircularEdgesClass
 
                 ' Only entries of these two selection types are treated as edges. Any other
                 ' selected entity is ignored.
-                If (lSelectedObjType = 51 Or lSelectedObjType = 1) Then
+                If (lSelectedObjType = swSelectType_e.swSelREFEDGES Or lSelectedObjType = swSelectType_e.swSelEDGES) Then
                     swTempEdge = mSelectedObj
                     swCurve = swTempEdge.GetCurve
 

@@ -211,9 +211,9 @@ Public Class SuppressHolesClass
                         SketchSegment = vSketchSegments_collection(i)
                         If Not SketchSegment.ConstructionGeometry Then
 
-                            ' Only segments of type 1 are cast to SketchArc; every other type
-                            ' falls through to the rejection below.
-                            If SketchSegment.GetType = 1 Then
+                            ' Only arcs are cast to SketchArc; every other type falls through to
+                            ' the rejection below.
+                            If SketchSegment.GetType = SolidWorks.Interop.swconst.swSketchSegments_e.swSketchARC Then
                                 Dim SketchArc As SolidWorks.Interop.sldworks.SketchArc = SketchSegment
                                 ' A nonzero IsCircle accepts the segment; a partial arc drops to
                                 ' Return False.
