@@ -5,7 +5,7 @@ Imports SolidWorks.Interop.swconst
 ''' Turns every face of every solid body of the active part into a surface and gathers all new
 ''' features in one tree folder.
 ''' </summary>
-Public Class ConvertSolidToSurfacesClass ' Add member function only - manual merge
+Public Class ConvertSolidToSurfacesClass
   Private Part As SldWorks.IModelDoc2
   Private SelMgr As SldWorks.ISelectionMgr
   Private swModeler As SldWorks.Modeler

@@ -1,6 +1,6 @@
 Imports SolidWorks.Interop
 
-Public Class HolesAlongVectorsClass ' Member Function Only 
+Public Class HolesAlongVectorsClass
   ''' <summary>
   ''' Cuts one hole per non-construction line or spline, through a plane perpendicular to the
   ''' segment at its start point. The depth is the start-to-end distance plus EndExtension one way
