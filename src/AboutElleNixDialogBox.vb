@@ -54,7 +54,7 @@ Public Class AboutElleNixDialogBox
 
     End Sub
 
-    Private Sub MyOkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_OK.Click
+    Private Sub Button_OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_OK.Click
 
         Me.Close()
 

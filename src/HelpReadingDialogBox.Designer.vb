@@ -23,24 +23,24 @@ Partial Class HelpReadingDialogBox
    <System.Diagnostics.DebuggerStepThrough()> _
    Private Sub InitializeComponent()
       Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(HelpReadingDialogBox))
-      Me.ReleaseNotesTableLayoutPanel = New System.Windows.Forms.TableLayoutPanel()
+      Me.HelpReadingTableLayoutPanel = New System.Windows.Forms.TableLayoutPanel()
       Me.HelpReadingsRichTextBox = New System.Windows.Forms.RichTextBox()
-      Me.ReleaseNotesTableLayoutPanel.SuspendLayout()
+      Me.HelpReadingTableLayoutPanel.SuspendLayout()
       Me.SuspendLayout()
       '
-      'ReleaseNotesTableLayoutPanel
+      'HelpReadingTableLayoutPanel
       '
-      Me.ReleaseNotesTableLayoutPanel.ColumnCount = 1
-      Me.ReleaseNotesTableLayoutPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
-      Me.ReleaseNotesTableLayoutPanel.Controls.Add(Me.HelpReadingsRichTextBox, 0, 0)
-      Me.ReleaseNotesTableLayoutPanel.Dock = System.Windows.Forms.DockStyle.Fill
-      Me.ReleaseNotesTableLayoutPanel.Location = New System.Drawing.Point(0, 0)
-      Me.ReleaseNotesTableLayoutPanel.Margin = New System.Windows.Forms.Padding(10)
-      Me.ReleaseNotesTableLayoutPanel.Name = "ReleaseNotesTableLayoutPanel"
-      Me.ReleaseNotesTableLayoutPanel.RowCount = 1
-      Me.ReleaseNotesTableLayoutPanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
-      Me.ReleaseNotesTableLayoutPanel.Size = New System.Drawing.Size(984, 462)
-      Me.ReleaseNotesTableLayoutPanel.TabIndex = 3
+      Me.HelpReadingTableLayoutPanel.ColumnCount = 1
+      Me.HelpReadingTableLayoutPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+      Me.HelpReadingTableLayoutPanel.Controls.Add(Me.HelpReadingsRichTextBox, 0, 0)
+      Me.HelpReadingTableLayoutPanel.Dock = System.Windows.Forms.DockStyle.Fill
+      Me.HelpReadingTableLayoutPanel.Location = New System.Drawing.Point(0, 0)
+      Me.HelpReadingTableLayoutPanel.Margin = New System.Windows.Forms.Padding(10)
+      Me.HelpReadingTableLayoutPanel.Name = "HelpReadingTableLayoutPanel"
+      Me.HelpReadingTableLayoutPanel.RowCount = 1
+      Me.HelpReadingTableLayoutPanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+      Me.HelpReadingTableLayoutPanel.Size = New System.Drawing.Size(984, 462)
+      Me.HelpReadingTableLayoutPanel.TabIndex = 3
       '
       'HelpReadingsRichTextBox
       '
@@ -60,15 +60,15 @@ Partial Class HelpReadingDialogBox
       Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
       Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
       Me.ClientSize = New System.Drawing.Size(984, 462)
-      Me.Controls.Add(Me.ReleaseNotesTableLayoutPanel)
+      Me.Controls.Add(Me.HelpReadingTableLayoutPanel)
       Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
       Me.Name = "HelpReadingDialogBox"
       Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
       Me.Text = "Help IxraRix Utilities"
-      Me.ReleaseNotesTableLayoutPanel.ResumeLayout(False)
+      Me.HelpReadingTableLayoutPanel.ResumeLayout(False)
       Me.ResumeLayout(False)
 
    End Sub
-   Friend WithEvents ReleaseNotesTableLayoutPanel As System.Windows.Forms.TableLayoutPanel
+   Friend WithEvents HelpReadingTableLayoutPanel As System.Windows.Forms.TableLayoutPanel
    Friend WithEvents HelpReadingsRichTextBox As System.Windows.Forms.RichTextBox
 End Class
